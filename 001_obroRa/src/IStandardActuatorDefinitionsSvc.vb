@@ -1,0 +1,8 @@
+Public Interface IStandardActuatorDefinitionsSvc
+    Sub Export(filePath As String)
+    Sub Import(filePath As String)
+    ''' <summary>
+    ''' NextId has no setter here, so callers cannot assign it through this interface.
+    ''' </summary>
+    ReadOnly Property NextId As Integer
+End Interface

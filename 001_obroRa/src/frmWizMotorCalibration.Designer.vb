@@ -1,0 +1,16 @@
+Partial Class frmWizMotorCalibration
+
+    Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'frmWizMotorCalibration
+        '
+        Me.BackColor = RALBETO.Framework.Core.UI.UiStyles.PaleBackgroundColor
+        Me.Icon = My.Resources.eGate
+        Me.ClientSize = New System.Drawing.Size(1920, 1092)
+        Me.Name = "frmWizMotorCalibration"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmWizRequestRemoteSupport
+    Inherits WizardForm
+
+End Class

@@ -1,0 +1,25 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class ucSetupRecipesSeqOverview
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Private WithEvents picExpand As System.Windows.Forms.PictureBox
+    Private WithEvents ucOverview As obroRa.ucSetupRecipesDDOverviewContainer
+    Private WithEvents ucMoldMap As RALBETO.Framework.Core.UI.MoldMap
+    Private WithEvents tlpMain As System.Windows.Forms.TableLayoutPanel
+    Private WithEvents btClearNumCycles As RALBETO.Framework.Core.UI.ActionButton
+End Class

@@ -1,0 +1,23 @@
+using System;
+using RALBETO.Framework.Networking;
+
+namespace obroRa.Networking
+{
+    /// <summary>
+    /// Only GpAscii packets can be rebuilt; any other type is logged and throws.
+    /// </summary>
+    public static class PacketReconstructor
+    {
+        public static Packet ReconstructPacket(int id, PacketType type, byte[] data)
+        {
+            switch ((obroRaPacketType)type)
+            {
+                case obroRaPacketType.GpAscii:
+                    return new GpAsciiPacket(id, data);
+                default:
+                    Logger.WriteLine(string.Format("Unknown packet type {0}", type));
+                    throw new NotImplementedException();
+            }
+        }
+    }
+}

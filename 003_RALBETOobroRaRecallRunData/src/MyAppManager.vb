@@ -1,0 +1,9 @@
+Imports RALBETO.framework.Core
+
+''' <summary>
+''' MyAppManager class
+''' </summary>
+<Serializable>
+Public Class MyAppManager : Inherits AppManager
+
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' A single read-only flag.
+''' </summary>
+Public Interface IImmediate
+    ReadOnly Property IsImmediate() As Boolean
+End Interface

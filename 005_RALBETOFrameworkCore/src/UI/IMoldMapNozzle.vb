@@ -1,0 +1,11 @@
+Namespace UI
+''' <summary>
+''' Position, visibility and shown number of one nozzle on the mold map.
+''' </summary>
+Public Interface IMoldMapNozzle
+
+    Property NozzleLocation As Point
+    Property NozzleVisible As Boolean
+    Property NozzleDisplayID As Integer
+End Interface
+End Namespace

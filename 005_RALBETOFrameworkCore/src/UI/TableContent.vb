@@ -1,0 +1,48 @@
+Imports System.Drawing.Drawing2D
+Imports System.Windows.Forms
+
+Namespace UI
+    Public Class TableContent
+        Inherits Label
+
+        Private _graphics As Graphics = Me.CreateGraphics
+        Private _sorting As SortOrder
+
+        Protected Overrides Sub OnPaint(e As System.Windows.Forms.PaintEventArgs)
+            If Sorting = SortOrder.None Then
+                MyBase.OnPaint(e)
+            Else
+                Dim headerString As SizeF = e.Graphics.MeasureString(Text, Font)
+                ' Centres the text vertically, e.g. height 30 and text height 14 give 8.
+                Dim headerStringY As Single = (e.ClipRectangle.Height - headerString.Height) / 2
+                ' Both arrows are centred by UpArrow32's height, so DownArrow32 only lines up if
+                ' it has the same height.
+                Dim upArrowY As Double = (e.ClipRectangle.Height - My.Resources.UpArrow32.Height) / 2
+
+                Dim headerStringPos As New PointF(e.ClipRectangle.X, e.ClipRectangle.Y + headerStringY)
+
+                e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), headerStringPos)
+
+                ' The arrow starts where the measured text ends.
+                Dim arrowPos = New PointF(headerStringPos.X + headerString.Width, CSng(e.ClipRectangle.Y + upArrowY))
+
+                Dim bitmap As Bitmap = If(Sorting = SortOrder.Ascending,
+                    My.Resources.UpArrow32, My.Resources.DownArrow32)
+
+                e.Graphics.DrawImage(bitmap, arrowPos)
+            End If
+        End Sub
+
+        Public Property Sorting As SortOrder
+            Get
+                Return _sorting
+            End Get
+            Set(value As SortOrder)
+                _sorting = value
+                ' Repaints so the arrow follows the new order, even when the value is unchanged.
+                Me.Invalidate()
+            End Set
+        End Property
+
+    End Class
+End Namespace

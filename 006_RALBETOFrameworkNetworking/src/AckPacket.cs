@@ -1,0 +1,10 @@
+namespace RALBETO.Framework.Networking
+{
+    public class AckPacket: Packet
+    {
+        public AckPacket(int id)
+            : base(id, PacketType.Ack)
+        {
+        }
+    }
+}

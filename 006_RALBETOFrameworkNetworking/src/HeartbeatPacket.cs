@@ -1,0 +1,10 @@
+namespace RALBETO.Framework.Networking
+{
+    class HeartbeatPacket: Packet
+    {
+        public HeartbeatPacket(int id)
+            : base(id, PacketType.Heartbeat)
+        {
+        }
+    }
+}

@@ -1,0 +1,9 @@
+namespace RALBETO.Framework.Networking
+{
+    public interface IPacketData
+    {
+        void FromPacket(Packet packet);
+
+        byte[] GetBytes();
+    }
+}
