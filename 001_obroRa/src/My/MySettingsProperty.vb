@@ -1,3 +1,5 @@
+' A repeat of the MySettingsProperty module that Settings.Designer.vb generates; that copy is built.
+#If False Then
 Namespace My
 
     <HideModuleName(), DebuggerNonUserCode()>
@@ -15,3 +17,4 @@ Namespace My
     End Module
 
 End Namespace
+#End If
