@@ -1,4 +1,4 @@
-Imports PMAC
+Imports obroRa.PMAC
 Imports Microsoft.SqlServer
 Imports RALBETO.Framework.Core
 Imports System.Data.SqlClient

@@ -7,8 +7,6 @@ Imports System.IO
 Imports RALBETO.Framework.Networking
 Imports RALBETO.Framework.Core.UI
 Imports obroRa.Networking
-Imports obroRa.Networking.PMAC_Commands
-Imports obroRa.Networking.PMAC_Commands.PMAC_Commands
 Imports RALBETO.Framework.Core
 Imports Splat
 
@@ -323,7 +321,7 @@ Public Module Globals
 
         Return removableMediaRoot
     End Function
-    Public Enum Yaxis
+    Public Enum YaxisIndex
         Pos
         Vel
         Fe

@@ -1,7 +1,7 @@
 Imports RALBETO.Framework.Core
 Imports RALBETO.Framework.Networking
 Imports RALBETO.Framework.Threading
-Imports PMAC
+Imports obroRa.PMAC
 
 ''' <summary>
 ''' Single shared instance that keeps active PMAC alarms, matched by alarm type and motor, and

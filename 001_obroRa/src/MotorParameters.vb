@@ -1,4 +1,3 @@
-Imports RSG
 Imports RALBETO.Framework
 Imports RALBETO.Framework.Core
 Imports RALBETO.Framework.Plotting

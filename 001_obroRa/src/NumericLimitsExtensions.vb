@@ -1,5 +1,5 @@
 Imports RALBETO.Framework.Core
-Imports PMAC_Commands
+Imports obroRa.PMAC_Commands
 Public Module NumericLimitsExtensions
 
 #Region "Add keys here for NumericLimits.vb keys for PMAC_Property Database value"

@@ -53,7 +53,7 @@ Public Class PM_Motor
         End Get
     End Property
 
-    Public Shared Function IsArrayElement(element As Xml.XmlElement) As Boolean
+    Public Shared Function IsArrayElement(element As System.Xml.XmlElement) As Boolean
         Return element.Name = "PmMotor"
     End Function
 End Class
@@ -202,7 +202,7 @@ Public Class PmType
         End Get
     End Property
 
-    Public Shared Function IsArrayElement(element As Xml.XmlElement) As Boolean
+    Public Shared Function IsArrayElement(element As System.Xml.XmlElement) As Boolean
         Return element.Name = "PmType"
     End Function
 End Class

@@ -1322,7 +1322,7 @@ Partial Public Class PowerPMacDeviceServer
         '
         Dim setupPpmac = gActiveSetup.FilePath
 
-        Dim sourceXml As New Xml.XmlDocument
+        Dim sourceXml As New System.Xml.XmlDocument
 
         Try
             sourceXml.Load(setupPpmac)

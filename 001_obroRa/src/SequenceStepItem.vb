@@ -1,5 +1,5 @@
 Imports System.Runtime.InteropServices
-Imports SSE
+Imports obroRa.SSE
 Imports RALBETO.Framework.Core
 Imports RALBETO.Framework.Core.UI
 

@@ -56,7 +56,7 @@ Public Class frmMainMenu
 
         ' At design time the runtime helper, colors and icon are not set, so the designer never
         ' touches live resources.
-        _myDesignMode = (LicenseManager.CurrentContext.UsageMode = LicenseUsageMode.Designtime)
+        _myDesignMode = (System.ComponentModel.LicenseManager.CurrentContext.UsageMode = System.ComponentModel.LicenseUsageMode.Designtime)
 
         If Not _myDesignMode Then
             'Add any initialization after the InitializeComponent() call.

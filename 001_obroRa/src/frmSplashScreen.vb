@@ -224,7 +224,7 @@ Public Class frmSplashScreen
                     'namespace. If enabled => the initial recipe files will be intially loaded.
                     'Otherwise, the recipes are disabled.
                     RFS = True
-                    UserFunction.UseNewRecipeManager = True
+                    RALBETO.Framework.Core.UI.UserFunction.UseNewRecipeManager = True
                 Case "\T"
                     UseThermal = True
             End Select

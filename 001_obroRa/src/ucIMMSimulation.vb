@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports RALBETO.Framework.Core
 Imports RALBETO.Framework.Core.UI
 Imports RALBETO.Updater
-Imports RSG
 Imports Splat
 
 

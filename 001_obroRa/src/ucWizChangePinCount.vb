@@ -1,6 +1,5 @@
 Imports System.Resources
-Imports WizardForm
-Imports RSG
+Imports obroRa.WizardForm
 Imports RALBETO.Framework.Core
 Imports RALBETO.Framework.Core.UI
 

@@ -1,4 +1,4 @@
-Imports WizardForm
+Imports obroRa.WizardForm
 Imports RALBETO.Framework.Core.UI
 
 Public Class ucWizMainIMMopt

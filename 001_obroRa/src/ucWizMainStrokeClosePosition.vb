@@ -1,4 +1,4 @@
-Imports WizardForm
+Imports obroRa.WizardForm
 
 Public Class ucWizMainStrokeClosePosition
     Inherits WizardStepControl

@@ -19,7 +19,7 @@ Public Class wizPurgeNozzleStart
 
         If (TheRunMode = RunMode.NewSimulator) Then
             ' Simulator only. This always moves screw index 0, whichever nozzles are selected.
-            DirectCast(ConnectionMgr.Current.DeviceServer, Networking.NetworkDeviceServer).Simulator.Imm.Screws(0).MoveTo(0.1)
+            DirectCast(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm.Screws(0).MoveTo(0.1)
         End If
 
 

@@ -60,7 +60,7 @@ Public Class wizSPCalEnterExtended
                 ' In the simulator, Next stays off until the simulated keypad entry finishes. The
                 ' completion callback turns Next back on.
                 buttonsToDisable = WizardForm.ButtonFlags.NextButton Or WizardForm.ButtonFlags.BackButton
-                _simulatedImm = CType(ConnectionMgr.Current.DeviceServer, Networking.NetworkDeviceServer).Simulator.Imm
+                _simulatedImm = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm
                 _simulatedScrew = _simulatedImm.Screws(SPID - 1)
                 _simulationDelay.Interval = 1000
                 _simulationDelay.Start()

@@ -62,7 +62,7 @@ Partial Public Class wizSPCalEnterRetracted
         DirectCast(Me.TopLevelControl, WizardForm).DisableButtons(wButtonFlags)
 
         If (TheRunMode = RunMode.NewSimulator) Then
-            _simulatedImm = DirectCast(ConnectionMgr.Current.DeviceServer, Networking.NetworkDeviceServer).Simulator.Imm
+            _simulatedImm = DirectCast(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm
             _simulatedScrew = _simulatedImm.Screws(SPID - 1)
 
             _simulationDelay.Interval = 1000

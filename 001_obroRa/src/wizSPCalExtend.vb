@@ -35,7 +35,7 @@ Public Class wizSPCalExtend
             Dim buttonsToDisable As WizardForm.ButtonFlags = WizardForm.ButtonFlags.BackButton
 
             If TheRunMode = RunMode.NewSimulator Then
-                _simulatedImm = CType(ConnectionMgr.Current.DeviceServer, Networking.NetworkDeviceServer).Simulator.Imm
+                _simulatedImm = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm
                 _simulatedScrew = _simulatedImm.Screws(SPID - 1)
                 ' The simulated screw is driven to 0 so that it ends up fully forward.
                 _simulatedScrew.MoveTo(0)

@@ -40,7 +40,7 @@ Partial Public Class wizSPCalRetract
 
         If TheRunMode = RunMode.NewSimulator Then
 
-            _simulatedImm = DirectCast(ConnectionMgr.Current.DeviceServer, Networking.NetworkDeviceServer).Simulator.Imm
+            _simulatedImm = DirectCast(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm
             ' SPID counts from 1 and Screws from 0, so SPID 1 uses Screws(0).
             _simulatedScrew = _simulatedImm.Screws(SPID - 1)
 

@@ -38,7 +38,7 @@ Public Class wizSPCalSampleExtended
             ' sampling succeeds.
             CType(Me.TopLevelControl, WizardForm).DisableButtons(WizardForm.ButtonFlags.NextButton Or WizardForm.ButtonFlags.BackButton)
             If TheRunMode = RunMode.NewSimulator Then _
-                _simulatedImm = CType(ConnectionMgr.Current.DeviceServer, Networking.NetworkDeviceServer).Simulator.Imm
+                _simulatedImm = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm
         End If
     End Sub
 

@@ -1,6 +1,6 @@
 Imports RALBETO.Framework.Core.UI
 Imports RALBETO.Framework.Core
-Imports obroRa.Networking.Controller
+Imports obroRa.Networking.Models.Controller
 Imports obroRa.Networking.Models
 
 Public Class wizSPCalSampleRetracted
@@ -55,7 +55,7 @@ Public Class wizSPCalSampleRetracted
 
         If TheRunMode = RunMode.NewSimulator Then
             ' Kept only to clear InjectionInhibit on Cancel. This step does not set it.
-            _simulatedImm = DirectCast(ConnectionMgr.Current.DeviceServer, Networking.NetworkDeviceServer).Simulator.Imm
+            _simulatedImm = DirectCast(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm
         End If
 
     End Sub
