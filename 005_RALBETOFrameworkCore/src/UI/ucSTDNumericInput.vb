@@ -144,6 +144,25 @@ Namespace UI
             End Set
         End Property
 
+        ' The names the program's forms use for Text and Units.
+        Public Property sValue As String
+            Get
+                Return Text
+            End Get
+            Set(ByVal value As String)
+                Text = value
+            End Set
+        End Property
+
+        Public Property iUnits As StdUnitsEnum
+            Get
+                Return Units
+            End Get
+            Set(ByVal value As StdUnitsEnum)
+                Units = value
+            End Set
+        End Property
+
         Private Property INumericInput_Name As String Implements INumericInput.Name
             Get
                 Return Me.Name
