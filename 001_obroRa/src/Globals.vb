@@ -375,6 +375,8 @@ Public Module Globals
     Public Enum RunMode
         LiveController
         NewSimulator
+        ' The live controller under the other names that callers use.
+        SystemController = LiveController : Production = LiveController : Maintenance = LiveController : Service_Mode = LiveController
     End Enum
 
     ''' <summary>

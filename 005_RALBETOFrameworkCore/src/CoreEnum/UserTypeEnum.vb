@@ -7,5 +7,8 @@ Public Enum UserTypeEnum As Byte
     Production = 1
     Setup = 2
     Login = 3
+    ' The same user types under the other names that callers use.
+    ProductionUser = Production : User = Production : [Operator] = Production
+    SetupUser = Setup : utSetupUser = Setup : CtSetup = Setup : Technician = Setup : TechnicalService = Setup
 End Enum
 End Namespace
