@@ -8,7 +8,7 @@ Imports WizardStepControl = obroRa.WizardForm.WizardStepControl
 Imports CompletedEventArgs = obroRa.WizardForm.CompletedEventArgs
 Imports Action = obroRa.WizardForm.Action
 
-Partial Public Class WizardForm
+Partial Public MustInherit Class WizardForm
 
 #Region "Wizard Members"
 
@@ -38,6 +38,7 @@ Partial Public Class WizardForm
         SkipButton = 1 << 1
         BackButton = 1 << 2
         CancelButton = 1 << 3
+        FinishButton = 1 << 4
     End Enum
 
     Public Class CompletedEventArgs
@@ -129,6 +130,12 @@ Partial Public Class WizardForm
 
         Public Event Completed(ByVal sender As Object, ByVal e As CompletedEventArgs)
 
+        Public Overridable ReadOnly Property Title As String
+            Get
+                Return String.Empty
+            End Get
+        End Property
+
         Public Overridable ReadOnly Property ExtraButtons() As ActionButton()
             Get
                 Return Nothing
@@ -185,6 +192,11 @@ Partial Public Class WizardForm
     Private _stepStack As New Stack(Of WizardStep)
 
     Private WithEvents _helper As StandardFormHelper = Nothing
+
+    ''' <summary>
+    ''' The first step of the wizard's network; each wizard builds its own.
+    ''' </summary>
+    Protected MustOverride Function GetWizardSteps() As WizardStep
 
 #End Region 'Wizard Members
 
