@@ -1467,6 +1467,7 @@ Public Module Globals
     ''' <summary>
     ''' Low maps to the Minus plot and High to the Plus plot. Any other monitor or plot type throws.
     ''' </summary>
+    <Runtime.CompilerServices.Extension>
     Public Function ToPlotsEnum(ByVal pmMonitorType As PM_MonitorType, ByVal pmPlotType As PM_Plot_Type) As Plots
         Select pmMonitorType
             Case PM_MonitorType.PRECNTRL
@@ -1495,6 +1496,15 @@ Public Module Globals
                 Throw New Exception("ToMotorParam")
         End Select
 
+    End Function
+
+    ''' <summary>
+    ''' The name of the captured trace that a monitor type checks (see TraceDataStorage).
+    ''' </summary>
+    <Runtime.CompilerServices.Extension>
+    Public Function ToPlottingTraceName(ByVal pmMonitorType As PM_MonitorType) As String
+        If pmMonitorType = PM_MonitorType.PressureControl Then Return "Pressure Profile"
+        Return "Position"
     End Function
 
     ''' <summary>

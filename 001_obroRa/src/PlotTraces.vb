@@ -249,7 +249,7 @@ Public Class PmRmsFile
             OrderBy(Function(cd) cd.CycleNumber)
         InitFile()
         Using sw As New IO.StreamWriter(IO.File.Open(Me.FilePath, IO.FileMode.Append))
-            For Each data In cycledata
+            For Each data As PmCycleData In cycledata
                 sw.WriteLine(data.ToStorageString)
             Next
         End Using

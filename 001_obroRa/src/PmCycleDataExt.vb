@@ -4,12 +4,14 @@ Imports RALBETO.Framework.Threading
 
 Public Module PmCycleDataExt
 
+    <Runtime.CompilerServices.Extension>
     Function ToStorageString(ByVal pm_cycle_data As PmCycleData) As String
         ' Field order must match the token indexes in ToPmCycleData. Tolerance keeps two
         ' decimals, so it does not round-trip exactly.
         Return $"{pm_cycle_data.PlottingTraceName}{vbTab}{pm_cycle_data.MotorId}{vbTab}{pm_cycle_data.CycleNumber}{vbTab}{pm_cycle_data.ToleranceResult.ToString("0.00")}{vbTab}{pm_cycle_data.TimeStamp.ToString("s")}{vbTab}{pm_cycle_data.OutOfTolerance}"
     End Function
 
+    <Runtime.CompilerServices.Extension>
     Function ToPmCycleData(ByVal serialized As String) As PmCycleData
         Try
             Dim tokenized = serialized.Split(vbTab)

@@ -544,9 +544,9 @@ Public Class PmShare
                 ' SOI and SOP start with no delay. Any other mode adds StartDelay to SOI for
                 ' ProcessPM1 and to SOP for every other type.
                 Select Case startTimeParam
-                    Case PM_StartTime.SOI
+                    Case RALBETO.Framework.Core.PM_StartTime.SOI
                         Return PmShare.SOI
-                    Case PM_StartTime.SOP
+                    Case RALBETO.Framework.Core.PM_StartTime.SOP
                         Return PmShare.SOP(MotorIndex)
                     Case Else
                         If (monitorType = PM_MonitorType.ProcessPM1) Then
@@ -569,12 +569,12 @@ Public Class PmShare
         Get
             Try
                 Select Case PmShare.PM_EndTime(MotorIndex, monitorType.ToMotorParam)
-                    Case PM_EndTime.EOP
+                    Case RALBETO.Framework.Core.PM_EndTime.EOP
                         ' EOP takes a zone number, hence the + 1 here.
                         Return PmShare.EOP(MotorIndex + 1)
-                    Case PM_EndTime.EOI
+                    Case RALBETO.Framework.Core.PM_EndTime.EOI
                         Return PmShare.EOI
-                    Case PM_EndTime.EndOfTrace
+                    Case RALBETO.Framework.Core.PM_EndTime.EndOfTrace
                         If (PmShare.MasterTrace(MotorIndex, monitorType) Is Nothing) Then
                             Return PmShare.EOI
                         Else

@@ -3,6 +3,7 @@ Public Module PM_Enums
   ''' <summary>
   ''' Throws for every monitor type except PinPosition and PressureControl.
   ''' </summary>
+  <System.Runtime.CompilerServices.Extension()>
   Public Function ToMotorParam(ByVal pmMonitorType As PM_MonitorType) As PM_MotorParam
     Select Case pmMonitorType
       Case PM_MonitorType.PinPosition
