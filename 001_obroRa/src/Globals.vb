@@ -408,6 +408,7 @@ Public Module Globals
         KeepPinClosedControl 'Keep pin closed during production (CL control is not used, and pin valve is closed)
         <ComponentModel.Description("I18N_ControlModeOpenLoopNoFeedback")>
         OpenedLoopNoPosFeedback 'Open loop selected without Position feedback
+        PinPosNoPID = OpenedLoopControl
     End Enum
 
     Public AutoSave As AutoSaveMode = AutoSaveMode.SaveToDisk
@@ -436,6 +437,7 @@ Public Module Globals
         NotPresent
         Disabled
         Enabled
+        Undefined = NotPresent
     End Enum
 
     Public Enum FilterType
