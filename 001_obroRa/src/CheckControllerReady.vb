@@ -114,7 +114,7 @@ Public Class CheckControllerReady
   ''' dialog is shown it returns False, whatever the user chose.
   ''' </summary>
   Public Shared Function CheckMotors(connectionAction As Action, parentform As Form) As Boolean
-    If giNumMotors = 0 And Controller.Capabilities.SupportedActuatorType = ControllerCapabilities.ActuatorType.Motor Then 'and if are not working with neither tube nor needle.
+    If giNumMotors = 0 And Controller.Capabilities.SupportedActuatorType(ValueSelector.LiveValue) = ControllerCapabilities.ActuatorType.Motor Then 'and if are not working with neither tube nor needle.
       Dim msg As String = String.Format(LanguageI18N.I18N_NoMotorsFound, String.Format("'{0}'", LanguageI18N.I18N_RestartController))
       Const kRESTART As Integer = 1
       Select Case RALBETO.Framework.Core.UI.MessageBox.Show(msg, New Button() {New Button With {.Text = LanguageI18N.I18N_RestartController, .DialogResult = DialogResult.OK},

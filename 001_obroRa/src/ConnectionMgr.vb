@@ -181,7 +181,7 @@ Public Class ConnectionMgr
 
     Public Function ControllerName() As String
         If Controller IsNot Nothing Then
-            Return Controller.Capabilities.Name
+            Return Controller.Capabilities.Name(ValueSelector.LiveValue)
         End If
         Return ""
     End Function
@@ -755,7 +755,7 @@ Public Class ConnectionMgr
     ''' </summary>
     Private Sub _CheckMotorResolution()
         If (Controller Is Nothing) OrElse
-           (Not Controller.Capabilities.HasMotorResolution) Then
+           (Not Controller.Capabilities.HasMotorResolution(ValueSelector.LiveValue)) Then
             Return
         End If
 

@@ -749,6 +749,16 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
     ''' is queued, and a code already in the queue is dropped. When the controller writes back 0,
     ''' the next queued code becomes pending.
     ''' </summary>
+    ''' <summary>
+    ''' The HMI change codes (PMAC_Commands.k_HMI_New_Parameters) that the motor variables post.
+    ''' </summary>
+    Public Enum PLCState
+        MotorGeneral = k_HMI_New_Parameters.k_New_HMI_Motor_Parms
+        SetupExecute = k_HMI_New_Parameters.k_New_Setup_Parameters
+        MotorControl = k_HMI_New_Parameters.k_New_Control_Mode
+        MotorEnabled = k_HMI_New_Parameters.k_HMI_enabled_changed
+    End Enum
+
     Public Class HmiChangedVar : Inherits IoVar(Of Int32)
         Private _fromController As Boolean = False
 

@@ -440,6 +440,36 @@ Public Module Globals
         Undefined = NotPresent
     End Enum
 
+    ''' <summary>
+    ''' The controller's calibration status codes (PMAC_Commands.Calibration_Status) under the names
+    ''' the alarms use.
+    ''' </summary>
+    Public Enum CalibrationStatus
+        NOT_DEFINED = Calibration_Status.k_cal_not_calibrated
+        PROGRESS = Calibration_Status.k_cal_status_OK
+        ERR_DID_NOT_MOVE = Calibration_Status.k_cal_status_Not_Responding
+        ERR_NOT_ENOUGH_MOVEMENT = Calibration_Status.k_cal_status_Invalid_Range
+        ERR_REVERSE = Calibration_Status.k_cal_status_Reverse
+        ERR_STUCK_AT_LIMIT = Calibration_Status.k_cal_stuck_at_limit
+        ERR_CANT_FIND_LIMIT = Calibration_Status.k_cal_cant_find_limit
+        ERR_DIDNT_CLOSE = Calibration_Status.k_cal_failed_to_close
+        ERR_MOTOR_DIDNT_ENABLE = Calibration_Status.k_cal_motor_did_not_enable
+        ERR_HOME_CURRENT_TIMEOUT = Calibration_Status.k_cal_motor_did_not_reach_current
+        ERR_MOTOR_DIDNT_MOVE_FROM_STOP = Calibration_Status.k_cal_motor_did_not_move_from_hardstop
+    End Enum
+
+    ''' <summary>
+    ''' The controller's preload status codes (PMAC_Commands.PreLoad_Status) under the names the
+    ''' alarms use.
+    ''' </summary>
+    Public Enum PreloadStatus
+        NOT_DEFINED = PreLoad_Status.k_preload_init
+        PROGRESS = PreLoad_Status.k_preload_status_OK
+        ERR_FAILED_TO_GET_BACK = PreLoad_Status.k_preload_failed_to_move_back
+        ERR_FAILED_TO_FIND_GATE = PreLoad_Status.k_preload_failed_to_find_gate
+        ERR_REACHED_MAX_CALIB_TRAVEL = PreLoad_Status.k_preload_reached_max_travel
+    End Enum
+
     Public Enum FilterType
         ALL
         Default_Columns

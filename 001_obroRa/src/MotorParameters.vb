@@ -692,8 +692,8 @@ Partial Public Class MotorParameters
     End Function
 
     ''' <summary>
-    ''' Default property: Me(iMotor) and Globals.Controller(iMotor) read and write a motor's
-    ''' pressure profile as a point array.
+    ''' Default property of MotorParameters: Me(iMotor) reads and writes a motor's pressure profile
+    ''' as a point array (ControllerParameters' own default is pin_select).
     ''' </summary>
     Default Public Property ActiveProfile(ByVal iMotor As Integer) As PointF()
         Get
@@ -805,7 +805,7 @@ Partial Public Class MotorParameters
 
         For iMotor As Integer = 0 To Globals.giNumMotorsMinusOne
             If _enabled(iMotor).PendingUserValue Then
-                If _PinType(iMotor).PendingUserValue = Globals.PinType.Tapered Then
+                If _PinType(iMotor).PendingUserValue = PMAC_Commands.PinType.k_Tapered Then
 
                     'Updates closed Position if using tapered pin
                     Me.InitializeLive(Of Single)(_closed_pos, iMotor, iMotor)
@@ -2560,7 +2560,7 @@ Partial Public Class MotorParameters
 
                     ' Every row fills the eight header columns: three cells from _WriteProfile
                     ' plus three PID cells.
-                    _WriteProfile(iMotor, nozzleDescription, If(profileRequired, Globals.Controller(iMotor), Nothing))
+                    _WriteProfile(iMotor, nozzleDescription, If(profileRequired, Globals.Controller.ActiveProfile(iMotor), Nothing))
                     If profileRequired Then
                         Writer.Write($"<td style='vertical-align:top'>{Globals.Controller._Pressure_Following_P(iMotor).PendingUserValue}</td>")
                         Writer.Write($"<td style='vertical-align:top'>{Globals.Controller._Pressure_Following_I(iMotor).PendingUserValue}</td>")

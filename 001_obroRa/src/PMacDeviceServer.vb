@@ -309,7 +309,7 @@ Public MustInherit Class PMacDeviceServer
     Dim currentAlarms As Double
 
     If Globals.Controller IsNot Nothing AndAlso
-       Globals.Controller.Capabilities.SupportsHPU AndAlso
+       Globals.Controller.Capabilities.SupportsHPU(ValueSelector.LiveValue) AndAlso
        Globals.Controller.HPU_available.IoValue Then
 
       Try

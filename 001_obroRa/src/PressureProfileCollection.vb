@@ -171,7 +171,7 @@ Public Class PressureProfileCollection : Implements IRecallSave
     ''' </summary>
     Public Shared Function GetProfile(ByVal motorID As Integer, Optional ByVal useControllerOffset As Boolean = True) As PressureProfilePlot
         Dim result As New PressureProfilePlot
-        Dim pressures() As PointF = Controller.Profile(motorID)
+        Dim pressures() As PointF = Controller.ActiveProfile(motorID)
         If pressures.Count = 0 Then Return result
 
         If useControllerOffset AndAlso Not IsNothing(_pmac.LastProfileOffset(motorID)) Then
@@ -488,9 +488,9 @@ Public Class PressureProfileCollection : Implements IRecallSave
         Dim ProfileMaxTimeList As New List(Of Single)
         For MotorIndex As Integer = 0 To giNumMotorsMinusOne
             Dim ProfileTimeList As New List(Of Single)
-            ' Controller.Profile times are absolute, so the largest X is the profile's end
+            ' Controller.ActiveProfile times are absolute, so the largest X is the profile's end
             ' time.
-            For Each profilepoint In Controller.Profile(MotorIndex)
+            For Each profilepoint In Controller.ActiveProfile(MotorIndex)
                 ProfileTimeList.Add(profilepoint.X)
             Next
             If ProfileTimeList.Count > 0 Then

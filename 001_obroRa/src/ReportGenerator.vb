@@ -165,7 +165,7 @@ Public MustInherit Class ReportGenerator
         ' Report table to make report header
         Writer.Write("<table class='ralbetoTable'>")
         ' Machine
-        Writer.Write($"<tr><td class='centeredCell'><h1>{Globals.Controller.Capabilities.Name.PendingValue}</h1></td>")
+        Writer.Write($"<tr><td class='centeredCell'><h1>{Globals.Controller.Capabilities.Name(ValueSelector.PendingValue)}</h1></td>")
 
         ' Report title
         Writer.Write($"<td class='centeredCell'><h1>{title}</h1>")

@@ -175,10 +175,10 @@ Public Module SSE
             Case Item.Pressure
                 ' With no active setup, Pressure and SOP are reported as allowed.
                 If Globals.gActiveSetup Is Nothing Then Return True
-                Return Globals.Controller.Capabilities.HasAnalogInputDefined.PendingValue And (Globals.Controller.UseAi.PendingUserValue Or Globals.Controller.Capabilities.HasMotorAnalogInput.PendingValue)
+                Return Globals.Controller.Capabilities.HasAnalogInputDefined(ValueSelector.PendingValue) And (Globals.Controller.UseAi.PendingUserValue Or Globals.Controller.Capabilities.HasMotorAnalogInput(ValueSelector.PendingValue))
 
             Case Item.DigitalIn
-                Return Globals.Controller.Capabilities.SupportsDigitalInput.PendingValue And Globals.Controller.UseXdi.PendingUserValue
+                Return Globals.Controller.Capabilities.SupportsDigitalInput(ValueSelector.PendingValue) And Globals.Controller.UseXdi.PendingUserValue
 
             Case Item.Temperature
                 Return If(Globals.GlobalAiObj IsNot Nothing, Globals.GlobalAiObj.HasTemperature, False)
@@ -206,29 +206,29 @@ Public Module SSE
                 Else
                     ' For all motors, injection 1 counts only when every motor is assigned to it,
                     ' while injection 2 needs at least one.
-                    Return (Globals.Imm._ScrewData(0).AnalogInputInstalled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj1.Count = Globals.giNumMotors)) Or (Globals.Imm._ScrewData(1).AnalogInputInstalled.PendingUserValue And Globals.Controller.inj_2_enabled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj2.Count > 0))
+                    Return (Globals.Imm._ScrewData(0).AnalogInputInstalled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj(1).Count = Globals.giNumMotors)) Or (Globals.Imm._ScrewData(1).AnalogInputInstalled.PendingUserValue And Globals.Controller.inj_2_enabled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj(2).Count > 0))
                 End If
 
             Case Item.SOI, Item.EOI
                 If Not iMotor = -1 Then
                     Return (Globals.Controller._ZoneAssignment(iMotor).PendingUserValue = 1) Or (Globals.Controller.inj_2_enabled.PendingUserValue And Globals.Controller._ZoneAssignment(iMotor).PendingUserValue = 2)
                 Else
-                    Return (Globals.Controller.ZoneAssignmentToInj1.Count = Globals.giNumMotors) Or (Globals.Controller.inj_2_enabled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj2.Count > 0))
+                    Return (Globals.Controller.ZoneAssignmentToInj(1).Count = Globals.giNumMotors) Or (Globals.Controller.inj_2_enabled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj(2).Count > 0))
                 End If
 
             Case Item.LowSensitivity, Item.MediumSensitivity, Item.HighSensitivity, Item.CustomSensitivity
-                Return Globals.Controller.Capabilities.UsesPID.PendingValue
+                Return Globals.Controller.Capabilities.UsesPID(ValueSelector.PendingValue)
 
             Case Item.PreProfile
                 ' PreProfile and Boost read LiveValue, where the other capability checks read
                 ' PendingValue.
-                Return Globals.Controller.Capabilities.SupportsPressureProfiling.LiveValue
+                Return Globals.Controller.Capabilities.SupportsPressureProfiling(ValueSelector.LiveValue)
 
             Case Item.Boost
-                Return Globals.Controller.Capabilities.SupportsBoost.LiveValue
+                Return Globals.Controller.Capabilities.SupportsBoost(ValueSelector.LiveValue)
 
             Case Item.FullFlow
-                Return Globals.Controller.Capabilities.HasFullFlowPosition.PendingValue
+                Return Globals.Controller.Capabilities.HasFullFlowPosition(ValueSelector.PendingValue)
 
             Case Else
                 ' Items with no rule here, such as Timer and MoveTo, are always allowed.

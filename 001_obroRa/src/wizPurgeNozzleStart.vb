@@ -46,13 +46,13 @@ Public Class wizPurgeNozzleStart
 
             ' The purge request is pending when Commit runs. The full-flow request below is set
             ' after Commit.
-            Globals.Controller.HmiChanged.PendingIoValue = Globals.ControllerI.HMI.HMI_mCM_NZL_PRG
+            Globals.Controller.HmiChanged.PendingIoValue = PMAC_Commands.k_HMI_New_Parameters.k_Manual_Purge_Start
             obroRa.CommittableVarBase.Commit()
 
             ' Machines with a full-flow position get a second HMI request. Other machines open the
             ' gate directly.
-            If (Globals.Controller.Capabilities.HasFullFlowPosition()) Then
-                Globals.Controller.HmiChanged.PendingIoValue = Globals.ControllerI.HMI.HMI_mCM_PRG_INIT_2
+            If (Globals.Controller.Capabilities.HasFullFlowPosition(ValueSelector.LiveValue)) Then
+                Globals.Controller.HmiChanged.PendingIoValue = PMAC_Commands.k_HMI_New_Parameters.k_move_to_full_flow
 
             Else
                 Globals.Controller.OpenGate()
