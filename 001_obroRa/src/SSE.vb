@@ -142,12 +142,12 @@ Public Module SSE
                     Return Item.Pressure
                 Else
                     ' The unit set on the cavity pressure input decides between Pressure and
-                    ' Temperature. UNDEFINED gives no trigger, and any other unit throws.
+                    ' Temperature. NotUsed gives no trigger, and any other unit throws.
                     Dim index As Integer = aiObj.GetAnalogIndexFromID(cavityPressureID)
-                    Select Case CType(aiObj._Type(index).PendingUserValue, AiObject.eUnits)
-                        Case AiObject.eUnits.UNDEFINED : Return Item.None
-                        Case AiObject.eUnits.Pressure : Return Item.Pressure
-                        Case AiObject.eUnits.Temperature : Return Item.Temperature
+                    Select Case CType(aiObj._Type(index).PendingUserValue, AiObject.AiType)
+                        Case AiObject.AiType.NotUsed : Return Item.None
+                        Case AiObject.AiType.Pressure : Return Item.Pressure
+                        Case AiObject.AiType.Temperature : Return Item.Temperature
                         Case Else : Throw New NotImplementedException
                     End Select
                 End If

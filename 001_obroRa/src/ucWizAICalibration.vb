@@ -79,7 +79,7 @@ Public Class ucWizAICalibration
         lblMessage.Text = LanguageI18N.I18N_ComputeAvg
         lblMessage.Dock = DockStyle.Top
 
-        Dim count = Globals.GlobalAiObj(ValueSelector.LiveValue)
+        Dim count = Globals.GlobalAiObj.ActiveAiCount(ValueSelector.LiveValue)
         ReDim _tally(0 To count - 1)
 
         ' For example, four channels give 5 * 45 = 225 pixels.
