@@ -4,4 +4,5 @@
 Public Enum FileExplorerItemType
     [File]
     Directory
+    Folder = Directory
 End Enum

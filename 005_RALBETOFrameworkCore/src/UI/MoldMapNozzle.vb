@@ -15,6 +15,9 @@ Public Class MoldMapNozzle
     Public Enum NozzleShape
         Circle = 0
         Square = 1
+        ' The same shapes under the names the program's nozzles use; no nozzle takes Hidden.
+        Rectangle = Square : Closed = Square : Open = Circle
+        Hidden = 2
     End Enum
 
     Public Class AnnotationChangedEventArgs
