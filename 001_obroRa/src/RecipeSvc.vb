@@ -37,7 +37,7 @@ Public Class RecipeSvc
     ''' folder no longer exists. The setter stores any value unchecked, so a bad path only shows up
     ''' when the property is read.
     ''' </summary>
-    Property RemovableRecipePath As String Implements IRecipeSvc.RemovableRecipePath
+    Property RemovableRecipePath As String Implements IRecipeSvc2.RemovableRecipePath
         Get
             'If something went wrong with the provided Removable Recipe Path, we'll fall back on a default Drive Letter.
             If String.IsNullOrEmpty(_removableRecipePath) Then
@@ -283,7 +283,7 @@ Public Class RecipeSvc
     ''' </summary>
     ''' <param name="fromDirectoryPath">The from directory path.</param>
     ''' <param name="toDirectoryPath">The to directory path.</param>
-    Public Sub CopyDirectory(fromDirectoryPath As String, toDirectoryPath As String) Implements IRecipeSvc.CopyDirectory
+    Public Sub CopyDirectory(fromDirectoryPath As String, toDirectoryPath As String) Implements IRecipeSvc2.CopyDirectory
 
         ' State carried across the loop. overwriteAll is set after a confirmed overwrite, so the
         ' next item prompts "overwrite the rest?".
@@ -415,7 +415,7 @@ Public Class RecipeSvc
     ''' Gets the directories existing in the RecipePath.
     ''' </summary>
     ''' <param name="currentDirectoryPath">The current directory.</param>
-    Public Function GetDirectories(currentDirectoryPath As String) As IEnumerable(Of FileExplorerItem) Implements IRecipeSvc.GetDirectories
+    Public Function GetDirectories(currentDirectoryPath As String) As IEnumerable(Of FileExplorerItem) Implements IRecipeSvc2.GetDirectories
         Dim directoriesItems As IEnumerable(Of FileExplorerItem) =
             (From di As DirectoryInfo In New DirectoryInfo(currentDirectoryPath).GetDirectories()
              Where di.Attributes = FileAttributes.Directory

@@ -582,7 +582,7 @@ Public Class Setup
         End Set
     End Property
 
-    Public Property Name As String
+    Public Property Name As String Implements IMoldMapSource.Name
     Public ReadOnly Property FilePath As String
         Get
             Return GetSetupPath(Me.Name)

@@ -7,5 +7,6 @@ Public Interface IMoldMapNozzle
     Property NozzleLocation As Point
     Property NozzleVisible As Boolean
     Property NozzleDisplayID As Integer
+    Property ID As Integer
 End Interface
 End Namespace

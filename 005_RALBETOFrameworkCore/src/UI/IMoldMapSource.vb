@@ -10,6 +10,9 @@ Public Interface IMoldMapSource
     Function GetAllNozzles() As IEnumerable(Of IMoldMapNozzle)
     Function GetImage() As Image
     Function GetCount() As Integer
+    ' The mold image, alone and with its nozzles drawn on it, as image strings for reports.
+    Function GetMoldImageString() As String
+    Function GetMoldImageWithNozzlesString() As String
 
     Event ImageChanged(sender As Object, e As EventArgs)
     Event NozzleCountChanged(sender As Object, e As EventArgs)
