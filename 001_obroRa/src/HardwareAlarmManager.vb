@@ -44,7 +44,7 @@ Public Class HardwareAlarmManager
         End SyncLock
     End Function
 
-    Public Function IsInAlarm(alarm As HardwareAlarm.AlarmType) As Boolean Implements IHardwareAlarmManager.IsInAlarm
+    Public Function IsInAlarm(alarm As HardwareAlarm.AlarmType) As Boolean
         ' Motor -1 only matches alarms recorded with motor -1, not alarms on any motor.
         Return IsInAlarm(alarm, -1)
     End Function
@@ -175,7 +175,7 @@ Public Class HardwareAlarmManager
         Return GetAlarms().Select(Function(a) DirectCast(a, HardwareAlarmBase))
     End Function
 
-    Public Sub RefreshAlarm() Implements IHardwareAlarmManager.RefreshAlarm
+    Public Sub RefreshAlarm()
         RaiseEvent AlarmsChanged(Me, EventArgs.Empty)
     End Sub
 

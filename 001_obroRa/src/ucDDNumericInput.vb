@@ -26,7 +26,7 @@ Public Class ucDDNumericInput
     ''' Overloads hides Control.Text, so code holding this as a Control reads and writes the base
     ''' Text, not lblValue.
     ''' </summary>
-    Public Overloads Property Text As String
+    Public Overloads Property Text As String Implements INumericInput.Text
         Get
             Return Me.lblValue.Text
         End Get
@@ -113,16 +113,16 @@ Public Class ucDDNumericInput
         End Set
     End Property
 
-    Public Property NumericSource As INumericSource Implements INumericInput.NumericSource
-    Public Property MinValue As Double Implements INumericInput.MinValue
-    Public Property MaxValue As Double Implements INumericInput.MaxValue
-    Public Property DefaultValue As Double Implements INumericInput.DefaultValue
-    Public Property IsBinary As Boolean Implements INumericInput.IsBinary
+    Public Property NumericSource As INumericSource Implements INumericInput2.NumericSource
+    Public Property MinValue As Double Implements INumericSource.MinValue
+    Public Property MaxValue As Double Implements INumericSource.MaxValue
+    Public Property DefaultValue As Double Implements INumericSource.DefaultValue
+    Public Property IsBinary As Boolean Implements INumericSource.IsBinary
 
     ''' <summary>
     ''' The text is shown as given; DecimalPlaces is only stored and does not reformat it.
     ''' </summary>
-    Public Sub SetValues(sValue As String, iUnits As CoreEnum.StdUnitsEnum, decimalPlaces As Integer) Implements INumericInput.SetValues
+    Public Sub SetValues(sValue As String, iUnits As CoreEnum.StdUnitsEnum, decimalPlaces As Integer)
         Me.Text = sValue
         Me.Units = iUnits
         Me.DecimalPlaces = decimalPlaces
@@ -136,7 +136,7 @@ Public Class ucDDNumericInput
         Me.OnClick(e)
     End Sub
 
-    Public Function StdUnitsEnumToLabel(value As CoreEnum.StdUnitsEnum) As String
+    Public Function StdUnitsEnumToLabel(value As CoreEnum.StdUnitsEnum) As String Implements INumericInput.StdUnitsEnumToLabel
         Select Case value
             Case CoreEnum.StdUnitsEnum.Millimetres
                 Return "mm"
