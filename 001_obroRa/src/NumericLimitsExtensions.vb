@@ -49,6 +49,7 @@ Public Module NumericLimitsExtensions
     ''' Performs NumericLimit assignments.
     ''' </summary>
     ''' <param name="controls"></param>
+    <Runtime.CompilerServices.Extension>
     Public Sub SetupNumericLimits(controls As IEnumerable(Of Control))
         ' Only controls implementing INumericInput2 are considered. Each control's Tag names the
         ' limits it gets.

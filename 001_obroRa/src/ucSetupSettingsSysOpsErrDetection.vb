@@ -295,7 +295,7 @@ Public Class ucSetupSettingsSysOpsErrDetection
         sngCheckFEErrorDelay.Tag = "_SetFEdelay"
         sngCheckMotionDelayDistance.Tag = "_move_started_band"
         sngMaxDelayToOpenFirstPinNumericInputSec.Tag = "_move_started_delay"
-        RALBETO.Framework.Core.NumericLimitsExtensions.SetupNumericLimits(ControlsHelpers.GetChildren(Me))
+        NumericLimitsExtensions.SetupNumericLimits(ControlsHelpers.GetChildren(Me))
 
     End Sub
 
