@@ -27,10 +27,13 @@ Public MustInherit Class CommittableVarDelayedUpdater
         End Get
     End Property
 
-    Public ReadOnly Property UpdateProc() As UpdateHandler
+    Public Property UpdateProc() As UpdateHandler
         Get
             Return _updateProc
         End Get
+        Set(ByVal value As UpdateHandler)
+            _updateProc = value
+        End Set
     End Property
 
     Public Sub Abort()
