@@ -189,12 +189,12 @@ Public Module SSE
                 If Not iMotor = -1 Then
                     ' A zone value other than 1 is checked against SOP2 and injection 2.
                     If Globals.Controller._ZoneAssignment(iMotor).PendingUserValue = 1 Then
-                        Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = PMacDeviceServer.AdditionalIMMSignalTypeEnum.eSOP1toPMac)
+                        Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = eAddIMMSignalType.SOP_Only)
                     Else
-                        Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = PMacDeviceServer.AdditionalIMMSignalTypeEnum.eSOP2toPMac) And Globals.Controller.inj_2_enabled.PendingUserValue
+                        Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = eAddIMMSignalType.SOP_Stage_1) And Globals.Controller.inj_2_enabled.PendingUserValue
                     End If
                 Else
-                    Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = PMacDeviceServer.AdditionalIMMSignalTypeEnum.eSOP1toPMac) Or (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = PMacDeviceServer.AdditionalIMMSignalTypeEnum.eSOP2toPMac)
+                    Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = eAddIMMSignalType.SOP_Only) Or (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = eAddIMMSignalType.SOP_Stage_1)
                 End If
 
             Case Item.SP, Item.Pre_Set1, Item.Pre_Set2, Item.Pre_Set3, Item.Pre_Set4, Item.Pre_Set5
