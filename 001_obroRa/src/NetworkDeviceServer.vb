@@ -251,7 +251,7 @@ Public Class NetworkDeviceServer
                 End If
 
                 If lastPacket.ID = request.ID Then
-                    If lastPacket.Type = PacketTypes.AsciiData Then
+                    If lastPacket.Type = PacketTypeValues.GpAscii Then
                         response = CType(lastPacket, GpAsciiPacket).Text
                         Return True
                     End If

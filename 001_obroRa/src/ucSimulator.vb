@@ -100,10 +100,10 @@ Public Class ucSimulator
             SetInitialValue(tboxSecondScrewDelay, (imm.SecondScrewTriggerDelay / 1000.0).ToString("F2"))
             ' The Tags tie each button to its trigger value. They must be set before
             ' SetInitialValue compares against them.
-            obScrewTriggerEOI.Tag = Networking.Models.Imm.ScrewTrigger.EndOfInject
-            obScrewTriggerMC.Tag = Networking.Models.Imm.ScrewTrigger.MonitorCircuitClosed
-            obScrewTriggerSOI.Tag = Networking.Models.Imm.ScrewTrigger.StartOfInject
-            obScrewTriggerSOP.Tag = Networking.Models.Imm.ScrewTrigger.StartOfPack
+            obScrewTriggerEOI.Tag = Networking.Models.Imm.ScrewTrigger.EOI
+            obScrewTriggerMC.Tag = Networking.Models.Imm.ScrewTrigger.MC
+            obScrewTriggerSOI.Tag = Networking.Models.Imm.ScrewTrigger.SOI
+            obScrewTriggerSOP.Tag = Networking.Models.Imm.ScrewTrigger.SOP
             ' Any button of the group would do here, because the whole group is set.
             SetInitialValue(obScrewTriggerEOI, imm.SecondScrewTrigger)
         End If
@@ -111,7 +111,7 @@ Public Class ucSimulator
         ' Each switch is checked for the normal running state: gate closed, E-stop released,
         ' automatic mode.
         SetInitialValue(switchSafetyGate, imm.SafetyGate = Networking.Models.Imm.SafetyGateCondition.Closed)
-        SetInitialValue(switchEstop, imm.EStop = Networking.Models.Imm.EStopCondition.Normal)
+        SetInitialValue(switchEstop, imm.EStop = Networking.Models.Imm.EStopCondition.NotPressed)
         SetInitialValue(switchAutoManual, imm.Mode = Networking.Models.Imm.OperatingMode.Automatic)
 
         ' State and cycle read-outs are only built under a debugger. The timer, and so the tick
@@ -265,9 +265,9 @@ Public Class ucSimulator
 
         With theIMM
             If (switchEstop.Checked) Then
-                .EStop = Networking.Models.Imm.EStopCondition.Normal
+                .EStop = Networking.Models.Imm.EStopCondition.NotPressed
             Else
-                .EStop = Networking.Models.Imm.EStopCondition.EstopPressed
+                .EStop = Networking.Models.Imm.EStopCondition.Pressed
             End If
         End With
     End Sub
@@ -291,7 +291,7 @@ Public Class ucSimulator
             Return
         End If
         With theIMM
-            .Mode = If(switchAutoManual.Checked, Networking.Models.Imm.OperatingMode.Automatic, Networking.Models.Imm.OperatingMode.Manual)
+            .Mode = If(switchAutoManual.Checked, Networking.Models.Imm.OperatingMode.Automatic, Networking.Models.Imm.OperatingMode.SemiAutomatic)
         End With
     End Sub
 

@@ -10,9 +10,9 @@ namespace obroRa.Networking
     {
         public static Packet ReconstructPacket(int id, PacketType type, byte[] data)
         {
-            switch ((obroRaPacketType)type)
+            switch ((PacketTypeValues)type)
             {
-                case obroRaPacketType.GpAscii:
+                case PacketTypeValues.GpAscii:
                     return new GpAsciiPacket(id, data);
                 default:
                     Logger.WriteLine(string.Format("Unknown packet type {0}", type));

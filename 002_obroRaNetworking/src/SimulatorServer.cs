@@ -38,7 +38,7 @@ namespace obroRa.Networking
                 {
                     // Port is fixed while the thread is starting or alive, because the listener is
                     // bound in InitializeWork.
-                    if (State == ThreadState.Alive || State == ThreadState.Starting)
+                    if (State == ThreadState.Running || State == ThreadState.Starting)
                     {
                         throw new InvalidOperationException();
                     }
@@ -186,7 +186,7 @@ namespace obroRa.Networking
 
         protected override void OnStateChanged(EventArgs e)
         {
-            if (State == ThreadState.Stopped && Server != null)
+            if (State == ThreadState.Exited && Server != null)
             {
                 Server.Close();
                 Server = null;

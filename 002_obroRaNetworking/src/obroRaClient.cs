@@ -23,7 +23,7 @@ namespace obroRa.Networking
         {
             get
             {
-                return State == ThreadState.Alive && Client != null && Client.IsConnected;
+                return State == ThreadState.Running && Client != null && Client.IsConnected;
             }
         }
 

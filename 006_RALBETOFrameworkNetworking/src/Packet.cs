@@ -8,6 +8,7 @@ namespace RALBETO.Framework.Networking
         RawData,
         Ack,
         Nak,
+        Disconnect,
         ApplicationStart = 1000
     }
 

@@ -10,11 +10,11 @@ namespace RALBETO.Framework.Threading
     }
     /// <summary>
     /// Runs InitializeWork and then DoWork on a dedicated thread. State moves NotStarted,
-    /// Initiated, Running, Stopped, and the finally in ThreadRunner always ends it at Stopped.
+    /// Starting, Running, Exited, and the finally in ThreadRunner always ends it at Exited.
     /// </summary>
     public abstract class CoreThread : IDisposable
     {
-        public enum ThreadState { NotStarted, Initiated, Running, Stopped }
+        public enum ThreadState { NotStarted, Starting, Running, Aborting, Exiting, Exited }
 
         private ThreadState _state = ThreadState.NotStarted;
         protected readonly object ThreadLock = new object();
@@ -77,16 +77,16 @@ namespace RALBETO.Framework.Threading
                     };
                     Thread.Start(this);
                     // ThreadLock is still held here, so the new thread's own State writes wait
-                    // until after this one. Running or Stopped can therefore never be overwritten
-                    // by Initiated.
-                    State = ThreadState.Initiated;
+                    // until after this one. Running or Exited can therefore never be overwritten
+                    // by Starting.
+                    State = ThreadState.Starting;
                     return true;
                 }
                 catch (Exception ex)
                 {
                     Logger.WriteLine(ex);
-                    // A failed start is reported as Stopped and returns false.
-                    State = ThreadState.Stopped;
+                    // A failed start is reported as Exited and returns false.
+                    State = ThreadState.Exited;
                 }
                 return false;
             }
@@ -123,7 +123,7 @@ namespace RALBETO.Framework.Threading
             try
             {
                 // If InitializeWork returns false, DoWork is skipped and the state goes from
-                // Initiated straight to Stopped.
+                // Starting straight to Exited.
                 if (InitializeWork())
                 {
                     State = ThreadState.Running;
@@ -137,7 +137,7 @@ namespace RALBETO.Framework.Threading
             }
             finally
             {
-                State = ThreadState.Stopped;
+                State = ThreadState.Exited;
             }
         }
 

@@ -26,6 +26,8 @@ namespace obroRa.Networking.Firmware
         /// </summary>
         bool generic_flag;
 
+        const int default_state = (int)TickSteps.Start;
+
         internal override string Name { get { return "Home Motors"; } }
 
         protected override string SpecificState
@@ -258,7 +260,7 @@ namespace obroRa.Networking.Firmware
                         controller.Cmd(string.Format("&{0}#{1}->X", MotorNum, MotorNum));
                     }
                     else
-                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_not_calibrated;
+                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_not_calibrated;
 
                     Mark();
                     return (int)TickSteps.ResetPause;
@@ -406,15 +408,15 @@ namespace obroRa.Networking.Firmware
 
                         if (iSample < 100) // Not moving, significant phase alignment problem
                         {
-                            controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_phase_alignment_linear;
+                            controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_Not_Responding;
                         }
                         else if (iSample < 200) // Not withing 360 degrees
                         {
-                            controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_phase_alignment_rotary;
+                            controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_Invalid_Range;
                         }
                         else if (controller.p_nuGate_Closed_Cnts(iMotor) < controller.p_nuGate_Opened_Cnts(iMotor)) // Moving backwards
                         {
-                            controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_opposite_directions;
+                            controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_Reverse;
                         }
                         else
                         {
@@ -487,7 +489,7 @@ namespace obroRa.Networking.Firmware
                     controller.p_home_status[iMotor] = 1.3;
                     if (!controller.Motor[MotorNum].AmpEna)
                     {
-                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_motor_did_not_enable;
+                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_motor_did_not_enable;
                         controller.p_home_status[iMotor] = 1.4;
                     }
                     return (int)TickSteps.eGateWaitToEnableLoopIter;
@@ -577,7 +579,7 @@ namespace obroRa.Networking.Firmware
                     if (Timer(timeout_duration_to_limit))
                     {
                         controller.p_home_status[iMotor] = 4.1;
-                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_hit_timeout;
+                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_motor_did_not_reach_current;
                     }
 
 
@@ -627,7 +629,7 @@ namespace obroRa.Networking.Firmware
 
                     if (!controller.Motor[MotorNum].DesVelZero)   // timeout_move_away_limit has expired, and Motor is still moving.
                     {
-                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_parker_jam; // mark as a Jam
+                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_motor_did_not_move_from_hardstop; // mark as a Jam
                         return (int)TickSteps.leGateForwardOneMmFinished;
                     }
                     else            // DesVelZero became zero before the timeout expired.
@@ -738,7 +740,7 @@ namespace obroRa.Networking.Firmware
                     }
                     else if (!controller.Motor[MotorNum].DesVelZero) // Timeout expired, but motor is still moving-Hardware Jam
                     {
-                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_closed_limit_stuck;
+                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_failed_to_close;
                         controller.p_home_status[iMotor] = 12.2;
                         controller.Motor[MotorNum].MaxPos = 0.0;
                         controller.Motor[MotorNum].MinPos = 0.0;
@@ -875,7 +877,7 @@ namespace obroRa.Networking.Firmware
                     if (controller.Motor[MotorNum].MinusLimit == true)
                     {
                         controller.p_home_status[iMotor] = 4.1;
-                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_minus_limit_stuck;
+                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_stuck_at_limit;
                     }
                     else
                     {
@@ -926,7 +928,7 @@ namespace obroRa.Networking.Firmware
 
                     if (!controller.Motor[MotorNum].DesVelZero) // timeout_move_away_limit has expired, and Motor is still moving.
                     {
-                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_parker_jam; // mark as a Jam
+                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_motor_did_not_move_from_hardstop; // mark as a Jam
                     }
 
                     return (int)TickSteps.seGateHomeInitialStopLoopIter;
@@ -983,7 +985,7 @@ namespace obroRa.Networking.Firmware
                     }
                     else
                     {
-                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_never_hit_minus_limit;
+                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_cant_find_limit;
                         controller.p_home_status[iMotor] = 7.1;
                     }
 
@@ -1038,7 +1040,7 @@ namespace obroRa.Networking.Firmware
                     }
                     if (!controller.Motor[MotorNum].DesVelZero)
                     {
-                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_parker_jam;
+                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_motor_did_not_move_from_hardstop;
                         return (int)TickSteps.seGateHomeMoveToHomeIter;  // skip this motor, since it is still moving
                     }
                     else
@@ -1174,7 +1176,7 @@ namespace obroRa.Networking.Firmware
                     }
                     if (!controller.Motor[MotorNum].DesVelZero) // Timeout expired, but motor is still moving-Hardware Jam
                     {
-                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_status_closed_limit_stuck;
+                        controller.P[Models.Controller.ControllerVariable.calibration_status + iMotor] = (int)Models.Controller.CalibrationStatus.k_cal_failed_to_close;
                         controller.p_home_status[iMotor] = 12.1;
                         controller.Motor[MotorNum].MaxPos = 0;
                         controller.Motor[MotorNum].MinPos = 0;

@@ -459,7 +459,7 @@ namespace obroRa.Networking.Firmware
 
                         // Trigger ids are 1-based. Id 0, or an input typed as not used, starts the
                         // step without waiting.
-                        if (trigger_id > 0 && controller.p_xio_type(trigger_id - 1) != Controller.XioType.k_xio_type_not_used)
+                        if (trigger_id > 0 && controller.p_xio_type(trigger_id - 1) != Controller.XioType.k_Not_used)
                         {
                             // Scales the setpoint into raw input units. For example, value 2, span
                             // 30000 and offset 100 give 2*15000/30000 + 100 = 101.
@@ -913,7 +913,7 @@ namespace obroRa.Networking.Firmware
                                 case Controller.ControllerType.k_LeGate1:
                                 case Controller.ControllerType.k_LeGate2:
                                 case Controller.ControllerType.k_LeGate:
-                                case Controller.ControllerType.k_none:
+                                case Controller.ControllerType.k_None:
                                     // LeGate-type controllers jog to the closed position only
                                     // after homing. hGate types drive the output to full instead.
                                     if (controller.Motor[MotorNum].HomeComplete)

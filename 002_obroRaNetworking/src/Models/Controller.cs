@@ -5,9 +5,6 @@ using System.IO;
 using System.Threading;
 using RALBETO.Framework.Threading;
 using obroRa.Networking.C_Language.Background_Programs;
-using obroRa.Networking.C_Language.Constants.p_Parameters;
-using obroRa.Networking.C_Language.Constants.q_Parameters;
-using obroRa.Networking.C_Language.Memory;
 using obroRa.Networking.Firmware;
 
 namespace obroRa.Networking.Models
@@ -1169,6 +1166,18 @@ namespace obroRa.Networking.Models
         public Motor[] Motor = new Motor[25];
         public ECat[] ECAT = new ECat[1];
 
+        /// <summary>
+        /// Per-motor tables that homing writes, 24 slots each, indexed by motor.
+        /// </summary>
+        internal static class ControllerVariable
+        {
+            internal const int calibration_status = p_i_calibration_status;
+            internal const int home_CE_cnts = p_i_nuGate_Closed_Cnts;
+            internal const int home_OE_cnts = p_i_nuGate_Opened_Cnts;
+            internal const int home_current = p_i_motor_current;
+            internal const int open_travel = 6648;
+        }
+
         public enum ActiveState
         {
             k_as_waiting_to_home = -1,
@@ -1205,7 +1214,9 @@ namespace obroRa.Networking.Models
 
         public enum ControllerType
         {
+            k_None = -1,
             k_SeGate = 0,
+            k_Freedom = 1,
             k_hGate = 2,
             k_LeGate1 = 3,
             k_LeGate2 = 4,
