@@ -149,29 +149,37 @@ namespace RALBETO.Framework.Networking
             Close(); // nothing was read or an exception occurred, close the socket
         }
 
+        private byte[] _pending = new byte[0]; // bytes of a packet not yet complete
+
+        /// <summary>
+        /// A read may end inside a packet (a reply over the buffer size, or a header split by the
+        /// stream); the bytes of an incomplete packet are kept and completed by the next read.
+        /// </summary>
         private void ProcessPacketReceived(byte[] buffer, int bytesRead)
         {
-            var reader = new BinaryReader(new MemoryStream(buffer, 0, bytesRead));
-            while (reader.BaseStream.Position < reader.BaseStream.Length)
+            var data = new byte[_pending.Length + bytesRead];
+            Array.Copy(_pending, data, _pending.Length);
+            Array.Copy(buffer, 0, data, _pending.Length, bytesRead);
+            var reader = new BinaryReader(new MemoryStream(data));
+            while (reader.BaseStream.Length - reader.BaseStream.Position >= 12)
             {
+                var start = reader.BaseStream.Position;
                 var id = reader.ReadInt32();
                 var type = (PacketType)reader.ReadInt32();
                 var dataLength = reader.ReadInt32();
-                TallyTraffic((int)type, PacketDirection.Receive);
-                var bytesAvailable = reader.BaseStream.Length - reader.BaseStream.Position; // clarity
-                if (dataLength > bytesAvailable)
+                if (dataLength > reader.BaseStream.Length - reader.BaseStream.Position)
                 {
-                    Logger.WriteLine(String.Format("Want {0} more bytes, have {1}, buffer size = {2}/{3}", dataLength, bytesAvailable, buffer.Length, bytesRead));
-                    PostSend(new NakPacket(id));
-                    return;
+                    reader.BaseStream.Position = start;
+                    break;
                 }
+                TallyTraffic((int)type, PacketDirection.Receive);
 
                 Packet packet;
                 switch (type)
                 {
                     case PacketType.Heartbeat:
                         OnHeartbeatReceived(new PacketReceivedEventArgs(new HeartbeatPacket(id)));
-                        return; // heart-beats can't be appended together
+                        continue;
                     case PacketType.RawData:
                         packet = new RawDataPacket(id, reader.ReadBytes(dataLength));
                         break;
@@ -187,6 +195,7 @@ namespace RALBETO.Framework.Networking
                 }
                 OnPacketReceived(new PacketReceivedEventArgs(packet));
             }
+            _pending = reader.ReadBytes((int)(reader.BaseStream.Length - reader.BaseStream.Position));
         }
 
         protected internal virtual void OnHeartbeatReceived(PacketReceivedEventArgs e)

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Configuration;
 using System.Net;
 using System.Net.Sockets;
 
@@ -86,11 +87,19 @@ namespace RALBETO.Framework.Networking
             Logger.MethodFinished();
         }
 
+        /// <summary>
+        /// The "HostAddress" application setting, or this machine's name when it is not set.
+        /// </summary>
+        protected static string HostName
+        {
+            get { return ConfigurationManager.AppSettings["HostAddress"] ?? Dns.GetHostName(); }
+        }
+
         protected static IPAddress GetHostAddress(string address = null)
         {
             if (address == null)
             {
-                address = Dns.GetHostName();
+                address = HostName;
             }
             foreach (var ipAddress in Dns.GetHostEntry(address).AddressList)
             {

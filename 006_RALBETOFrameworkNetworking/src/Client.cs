@@ -46,7 +46,7 @@ namespace RALBETO.Framework.Networking
         /// <returns>True if the client was successfully connected, or false if there was a connect exception.</returns>
         public bool Start(int port, int bufferSize)
         {
-            return Start(Dns.GetHostName(), port, bufferSize);
+            return Start(HostName, port, bufferSize);
         }
 
         /// <summary>

@@ -101,7 +101,7 @@ namespace obroRa.Networking.Models
         internal readonly GatherElement[] Elements;
 
         /// <summary>
-        /// Numeric values 0 to 3 match the range the Enable setter accepts.
+        /// Numeric values 0 to 3; the Enable setter refuses Unsupported1.
         /// </summary>
         public enum EnableState
         {
@@ -119,7 +119,7 @@ namespace obroRa.Networking.Models
             }
             set
             {
-                if (value < 0 || value > 3)
+                if (value < 0 || value > 3 || value == (int)EnableState.Unsupported1)
                     throw new ArgumentOutOfRangeException();
                 _enable = (EnableState)value;
             }
@@ -193,21 +193,12 @@ namespace obroRa.Networking.Models
             EnableState enable = (EnableState)Enable;
             if (enable != EnableState.Disabled)
             {
-                if (enable == EnableState.Indefinite)
-                {
-                    // Entering Indefinite clears every element's samples and restarts the period
-                    // count. Remaining in Indefinite keeps appending.
-                    if (_lastEnableState != EnableState.Indefinite)
-                        StartNewCollection();
+                // Entering Finite or Indefinite clears every element's samples and restarts the
+                // period count. Remaining in it keeps appending, up to MaxSamples.
+                if (_lastEnableState != enable)
+                    StartNewCollection();
 
-                    AddToCollection();
-                }
-                else
-                {
-                    // Finite and Unsupported1 are accepted by the setter but throw on the next
-                    // tick.
-                    throw new NotSupportedException();
-                }
+                AddToCollection();
             }
             _lastEnableState = enable;
         }

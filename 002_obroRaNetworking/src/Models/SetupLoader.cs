@@ -554,7 +554,7 @@ namespace obroRa.Networking.Models
             }
             string dirName = Path.GetDirectoryName(name);
             string setupPath = null;
-            string[] subPaths = { dirName, "", "Setups", @"User\Setups\obroRa" };
+            string[] subPaths = { dirName, "", "Setups", Path.Combine("User", "Setups", "obroRa") };
             foreach (string subPath in subPaths)
             {
                 string path = Path.Combine(subPath, fileName);
