@@ -1,0 +1,134 @@
+using System;
+using System.Globalization;
+using System.Linq;
+using System.Threading;
+using obroRa.Networking;
+using RALBETO.Framework.Networking;
+using RALBETO.Framework.Threading;
+using Xunit;
+
+namespace obroRa.Networking.Tests
+{
+    /// <summary>
+    /// Starts the simulated controller with its default recipe and connects the gpascii client.
+    /// </summary>
+    public sealed class SimulatorFixture : IDisposable
+    {
+        public readonly SimulatorServer Server = new SimulatorServer { Port = 0 };
+        public readonly obroRaClient Client = new obroRaClient();
+
+        public SimulatorFixture()
+        {
+            Assert.True(WaitForRunning(Server, () => Server.Start()));
+            Client.Port = Server.Server.Port;
+            Assert.True(WaitForRunning(Client, () => Client.Start()));
+            Assert.Equal("P8161=1", AskUntil("p8161", r => r == "P8161=1")); // controller ready
+        }
+
+        private static bool WaitForRunning(CoreThread thread, Func<bool> start)
+        {
+            var running = new ManualResetEvent(false);
+            thread.StateChanged += (s, e) => { if (thread.State != CoreThread.ThreadState.Starting) running.Set(); };
+            return start() && running.WaitOne(10000) && thread.State == CoreThread.ThreadState.Running;
+        }
+
+        /// <summary>The reply packet to one command, or null when none came within 5 s.</summary>
+        public Packet Transact(string command)
+        {
+            GpAsciiPacket request;
+            Assert.True(Client.Send<GpAsciiPacket, GpAsciiPacketData>(out request, new GpAsciiPacketData(command)));
+            Packet reply;
+            while (Client.WaitHandle.WaitOne(5000))
+            {
+                if (Client.Read(out reply) && reply.ID == request.ID) return reply;
+            }
+            return null;
+        }
+
+        public string Ask(string command)
+        {
+            return Assert.IsType<GpAsciiPacket>(Transact(command)).Text;
+        }
+
+        /// <summary>Asks until the reply satisfies the condition, for at most 5 s.</summary>
+        public string AskUntil(string command, Func<string, bool> condition)
+        {
+            var reply = Ask(command);
+            for (var i = 0; i < 100 && !condition(reply); i++)
+            {
+                Thread.Sleep(50);
+                reply = Ask(command);
+            }
+            return reply;
+        }
+
+        public void Dispose()
+        {
+            Client.Stop(5000);
+            Server.Stop(5000);
+        }
+    }
+
+    public class SimulatorTests : IClassFixture<SimulatorFixture>
+    {
+        private readonly SimulatorFixture _sim;
+
+        public SimulatorTests(SimulatorFixture sim) { _sim = sim; }
+
+        private static double Value(string reply)
+        {
+            return double.Parse(reply.Substring(reply.IndexOf('=') + 1), CultureInfo.InvariantCulture);
+        }
+
+        [Fact]
+        public void RecipeIsLoadedAndVariablesAreReadAndWritten()
+        {
+            Assert.Equal("P422=2", _sim.Ask("p422"));                    // controller type from the recipe
+            Assert.Equal("P6816=1\r\nP6817=1", _sim.Ask("p6816..6817"));  // motors enabled
+            Assert.Equal("P662=1\r\nP100=0", _sim.Ask("p662=1 P100"));
+            Assert.Equal("P662=0", _sim.Ask("p662=0"));
+            var reply = _sim.Ask("p0..2999");                               // a reply over 8 KB
+            Assert.Equal(3000, reply.Split('\n').Length);
+        }
+
+        [Fact]
+        public void MotorJogsToItsPosition()
+        {
+            Assert.Equal("MOTOR[2].JOGSPEED=100", _sim.Ask("Motor[2].JogSpeed=100"));
+            Assert.Equal("#2J=500", _sim.Ask("#2j=500"));
+            var reply = _sim.AskUntil("Motor[2].ActPos", r => Math.Abs(Value(r) - 500) < 1);
+            Assert.Equal(500, Value(reply), 0);
+        }
+
+        [Fact]
+        public void PlcIsEnabledAndDisabled()
+        {
+            Assert.Equal("ENABLE PLC 3", _sim.Ask("enable plc 3"));
+            Assert.NotEqual("disabled", _sim.Server.Controller.GetPlcStatus().Single(p => p.Number == 3).State);
+            Assert.Equal("DISABLE PLC 3", _sim.Ask("disable plc 3"));
+            Assert.Equal("disabled", _sim.Server.Controller.GetPlcStatus().Single(p => p.Number == 3).State);
+        }
+
+        [Fact]
+        public void FiniteGatherCollectsAndTheSimulationGoesOn()
+        {
+            Assert.StartsWith("GATHER.ADDR[0]=$", _sim.Ask("Gather.Addr[0]=Sys.ServoCount.a"));
+            Assert.Equal("GATHER.ITEMS=1", _sim.Ask("Gather.Items=1"));
+            _sim.Ask("Gather.MaxSamples=5");
+            _sim.Ask("Gather.Period=1");
+            Assert.Equal("GATHER.ENABLE=2", _sim.Ask("Gather.Enable=2"));
+            Assert.Equal("GATHER.SAMPLECOUNT[0]=5", _sim.AskUntil("Gather.SampleCount[0]", r => r.EndsWith("=5")));
+            var servoCount = Value(_sim.Ask("Sys.ServoCount"));
+            Assert.True(Value(_sim.AskUntil("Sys.ServoCount", r => Value(r) > servoCount)) > servoCount);
+            _sim.Ask("Gather.Enable=0");
+        }
+
+        [Fact]
+        public void BadCommandGetsAnErrorReply()
+        {
+            Assert.IsType<NakPacket>(_sim.Transact("xyzzy"));
+            Assert.IsType<NakPacket>(_sim.Transact("Gather.Enable=1"));
+            Assert.IsType<NakPacket>(_sim.Transact("#1 jump"));
+        }
+    }
+}
