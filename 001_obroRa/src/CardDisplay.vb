@@ -166,10 +166,10 @@ Public MustInherit Class CardDisplay
     Protected Sub _HideColumn(columnName As String)
         ' First throws if no header label has this Name. The same column index is then zeroed in
         ' every row, so rows must share the header's column layout.
-        Dim index = CType(MainHeader.MainLayoutPanel, TableLayoutPanel).GetColumn(MainHeader.MainLayoutPanel.GetChildren(Of Label).First(Function(l) l.Name = columnName))
+        Dim index = CType(MainHeader.MainLayoutPanel, TableLayoutPanel).GetColumn(ControlsHelpers.GetChildren(Of Label)(MainHeader.MainLayoutPanel).First(Function(l) l.Name = columnName))
         CType(MainHeader.MainLayoutPanel, TableLayoutPanel).ColumnStyles(index).Width = 0
 
-        For Each row As CardRow In CardRowsViewPort.GetChildren(Of CardRow)()
+        For Each row As CardRow In ControlsHelpers.GetChildren(Of CardRow)(CardRowsViewPort)
             CType(row.MainLayoutPanel, TableLayoutPanel).ColumnStyles(index).Width = 0
         Next
     End Sub
@@ -186,7 +186,7 @@ Public MustInherit Class CardDisplay
             _measurementIsDigital = value
             ' Updates rows that already exist. BuildDisplay copies the value into rows it creates
             ' later.
-            For Each row As CardRow In CardRowsViewPort.GetChildren(Of CardRow)()
+            For Each row As CardRow In ControlsHelpers.GetChildren(Of CardRow)(CardRowsViewPort)
                 row.MeasurementIsDigital = _measurementIsDigital
             Next
         End Set

@@ -83,7 +83,7 @@ Public Module NumericLimitsExtensions
         ' A missing container does nothing. names must not be Nothing, or GetEnumerator throws.
         If control Is Nothing Then Return
 
-        Dim controls = (control.GetChildren()).Where(Function(c) TypeOf c Is INumericInput2)
+        Dim controls = (ControlsHelpers.GetChildren(control)).Where(Function(c) TypeOf c Is INumericInput2)
         Dim en = controls.GetEnumerator()
         Dim ls = names.GetEnumerator()
         ' And, not AndAlso, so both enumerators advance on every pass.

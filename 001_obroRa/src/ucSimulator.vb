@@ -204,7 +204,7 @@ Public Class ucSimulator
     ''' call, or none will match.
     ''' </summary>
     Private Sub SetInitialValue(control As OptionButton, value As Object)
-        For Each c As OptionButton In control.Parent.GetChildren(Of OptionButton)()
+        For Each c As OptionButton In ControlsHelpers.GetChildren(Of OptionButton)(control.Parent)
             c.Checked = value.Equals(c.Tag)
 
             ' Dictionary.Add throws on a duplicate key, so each control may be given an initial

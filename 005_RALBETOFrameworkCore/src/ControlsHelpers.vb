@@ -5,7 +5,6 @@ Public Module ControlsHelpers
     ''' Returns every descendant depth-first, each control before its own children. Returns Nothing,
     ''' not an empty list, when currentControl is Nothing.
     ''' </summary>
-    <System.Runtime.CompilerServices.Extension()>
     Public Function GetChildren(ByVal currentControl As Control) As IEnumerable(Of Control)
 
         Dim returnedControls As New List(Of Control)
@@ -26,7 +25,6 @@ Public Module ControlsHelpers
     ''' <summary>
     ''' The result is still typed as Control, so callers cast to T themselves.
     ''' </summary>
-    <System.Runtime.CompilerServices.Extension()>
     Public Function GetChildren(Of T As Control)(ByVal currentControl As Control) As IEnumerable(Of Control)
         Return GetChildren(currentControl).Where(Function(c) TypeOf c Is T)
     End Function
