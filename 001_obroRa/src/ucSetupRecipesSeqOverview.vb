@@ -12,7 +12,7 @@ Public Class ucSetupRecipesSeqOverview
         InitializeComponent()
     End Sub
 
-    Public Sub KillMe() Implements BaseWorkspaceForm.IAmSpecial.KillMe
+    Public Sub KillMe()
         ucOverview.Dispose()
     End Sub
 
