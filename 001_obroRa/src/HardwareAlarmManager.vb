@@ -1,3 +1,4 @@
+Imports Splat
 Imports RALBETO.Framework.Core
 Imports RALBETO.Framework.Networking
 Imports RALBETO.Framework.Threading

@@ -1,3 +1,4 @@
+Imports Splat
 Imports obroRa.XML
 Imports RALBETO.Updater
 ''' <summary>

@@ -1,3 +1,4 @@
+Imports Splat
 Imports RALBETO.Framework.Plotting
 Imports RALBETO.Framework.Core
 

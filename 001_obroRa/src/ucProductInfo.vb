@@ -1,3 +1,5 @@
+Imports Splat
+
 Public Class ucProductInfo
 
     Private ReadOnly _myDesignMode As Boolean

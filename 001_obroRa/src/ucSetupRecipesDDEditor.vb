@@ -145,6 +145,15 @@ Partial Public Class ucSetupRecipesDDEditor
     ''' </summary>
     Private Shared _currentZone As Integer = 0
 
+    Public Shared Property CurrentZone As Integer
+        Get
+            Return _currentZone
+        End Get
+        Set(value As Integer)
+            _currentZone = value
+        End Set
+    End Property
+
     ''' <summary>
     ''' Shared, so all instances of this control read and write the same reference.
     ''' </summary>

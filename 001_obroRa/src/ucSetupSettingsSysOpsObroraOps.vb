@@ -1,3 +1,4 @@
+Imports Splat
 Imports System.IO.Ports
 Imports RALBETO.Framework.Core
 Imports RALBETO.Framework.Core.UI

@@ -45,7 +45,7 @@ Public Class ucWizSettingsLanguage
             With userControl
                 Me.Controls.Add(userControl)
                 .Visible = True
-                CenterInParent(userControl)
+                Helper.CenterInParent(userControl)
             End With
         End If
     End Sub

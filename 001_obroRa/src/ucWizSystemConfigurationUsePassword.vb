@@ -46,7 +46,7 @@ Public Class ucWizSystemConfigurationUsePassword
                 ' the step is shown.
                 Call userControl.UpdateLanguage()
                 .Visible = True
-                CenterInParent(userControl)
+                Helper.CenterInParent(userControl)
             End With
         End If
     End Sub
