@@ -530,7 +530,7 @@ Public Class ConnectionMgr
                 "p106", "p107", "p108", "p109",
                 "p110", "p111", "p112", "p113",
                 "p114", "p115", "p116"}
-            Dim qParamList = New Queue(Of Double)(DeviceServer.GetValue(Of Double)(queryParams))
+            Dim qParamList = New Queue(Of Double)(DeviceServer.GetValue(queryParams))
             Dim _numScrews As Integer
             ' On a short or missing reply, only the motor count falls to 0; the other fields
             ' keep the values from any earlier connection.
@@ -631,7 +631,7 @@ Public Class ConnectionMgr
         If String.IsNullOrWhiteSpace(SetupName) Then
             SetupName = "Default"
         End If
-        Dim p424Read = DeviceServer.GetValue(Of Double)({"p424"})
+        Dim p424Read = DeviceServer.GetValue({"p424"})
 
         If (p424Read Is Nothing) OrElse (p424Read.Length <> 1) Then
             giNumMotors.Initialize(0)

@@ -376,7 +376,7 @@ Public Module Globals
         LiveController
         NewSimulator
         ' The live controller under the other names that callers use.
-        SystemController = LiveController : Production = LiveController : Maintenance = LiveController : Service_Mode = LiveController
+        SystemController = LiveController : Production = LiveController : Maintenance = LiveController : Service_Mode = LiveController : Application = LiveController
     End Enum
 
     ''' <summary>

@@ -71,7 +71,7 @@ Public Class ucInterfaceSignalsPosition
     Private _increment As Integer
 
     Public Sub New()
-        _testData = GetTestData().Select(Function(d) d.Counts).ToList()
+        _testData = GetTestData().Select(Function(d) CDbl(d.Counts)).ToList()
     End Sub
 
     Protected Overrides Sub PollingActionHandler(sender As Object, e As EventArgs)
@@ -95,7 +95,7 @@ Public Class ucInterfaceSignalsPressure
     Private _increment As Integer
 
     Public Sub New()
-        _testData = GetTestData().Select(Function(d) d.Counts).ToList()
+        _testData = GetTestData().Select(Function(d) CDbl(d.Counts)).ToList()
     End Sub
 
     Protected Overrides Sub PollingActionHandler(ByVal sender As Object, ByVal e As System.EventArgs)

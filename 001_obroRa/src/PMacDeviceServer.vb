@@ -325,7 +325,7 @@ Public MustInherit Class PMacDeviceServer
                 End If
             End If
 
-            CheckAlarms(-1, currentAlarms.ToInt64, _immHPUMap, alarms)
+            CheckAlarms(-1, CLng(currentAlarms), _immHPUMap, alarms)
       Catch ex As Exception
         ' ignore exceptions the first time we get one so we can try to recover from them
         If _showHpuAlarmPollError Then
@@ -353,7 +353,7 @@ Public MustInherit Class PMacDeviceServer
         ' Addresses were built with one entry per motor, so alarmfields is indexed directly by
         ' motor.
         For iMotor As Integer = 0 To Globals.giNumMotorsMinusOne
-          CheckAlarms(iMotor, alarmfields(iMotor).ToInt64, _motorHardwareAlarmMap2, alarms)
+          CheckAlarms(iMotor, CLng(alarmfields(iMotor)), _motorHardwareAlarmMap2, alarms)
         Next
       End If
     End If
@@ -372,7 +372,7 @@ Public MustInherit Class PMacDeviceServer
       For iMotor As Integer = 0 To Globals.giNumMotorsMinusOne
         ' Motors sharing a drive read the same word. With 2 motors per drive, motors 0 and 1 use
         ' drive 0, and motors 2 and 3 use drive 1.
-        CheckAlarms(iMotor, alarmfields(iMotor \ _driveAlarmPoll.MotorsPerDrive).ToInt64, _motorHardwareAlarmMap, alarms)
+        CheckAlarms(iMotor, CLng(alarmfields(iMotor \ _driveAlarmPoll.MotorsPerDrive)), _motorHardwareAlarmMap, alarms)
       Next
     End If
 

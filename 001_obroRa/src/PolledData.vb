@@ -22,7 +22,7 @@ Public Class PolledData
         ' Pins typed as closed are stored as distance from their closed position: closed 10, read
         ' 3 gives 7. Other pins copy unchanged. Each source index also indexes the controller's
         ' pin tables.
-        ArrayCopy(PinPositionMm, src.PinPositionMm.Select(Function(val As Double, idx As Integer) If(Controller._PinType(idx).PendingUserValue = MarkType.ClosedPin, Controller._closed_pos(idx).PendingUserValue - val, val)).ToArray())
+        ArrayCopy(PinPositionMm, src.PinPositionMm.Select(Function(val As Double, idx As Integer) If(Controller._PinType(idx).PendingUserValue = PMAC_Commands.PinType.k_Tapered, Controller._closed_pos(idx).PendingUserValue - val, val)).ToArray())
         ArrayCopy(ExtraAIs, src.ExtraAIs)
         ArrayCopy(XaiIDs, src.XaiIDs)
         ArrayCopy(Current, src.Current)

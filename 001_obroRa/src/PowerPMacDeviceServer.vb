@@ -1076,7 +1076,7 @@ Partial Public Class PowerPMacDeviceServer
             End If
         End If
 
-        list.AddBits(GatherVariableType.StartOfInjection, Controller.start_inj1, Controller.start_inj2, Controller.sop)
+        list.AddBits(GatherVariableType.StartOfInjection, {Controller.start_inj1, Controller.start_inj2, Controller.sop})
 
         list.AddAddress(GatherVariableType.StartOfInjection, "p466")
 

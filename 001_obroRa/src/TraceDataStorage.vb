@@ -200,7 +200,7 @@ Public Class TraceDataStorage
         Dim motor = i - 1
         If Globals.Controller._enabled(motor).IoValue = False Then Continue For
 
-        Dim zoneNumber As Integer = Globals.Controller._ZoneAssignment.Item(motor).IoValue - 1
+        Dim zoneNumber As Integer = Globals.Controller._ZoneAssignment(motor).IoValue - 1
 
         ' Zone assignment must be 1 to 3 here, since activeZones has three entries. Any other
         ' value throws, and the outer Catch drops the file for the whole cycle.
@@ -263,7 +263,7 @@ Public Class TraceDataStorage
       Dim motorNumber = -1
       ' 0 == zone-independent traces, -1 == AIs
       ' RALBETO-1563: We only want to assign a motor if it's a motor trace, the AIs don't correlate to a motor
-      If zoneNumber > 0 Then motorNumber = Globals.Controller._ZoneAssignment.Item(zoneNumber - 1).UserValue
+      If zoneNumber > 0 Then motorNumber = Globals.Controller._ZoneAssignment(zoneNumber - 1).UserValue
       plottingZone = New PlottingZone(zoneNumber, motorNumber, "")
       plottingZone.Description = If(zoneNumber = 0, String.Empty, _GetZoneDescription(zoneNumber))
       _capture.Zones.Add(plottingZone)

@@ -589,7 +589,7 @@ Partial Public MustInherit Class WizardForm
                         Else
                             ' GetNextStep is not declared on WizardStepControl, so it is looked up
                             ' at run time on the control's actual type.
-                            stepIndex = step_.StepControl.GetNextStep()
+                            stepIndex = CObj(step_.StepControl).GetNextStep()
                         End If
                         ' -1 ends the wizard with OK; any other value must be a valid index into
                         ' NextSteps.

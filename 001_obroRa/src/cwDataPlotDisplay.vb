@@ -697,7 +697,7 @@ Public Class cwDataPlotDisplay
                 If PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.Position) Then
                     PmShare.PlotOutOfToleranceForCycle(cwPlot, MotorIndex, PM_MonitorType.Position, 0, True, True)
                     If gathered.PMPinPositionTol(MotorIndex) IsNot Nothing Then
-                        PmShare.PlotOOToleranceRegions(gathered.PMPinPositionTol.Item(MotorIndex), cwPlot)
+                        PmShare.PlotOOToleranceRegions(gathered.PMPinPositionTol(MotorIndex), cwPlot)
                     End If
 
                 End If
@@ -709,7 +709,7 @@ Public Class cwDataPlotDisplay
                     PmShare.PlotOutOfToleranceForCycle(cwPlot, MotorIndex, PM_MonitorType.PressureControl, pressurePlotAll.OffsetElapsedTime, True, True)
 
                     If gathered.PMPressureControlTol(MotorIndex) IsNot Nothing Then
-                        PmShare.PlotOOToleranceRegions(gathered.PMPressureControlTol.Item(MotorIndex), cwPlot)
+                        PmShare.PlotOOToleranceRegions(gathered.PMPressureControlTol(MotorIndex), cwPlot)
                     End If
 
                 End If

@@ -348,7 +348,7 @@ Public Class cwDetailedCyclePlot
 
             ' Pull the gathered data into a local variable
             Dim NumGatheredSamples As Integer
-            Dim GatherData As PMAC.GatheredData = _pmac.LastGatheredData()
+            Dim GatherData As PMAC.GatheredData = _pmac.LastGatheredData
 
             NumGatheredSamples = GatherData.NumGatheredSamples(_selectedMotorIndex)
 

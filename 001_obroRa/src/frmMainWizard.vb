@@ -24,7 +24,7 @@ Public Class frmMainWizard
         ' Read before the recall so the name is that of the setup active when rollback started.
         Dim setupName = Globals.gActiveSetup.Name
         If Setup.RecallAndCommit(backupSetupname) Then
-            Setup.Delete(setupName)
+            Setup.Delete(setupName, True)
         End If
 
         ' Units are restored even when the recall fails.

@@ -6,7 +6,7 @@ Public Class ucCloseAndStrokeValue
         If Me.InvokeRequired Then
             ' Events may arrive off the UI thread. BeginInvoke reruns this there without blocking
             ' the sender.
-            Me.BeginInvoke(New mdiMain.MethodInvoker(AddressOf updateUI))
+            Me.BeginInvoke(New MethodInvoker(AddressOf updateUI))
         Else
             Me.stdPreLoad.sValue = Controller._pre_load(myiMotor).PendingUserValue.ToString
             Me.stdClosePosition.sValue = Controller._closed_pos(myiMotor).PendingUserValue.ToString
@@ -80,7 +80,7 @@ Public Class ucCloseAndStrokeValue
             Exit Sub
         End If
         If Me.InvokeRequired Then
-            Me.BeginInvoke(New mdiMain.MethodInvoker(Sub()
+            Me.BeginInvoke(New MethodInvoker(Sub()
                                                          OnPollCompleted(sender, e)
                                                      End Sub
                                                      ))

@@ -9,18 +9,18 @@ Partial Public Class ucInterfaceSignalsExtraAnalogInputs
     Private _increment As Integer
 
     Sub New()
-        _testData = GetTestData().Select(Function(d As CardInfo) d.Counts).ToList()
+        _testData = GetTestData().Select(Function(d As CardInfo) CDbl(d.Counts)).ToList()
     End Sub
 
     Protected Overrides Sub PollingActionHandler(sender As Object, e As EventArgs)
         ' Reads extra analog inputs 1 through _max_xai in one call.
         Dim valuesFromPmac As IEnumerable(Of Double) = ConnectionMgr.Current.DeviceServer.GetExtraAi(Enumerable.Range(1, _max_xai))
         ' Each raw value is divided by 1500 before display, so 3000 shows as 2.
-        UpdateDisplay(GetAnalogValues(valuesFromPmac, Function(d As Double) d / 1500))
+        UpdateDisplay(ucInterfaceSignalsHelpers.GetAnalogValues(valuesFromPmac, Function(d As Double) d / 1500))
     End Sub
 
     Protected Overrides Sub BuildDisplay()
-        BuildDisplay(GetXaiLayout(1, 4, 1, 1))
+        BuildDisplay(ucInterfaceSignalsHelpers.GetXaiLayout(1, 4, 1, 1))
     End Sub
 
 End Class

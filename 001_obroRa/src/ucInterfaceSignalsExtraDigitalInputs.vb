@@ -16,7 +16,7 @@ Partial Public Class ucInterfaceSignalsExtraDigitalInputs
             ConnectionMgr.Current.DeviceServer.GetValue(Of Integer)(String.Format("ECAT[0].IO[{0}].Data", pmacIOPointNumber), digValue)
             values.Add(digValue)
         Next
-        UpdateDisplay(GetDigitalValues(values))
+        UpdateDisplay(ucInterfaceSignalsHelpers.GetDigitalValues(values))
 
     End Sub
 
@@ -24,7 +24,7 @@ Partial Public Class ucInterfaceSignalsExtraDigitalInputs
         ' Marked digital before the layout is built. The counts column is hidden because each
         ' value is a 0 or 1 state.
         MeasurementIsDigital = True
-        BuildDisplay(GetDigitalLayout(1, 1))
+        BuildDisplay(ucInterfaceSignalsHelpers.GetDigitalLayout(1, 1))
         HideCountsColumn()
         SetMeasurementTitle(LanguageI18N.I18N_StateZeroOrOne)
     End Sub

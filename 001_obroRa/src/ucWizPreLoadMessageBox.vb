@@ -24,7 +24,7 @@ Public Class ucWizPreLoadMessageBox
                     ' HmiChanged is one shared value, so it is only set when at least one motor is
                     ' selected.
                     If homeFlag = True Then
-                        Controller.HmiChanged.PendingUserValue = PMAC_Commands.HMICommands.GoHome
+                        Controller.HmiChanged.PendingUserValue = PMAC_Commands.k_HMI_New_Parameters.k_motor_home
                     End If
                 End If
             Next

@@ -52,7 +52,7 @@ Public Class ucWizardhGateCalibration
     End Sub
 
     Public Sub KillMe()
-        RemoveHandler RALBETO.Framework.Networking.PMAC.PollCompleted, AddressOf OnPollCompleted
+        RemoveHandler PMAC.PollCompleted, AddressOf OnPollCompleted
     End Sub
 
     ''' <summary>
@@ -108,7 +108,7 @@ Public Class ucWizardhGateCalibration
         _homing = True
         ' The button is disabled right after this, so the handler is added only once. KillMe
         ' removes it.
-        AddHandler RALBETO.Framework.Networking.PMAC.PollCompleted, AddressOf OnPollCompleted
+        AddHandler PMAC.PollCompleted, AddressOf OnPollCompleted
         Globals.Controller.HmiChanged.PendingIoValue = 10
         CommittableVarBase.Commit()
 

@@ -24,6 +24,7 @@ Public Module DragDropHelpers
 		Return e.Data.GetDataPresent(GetType(T))
 	End Function
 
+	<System.Runtime.CompilerServices.Extension()>
 	Public Function GetData(Of T)(e As DragEventArgs) As T
 		If e.Data.GetDataPresent(GetType(T)) Then
 			Return e.Data.GetData(GetType(T))
@@ -32,6 +33,7 @@ Public Module DragDropHelpers
 		Return Nothing
 	End Function
 
+	<System.Runtime.CompilerServices.Extension()>
 	Public Sub SetEffect(e As DragEventArgs, canDrag As Boolean, Optional goodEffects As DragDropEffects = DragDropEffects.All)
 		' Any value other than None lets the drop go ahead. goodEffects defaults to All.
 		e.Effect = If(canDrag, goodEffects, DragDropEffects.None)
