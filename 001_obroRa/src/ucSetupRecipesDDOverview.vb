@@ -156,7 +156,7 @@ Public Class ucSetupRecipesDDOverview
         If errs IsNot Nothing Then
             For Each itemErrs In errs
                 For Each errClass In itemErrs.Value
-                    For Each err In errClass.Value
+                    For Each err As MotorParameters.SSErrorWithParameters In errClass.Value
                         ucStatusBar.PostMessage(Controller.EncodeError(itemErrs.Key, errClass.Key, err, -1))
                     Next
                 Next
