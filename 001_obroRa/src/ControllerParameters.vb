@@ -749,6 +749,15 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
     ''' is queued, and a code already in the queue is dropped. When the controller writes back 0,
     ''' the next queued code becomes pending.
     ''' </summary>
+    Public UserVars As New UserVariables
+
+    ''' <summary>
+    ''' Controller user variables: the index of the selected cycle parameter set.
+    ''' </summary>
+    Public Class UserVariables
+        Public UsrCycleParamsIdx As New IoVar(Of Integer)()
+    End Class
+
     ''' <summary>
     ''' The HMI change codes (PMAC_Commands.k_HMI_New_Parameters) that the motor variables post.
     ''' </summary>

@@ -440,6 +440,19 @@ Public Module Globals
         Undefined = NotPresent
     End Enum
 
+    Public LogRoot As New LogRootData
+
+    ''' <summary>
+    ''' The run log's root: the cycle parameter profile selected for it.
+    ''' </summary>
+    Public Class LogRootData
+        Public ReadOnly CycleParams As New CycleParamsLog
+
+        Public Class CycleParamsLog
+            Public Property SelectedProfile As String
+        End Class
+    End Class
+
     ''' <summary>
     ''' The controller's calibration status codes (PMAC_Commands.Calibration_Status) under the names
     ''' the alarms use.
