@@ -108,6 +108,72 @@
 
 	End Sub
 
+	''' <summary>
+	''' One panel per sequence step of the motor, holding the items its pending controller values
+	''' name: trigger, delay, move, slow velocity, boost and, without a default PID, sensitivity.
+	''' A delay, a slow velocity or a boost shows only when it differs from its default.
+	''' </summary>
+	Public Shared Function CreateSequenceSteps(Of T As {ucSetupRecipesDDSequenceStep, New})(ByVal iMotor As Integer, ByVal defaultPid As SensitivityData) As T()
+		Dim c = Globals.Controller
+		Dim steps As New List(Of T)
+		For iStep As Integer = 0 To c._ss_num_steps(iMotor).PendingUserValue - 1
+			Dim panel As New T()
+			Dim s As ucSetupRecipesDDSequenceStep = panel
+			s._motorNumber = iMotor
+			s.StepNumber = iStep
+			s._pidData = New SensitivityData(iStep, iMotor)
+
+			Dim trigger = SSE.FromStartEvent(CType(c._ss_start_event(iStep, iMotor).PendingUserValue, StepSequencer.MoveTriggerType), Globals.GlobalAiObj, c._ss_cavityPressureID(iStep, iMotor).PendingUserValue)
+			Select Case trigger
+				Case SSE.Item.None
+				Case SSE.Item.SP
+					s.AddItem(trigger, {c._ss_start_sp(iStep, iMotor)}, {c._ss_start_sp(iStep, iMotor)})
+				Case SSE.Item.Pressure, SSE.Item.Temperature
+					s.AddItem(trigger, {c._ss_cavityPressureValue(iStep, iMotor), c._ss_cavityPressureID(iStep, iMotor)}, {c._ss_cavityPressureValue(iStep, iMotor), c._ss_cavityPressureID(iStep, iMotor)})
+				Case SSE.Item.DigitalIn
+					s.AddItem(trigger, {c._ss_cavityPressureID(iStep, iMotor), c._ss_cavityPressureValue(iStep, iMotor)}, {c._ss_cavityPressureID(iStep, iMotor), c._ss_cavityPressureValue(iStep, iMotor)})
+				Case Else
+					s.AddItem(trigger)
+			End Select
+
+			If c._ss_start_delay(iStep, iMotor).PendingUserValue <> 0 Then
+				s.AddItem(SSE.Item.Timer, {c._ss_start_delay(iStep, iMotor)}, {c._ss_start_delay(iStep, iMotor)})
+			End If
+
+			Dim move = SSE.FromMovement(CType(c._ss_move_type(iStep, iMotor).PendingUserValue, StepSequencer.MoveToType))
+			If move = SSE.Item.MoveTo Then
+				s.AddItem(move, {c._ss_move_to(iStep, iMotor)}, {c._ss_move_to(iStep, iMotor)})
+			ElseIf move <> SSE.Item.None Then
+				s.AddItem(move)
+			End If
+
+			' Full speed with no switch-over is the default velocity (SetVelocityToDefault).
+			If c._ss_stage1_sop(iStep, iMotor).PendingUserValue <> 0 Then
+				s.AddItem(SSE.Item.SlowVelocity2, {c._ss_stage1_vel(iStep, iMotor), c._ss_stage1_sop(iStep, iMotor)}, {c._ss_stage1_vel(iStep, iMotor), c._ss_stage1_sop(iStep, iMotor)})
+			ElseIf c._ss_stage1_vel(iStep, iMotor).PendingUserValue < c._max_pgm_vel_Ix16.PendingUserValue Then
+				s.AddItem(SSE.Item.SlowVelocity1, {c._ss_stage1_vel(iStep, iMotor)}, {c._ss_stage1_vel(iStep, iMotor)})
+			End If
+
+			If c._ss_boost(iStep, iMotor).PendingUserValue <> 0 Then
+				s.AddItem(SSE.Item.Boost, {c._ss_boost(iStep, iMotor), c._ss_boost_delay(iStep, iMotor)}, {c._ss_boost(iStep, iMotor), c._ss_boost_delay(iStep, iMotor)})
+			End If
+
+			If defaultPid Is Nothing Then
+				If s._pidData = SensitivityData.Low Then
+					s.AddItem(SSE.Item.LowSensitivity)
+				ElseIf s._pidData = SensitivityData.Medium Then
+					s.AddItem(SSE.Item.MediumSensitivity)
+				ElseIf s._pidData = SensitivityData.High Then
+					s.AddItem(SSE.Item.HighSensitivity)
+				Else
+					s.AddItem(SSE.Item.CustomSensitivity)
+				End If
+			End If
+			steps.Add(panel)
+		Next
+		Return steps.ToArray()
+	End Function
+
 	Protected Overridable Sub OnItemAdded(ByVal e As ControlEventArgs)
 
 		LayoutPanel()
