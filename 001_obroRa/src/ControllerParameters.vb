@@ -755,7 +755,11 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
     ''' Controller user variables: the index of the selected cycle parameter set.
     ''' </summary>
     Public Class UserVariables
-        Public UsrCycleParamsIdx As New IoVar(Of Integer)()
+        Public ReadOnly UsrCycleParamsIdx As New CycleParamsIndex
+
+        Public Class CycleParamsIndex
+            Public Property UserValue As Integer
+        End Class
     End Class
 
     ''' <summary>
