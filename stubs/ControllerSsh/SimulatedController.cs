@@ -1,0 +1,104 @@
+// Part of the controller stand-in (the real controller is a device): the controller behind the SSH
+// endpoint is 002's own simulated controller, run in this process, plus the little process table
+// and clock the shell commands read.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using obroRa.Networking;
+using RALBETO.Framework.Networking;
+
+namespace ControllerSsh
+{
+    public class SimulatedController
+    {
+        // The controller-side molding-machine simulation; while it does not run, the machine makes no cycle.
+        public const string MachineSimulation = "synsim.out";
+        // The controller program that the gpascii and gather commands reach.
+        public const string ControllerProgram = "synfsave.out";
+
+        private readonly SimulatorServer _server;
+        private readonly Client _gatherKey;
+        private readonly object _lock = new object();
+        private readonly Dictionary<int, string> _processes = new Dictionary<int, string>();
+        private int _nextPid = 1000;
+        private TimeSpan _clockOffset = TimeSpan.Zero;
+
+        public SimulatedController(int simulatorPort, bool machineRunning)
+        {
+            _server = new SimulatorServer { Port = simulatorPort };
+            _server.Start();
+            // The simulator loads its machine and setup on its own thread, then attaches the machine.
+            while (_server.State == RALBETO.Framework.Threading.CoreThread.ThreadState.Starting) System.Threading.Thread.Sleep(50);
+            if (_server.State != RALBETO.Framework.Threading.CoreThread.ThreadState.Running)
+                throw new InvalidOperationException("The simulated controller did not start (imm.xml and the setup must be beside the program).");
+            System.Threading.Thread.Sleep(500);
+            _gatherKey = new Client(_server);
+            Start(ControllerProgram);
+            _server.Imm.InjectionInhibit = true;
+            if (machineRunning) Start(MachineSimulation);
+        }
+
+        public DateTime Now => DateTime.Now + _clockOffset;
+
+        public void SetClock(DateTime time)
+        {
+            _clockOffset = time - DateTime.Now;
+        }
+
+        /// <summary>One gpascii line; null when the controller rejects it.</summary>
+        public string GpAscii(string line)
+        {
+            lock (_lock) return _server.Controller.ProcessGpAsciiCommand(line);
+        }
+
+        /// <summary>The gathered samples, one space-separated line each.</summary>
+        public IEnumerable<string> Gather()
+        {
+            lock (_lock)
+            {
+                var lines = new List<string>();
+                var packet = _server.ProcessClientPacket(_gatherKey, new GatherPacket(0, GatherPacket.Command.Generate)) as GatherPacket;
+                while (packet != null && !string.IsNullOrEmpty(packet.Line))
+                {
+                    lines.Add(packet.Line);
+                    packet = _server.ProcessClientPacket(_gatherKey, new GatherPacket(0, GatherPacket.Command.GetNext)) as GatherPacket;
+                }
+                return lines;
+            }
+        }
+
+        public IList<KeyValuePair<int, string>> Processes
+        {
+            get { lock (_lock) return _processes.ToList(); }
+        }
+
+        /// <summary>Starts a program the controller has; false for any other.</summary>
+        public bool Start(string program)
+        {
+            lock (_lock)
+            {
+                if (program != MachineSimulation && program != ControllerProgram) return false;
+                _processes.Add(_nextPid++, program);
+                if (program == MachineSimulation) _server.Imm.InjectionInhibit = false;
+                return true;
+            }
+        }
+
+        /// <summary>Ends every process of the program; false when none ran.</summary>
+        public bool Kill(string program)
+        {
+            lock (_lock)
+            {
+                var pids = _processes.Where(p => p.Value == program).Select(p => p.Key).ToList();
+                pids.ForEach(pid => _processes.Remove(pid));
+                if (pids.Count > 0 && program == MachineSimulation) _server.Imm.InjectionInhibit = true;
+                return pids.Count > 0;
+            }
+        }
+
+        public void Stop()
+        {
+            _server.Stop();
+        }
+    }
+}
