@@ -21,6 +21,8 @@ namespace ControllerSsh
             string Option(string name, string value) => options.TryGetValue(name, out var given) ? given : value;
 
             var files = new ControllerFiles(Option("--root", "controller"));
+            // The simulated controller reads its machine (Simulator/imm.xml) and setup beside the program.
+            Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory;
             var controller = new SimulatedController(int.Parse(Option("--simulator-port", "12281")), options.ContainsKey("--synsim"));
             var endpoint = new SshEndpoint(controller, files, options["--user"], options["--password"]);
             var port = int.Parse(Option("--port", "22"));
