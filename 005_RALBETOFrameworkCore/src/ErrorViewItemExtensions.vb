@@ -37,6 +37,7 @@ Public Module ErrorViewItemExtensions
     ''' Expects an item with non-Nothing Text and User. Xor ignores field order, so swapped field
     ''' values give the same hash.
     ''' </summary>
+    <Runtime.CompilerServices.Extension()>
     Public Function HashCode(errorItem As HardwareAlarmBase) As Integer
 
         Dim textHash = errorItem.Text.GetHashCode

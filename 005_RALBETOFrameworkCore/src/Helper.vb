@@ -1,4 +1,5 @@
-Public Module Helper
+Namespace UI
+Partial Public Module Helper
 
     Public Function MsgWhereAmI(Optional ByVal framesToSkip As Integer = 0) As String
         ' The extra frame skips MsgWhereAmI itself, so the caller is reported.
@@ -51,3 +52,4 @@ Public Module Helper
         Return DateTime.Now.ToString("HH:mm:ss.fff") & " (" & Threading.Thread.CurrentThread.ManagedThreadId.ToString & "): "
     End Function
 End Module
+End Namespace

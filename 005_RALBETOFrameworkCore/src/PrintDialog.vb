@@ -19,7 +19,7 @@ Public Class PrintDialog
 
     Public Event CloseDialog(result As DialogResult)
 
-    Public Event Close As IOutOfWorkspace.CloseEventHandler
+    Public Event Close As IOutOfWorkspace.CloseEventHandler Implements IOutOfWorkspace.Close
 
     Public Property ConfirmationMessageText As String
     Public Property DefaultPrinterLabelText As String

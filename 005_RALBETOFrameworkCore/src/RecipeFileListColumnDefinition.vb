@@ -20,9 +20,9 @@ Public Class RecipeFileListColumnDefinition
     ''' The header is looked up through sTxt on every read. The setter drops its value, so the
     ''' header stays as given to the constructor.
     ''' </summary>
-    Public Property HeaderValue As String
+    Public Property HeaderValue As String Implements UI.ScrollableTableV2.IColumnDefinition.HeaderValue
         Get
-            Return sTxt(_header)
+            Return Language.sTxt(_header)
         End Get
         Set(value As String)
         End Set

@@ -28,7 +28,7 @@ Public Class SettingsSvc
         RaiseEvent Reloaded()
     End Sub
 
-    Default Public Property Item(id As String) As Object
+    Default Public Property Item(id As String) As Object Implements ISettingsSvc.Item
         Get
             Return _settings(id)
         End Get

@@ -16,10 +16,12 @@ Public Module TraceMasterFileInfoExt
                                                TraceMasterNameFixedSuffix(), traceMasterFileInfo.TraceMasterFileExtension)
     End Function
 
+    <Runtime.CompilerServices.Extension()>
     Public Function FullTraceMasterFilePathForVariableNamePart(settingsSvc As ISettingsSvc, traceMasterFileInfo As TraceMasterFileInfo, variableNamePart As String) As String
         Return TraceMasterFullNameFromVariablePart(settingsSvc, traceMasterFileInfo, variableNamePart)
     End Function
 
+    <Runtime.CompilerServices.Extension()>
     Public Function TraceMasterNameFixedPrefix(settingsSvc As ISettingsSvc) As String
         Return PlottingCaptureExt.TraceFileTimeStamp(settingsSvc)
     End Function

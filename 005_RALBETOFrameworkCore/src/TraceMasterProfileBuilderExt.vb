@@ -4,6 +4,7 @@ Public Module TraceMasterProfileBuilderExt
     ''' Any exception, including an incompatible capture rejected by the builder, is returned as a
     ''' failed Result carrying its message instead of propagating.
     ''' </summary>
+    <Runtime.CompilerServices.Extension()>
     Public Function MakeTraceMasterAndSave(captures As List(Of PlottingCapture),
                                            traceMasterFileInfo As TraceMasterFileInfo,
                                            settingsSvc As ISettingsSvc) As Result(Of PlottingCapture)
@@ -34,6 +35,7 @@ Public Module TraceMasterProfileBuilderExt
     ''' captures(0) is the baseline, so an empty list throws. The count below covers only the
     ''' captures after the first, so a single capture fails with noTraceF.
     ''' </summary>
+    <Runtime.CompilerServices.Extension()>
     Public Function MakeTraceMaster(captures As List(Of PlottingCapture), timeStamp As String) As PlottingCapture
 
         Dim builder = New TraceMasterBuilder(captures(0))
@@ -46,6 +48,7 @@ Public Module TraceMasterProfileBuilderExt
         Return builder.MakeMasterProfile(timeStamp)
     End Function
 
+    <Runtime.CompilerServices.Extension()>
     Public Function IsValid(capture As PlottingCapture) As Boolean
         Try
             ' ToDictionary throws on a repeated DetailedName anywhere in the capture, so False
@@ -62,6 +65,7 @@ Public Module TraceMasterProfileBuilderExt
     ''' unit, sample rate, zone count, then each baseline zone. Any exception becomes
     ''' errInTraceFile.
     ''' </summary>
+    <Runtime.CompilerServices.Extension()>
     Public Function CanBeMergedWith(baseLineCapture As PlottingCapture, testCapture As PlottingCapture) As String
 
         Try

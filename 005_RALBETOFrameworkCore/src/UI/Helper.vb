@@ -2,11 +2,12 @@ Imports System.ComponentModel
 Imports System.Windows.Forms
 
 Namespace UI
-Public Module Helper
+Partial Public Module Helper
 
     ''' <summary>
     ''' 指定したコントロールをその親コントロールの中央に置く。
     ''' </summary>
+    <Runtime.CompilerServices.Extension()>
     Sub CenterInParent(ByVal control As Control)
         If control Is Nothing OrElse control.Parent Is Nothing Then
             Return
