@@ -28,4 +28,20 @@ Public Interface IRecipeFileSystem
     Sub Rename(ByVal item As IRecipeFileListItem, ByVal name As String)
     Sub RenameActiveRecipe(ByVal name As String)
     Sub Save(ByVal name As String, ByVal content As IRecipeContent)
+    ReadOnly Property AllowCurrentDirectoryDrag As Boolean
+    ReadOnly Property AllowCurrentDirectoryDrop As Boolean
+    ReadOnly Property CanCreateDirectory As Boolean
+    ReadOnly Property CanNavigateUp As Boolean
+    ReadOnly Property ColumnDefinitions As UI.ScrollableTableV2.IColumnDefinition()
+    ReadOnly Property CurrentDirectory As String
+    ReadOnly Property CurrentDirectoryName As String
+    ReadOnly Property DeleteDirectoryPrompt As String
+    ReadOnly Property IsActiveSystem As Boolean
+    ReadOnly Property IsAvailable As Boolean
+    ReadOnly Property IsPermanent As Boolean
+    ReadOnly Property MountInstructions As String
+    ReadOnly Property NeedsMountInstructions As Boolean
+    ReadOnly Property ShowButtonText As String
+    Event AvailabilityChanged As EventHandler
+    Event ContentsChanged As EventHandler
 End Interface

@@ -9,8 +9,8 @@ Imports RALBETO.Framework.Core.UI
 Public MustInherit Class RecipeFileSystem
   Implements IRecipeFileSystem
 
-  Public Event AvailabilityChanged As EventHandler
-  Public Event ContentsChanged As EventHandler
+  Public Event AvailabilityChanged As EventHandler Implements IRecipeFileSystem.AvailabilityChanged
+  Public Event ContentsChanged As EventHandler Implements IRecipeFileSystem.ContentsChanged
 
   ''' <summary>
   ''' Number of coming OnContentChanged calls to swallow. Lets a compound operation raise
@@ -18,33 +18,33 @@ Public MustInherit Class RecipeFileSystem
   ''' </summary>
   Private _contentChangedLock As Integer = 0
 
-  Public MustOverride ReadOnly Property AllowCurrentDirectoryDrag As Boolean
+  Public MustOverride ReadOnly Property AllowCurrentDirectoryDrag As Boolean Implements IRecipeFileSystem.AllowCurrentDirectoryDrag
 
-  Public MustOverride ReadOnly Property AllowCurrentDirectoryDrop As Boolean
+  Public MustOverride ReadOnly Property AllowCurrentDirectoryDrop As Boolean Implements IRecipeFileSystem.AllowCurrentDirectoryDrop
 
-  Public MustOverride ReadOnly Property ColumnDefinitions As ScrollableTableV2.IColumnDefinition()
+  Public MustOverride ReadOnly Property ColumnDefinitions As ScrollableTableV2.IColumnDefinition() Implements IRecipeFileSystem.ColumnDefinitions
 
-  Public MustOverride ReadOnly Property CurrentDirectory As String
+  Public MustOverride ReadOnly Property CurrentDirectory As String Implements IRecipeFileSystem.CurrentDirectory
 
-  Public MustOverride ReadOnly Property CurrentDirectoryName As String
+  Public MustOverride ReadOnly Property CurrentDirectoryName As String Implements IRecipeFileSystem.CurrentDirectoryName
 
-  Public MustOverride ReadOnly Property CanCreateDirectory As Boolean
+  Public MustOverride ReadOnly Property CanCreateDirectory As Boolean Implements IRecipeFileSystem.CanCreateDirectory
 
-  Public MustOverride ReadOnly Property CanNavigateUp As Boolean
+  Public MustOverride ReadOnly Property CanNavigateUp As Boolean Implements IRecipeFileSystem.CanNavigateUp
 
-  Public MustOverride ReadOnly Property DeleteDirectoryPrompt As String
+  Public MustOverride ReadOnly Property DeleteDirectoryPrompt As String Implements IRecipeFileSystem.DeleteDirectoryPrompt
 
-  Public MustOverride ReadOnly Property IsActiveSystem As Boolean
+  Public MustOverride ReadOnly Property IsActiveSystem As Boolean Implements IRecipeFileSystem.IsActiveSystem
 
-  Public MustOverride ReadOnly Property IsAvailable As Boolean
+  Public MustOverride ReadOnly Property IsAvailable As Boolean Implements IRecipeFileSystem.IsAvailable
 
-  Public MustOverride ReadOnly Property IsPermanent As Boolean
+  Public MustOverride ReadOnly Property IsPermanent As Boolean Implements IRecipeFileSystem.IsPermanent
 
-  Public MustOverride ReadOnly Property NeedsMountInstructions As Boolean
+  Public MustOverride ReadOnly Property NeedsMountInstructions As Boolean Implements IRecipeFileSystem.NeedsMountInstructions
 
-  Public MustOverride ReadOnly Property ShowButtonText As String
+  Public MustOverride ReadOnly Property ShowButtonText As String Implements IRecipeFileSystem.ShowButtonText
 
-  Public Overridable ReadOnly Property MountInstructions As String
+  Public Overridable ReadOnly Property MountInstructions As String Implements IRecipeFileSystem.MountInstructions
     Get
       Return String.Empty
     End Get
