@@ -4,6 +4,15 @@ Public Enum Action
     Programmatic
 End Enum
 Public Delegate Sub ActionEventHandler(sender As Object, e As ActionEventArgs)
+Public Class ActionEventArgs
+    Inherits EventArgs
+
+    Public Sub New(action As Action)
+        Me.Action = action
+    End Sub
+
+    Public ReadOnly Property Action As Action
+End Class
 Public Enum AnnotationEnabled
     ''' <summary>
     ''' Disabled is -1, not 0, so an unset field of this type reads as Enabled.
@@ -27,6 +36,10 @@ Public Enum AxisMode
     StripChart
     AutoScaleVisibleLoose
     AutoScaleVisibleExact
+    DoubleAxis
+    ByRange
+    InspectMagnify
+    User
 End Enum
 Public Enum Border
     None
@@ -47,12 +60,16 @@ Public Enum CursorSnapMode
     Floating
     NearestPoint
     ToPlot
+    Free
+    Plot
+    ClosestX
 End Enum
 Public Enum FormatStringMode
     Numeric
     DateTime
     Engineering
     ElapsedTime
+    Auto
 End Enum
 Public Enum GraphDefaultInteractionMode
     None
@@ -64,6 +81,7 @@ Public Enum GraphDefaultInteractionMode
     PanX
     PanY
     PanXY
+    Pointer
 End Enum
 Public Enum LineStep
     None
@@ -79,6 +97,11 @@ Public Enum LineStyle
     Dot
     None
     Solid
+    Highlight
+    Reference
+    Invisible
+    Empty
+    DottedWidthAdjusted
 End Enum
 Public Enum PlotFillMode
     None
@@ -87,6 +110,7 @@ Public Enum PlotFillMode
     FillAndLines
     Bins
     FillAndBins
+    PolygonLeftToRight
 End Enum
 Public Enum ScaleInteractionMode
     None
@@ -96,6 +120,8 @@ Public Enum XYCursorLabelDisplay
     ShowX
     ShowY
     ShowXY
+    None
+    Graduation
 End Enum
 Public Enum YAxisPosition
     Left = 1

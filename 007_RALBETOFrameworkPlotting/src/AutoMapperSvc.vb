@@ -106,6 +106,10 @@ Public Class AutoMapperSvc
             Case LineStyle.None
                 ' None and NotSet map to each other, so they round-trip.
                 Return ChartDashStyle.NotSet
+            Case LineStyle.Invisible, LineStyle.Empty
+                Return ChartDashStyle.NotSet
+            Case LineStyle.DottedWidthAdjusted
+                Return ChartDashStyle.Dot
             Case LineStyle.Solid
                 Return ChartDashStyle.Solid
         End Select

@@ -105,7 +105,7 @@ Partial Public Class Plot
 
         _chartTitleFont = New Font(Font, FontStyle.Regular)
 
-        _overlayManager = New OverlayManager(0, _TIME_AXIS_SERIES)
+        _overlayManager = New OverlayManager(0, {_TIME_AXIS_SERIES})
 
     End Sub
 
@@ -930,6 +930,9 @@ Partial Public Class Plot
             Return
         End If
 
+        For Each s In ChartMain.Series.Where(Function(c) c.Name = name OrElse c.Name = String.Format("CursorSeries_{0}", name)).ToList()
+            ChartMain.Series.Remove(s)
+        Next
     End Sub
 
     Public Sub SetVisibility(name As String, visibility As Boolean)

@@ -1,3 +1,4 @@
+Imports System.Runtime.CompilerServices
 Imports System.Windows.Forms.DataVisualization.Charting
 
 Public Module PlotExtensions
@@ -10,6 +11,7 @@ Public Module PlotExtensions
     ''' Likewise, CustomPropertiesExtended is applied after CustomProperties and wins if they
     ''' disagree.
     ''' </summary>
+    <Extension()>
     Public Function Clone(ByVal plotSeries As Series) As Series
         Return New Series With { _
                             .AxisLabel = plotSeries.AxisLabel, _

@@ -533,7 +533,7 @@ Partial Public Class WaveformGraph
 	<Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
 	Public ReadOnly Property State() As String
 		Get
-			Dim s = New Text.StringBuilder()
+			Dim s = New System.Text.StringBuilder()
 			' The text starts with a line break so that it begins on a fresh line when appended to
 			' a log.
 			s.AppendLine(String.Format("{0}Graph '{1}' state:", vbCrLf, Me.GetType.Name))

@@ -39,8 +39,8 @@ Public Class XYAnnotationCollection
     ''' Enumerates collection twice, so it must yield the same items both times.
     ''' </summary>
     Public Shadows Sub AddRange(collection As IEnumerable(Of XYAnnotation))
-        For Each item In collection
-            item.Graph = Graph
+        For Each entry In collection
+            entry.Graph = Graph
         Next
 
         MyBase.AddRange(collection)

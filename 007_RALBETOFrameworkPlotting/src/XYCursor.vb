@@ -101,8 +101,8 @@ Public Class XYCursorCollection
     ''' Enumerates collection twice, so it must yield the same items both times.
     ''' </summary>
     Public Shadows Sub AddRange(collection As IEnumerable(Of XYCursor))
-        For Each item In collection
-            item.Graph = Graph
+        For Each entry In collection
+            entry.Graph = Graph
         Next
 
         MyBase.AddRange(collection)

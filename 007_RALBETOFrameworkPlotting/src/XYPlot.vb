@@ -145,11 +145,9 @@ Public MustInherit Class XYPlot
                 Graph.Plot.MultiYAxisRange = _xAxis.Range
                 Graph.Plot.PlotMode = _xAxis.Mode
 
-                ' Strip-chart length is pushed only in StripChart mode here, while
-                ' XAxis.StripChartCount pushes it in any mode.
-                If _xAxis.Mode = AxisMode.StripChart Then
-                    Graph.Plot.MultiYAxisMaximumNumberOfPoints = _xAxis.StripChartCount
-                End If
+                ' Strip-chart length is pushed in any mode, as XAxis.StripChartCount does, because
+                ' filled (area) plots trim by it whatever the mode.
+                Graph.Plot.MultiYAxisMaximumNumberOfPoints = _xAxis.StripChartCount
             End If
         End Set
     End Property
