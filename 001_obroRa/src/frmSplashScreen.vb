@@ -584,13 +584,13 @@ Public Class frmSplashScreen
                                                    Select Case updaterResult
                                                        Case FirmwareUpdateMode.None
                                                            frm = New frmLogin
-                                                       Case FirmwareUpdateMode.InstallationCompleted
+                                                       Case FirmwareUpdateMode.Updating
                                                            'Close Splash Screen and returns FirmwareUpdateRequired
                                                            updaterHelpers.ApplicationExit()
                                                            Return
-                                                       Case FirmwareUpdateMode.InstallationFailed
+                                                       Case FirmwareUpdateMode.IgnoreOnce
                                                            frm = New frmLogin
-                                                       Case FirmwareUpdateMode.FirmwareLocked
+                                                       Case FirmwareUpdateMode.IgnoreForever
                                                            Controller.FirmwareLocked.PendingIoValue = True
                                                            frm = New frmLogin
                                                    End Select

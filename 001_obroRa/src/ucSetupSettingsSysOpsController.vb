@@ -224,10 +224,10 @@ Public Class ucSetupSettingsSysOpsController
         Dim result As DialogResult = MessageBox.Show(message, MessageBoxButtons.YesNo)
         If result = System.Windows.Forms.DialogResult.Yes Then
             ' The firmware lock is released before the updater starts. It is set again only when
-            ' the updater reports FirmwareWillUpdate.
+            ' the updater reports IgnoreForever.
             Globals.Controller.FirmwareLocked.PendingIoValue = False
             ' The parent stays hidden while the updater runs. It is shown again for every reported
-            ' mode except CancelUpdate.
+            ' mode except Updating.
             _DisplayParent(False)
             Dim updaterHelper As UpdaterHelpers = New UpdaterHelpers
             updaterHelper.StartUpdaterProcess(Me, New Action(Of Object, DataReceivedEventArgs, RALBETO.Framework.Core.FirmwareUpdateMode)(
@@ -238,20 +238,20 @@ Public Class ucSetupSettingsSysOpsController
                         ' Each remaining line must name a FirmwareUpdateMode; any other text makes
                         ' Enum.Parse throw.
                         Select Case DirectCast([Enum].Parse(GetType(RALBETO.Framework.Core.FirmwareUpdateMode), updaterData.Data), FirmwareUpdateMode)
-                            Case FirmwareUpdateMode.NeedsFirmwareUpdate
+                            Case FirmwareUpdateMode.None
                                 ' here we are confirm user need to update
-                            Case FirmwareUpdateMode.FirmwareUptoDate
+                            Case FirmwareUpdateMode.Updated
                                 _DisplayParent(True)
                                 Return
-                            Case FirmwareUpdateMode.FirmwareWillNotUpdate
+                            Case FirmwareUpdateMode.IgnoreOnce
                                 'no do nothing
-                            Case FirmwareUpdateMode.CancelUpdate
+                            Case FirmwareUpdateMode.Updating
 
-                                ' Cancelling exits the application, so the parent is not shown
+                                ' Updating exits the application, so the parent is not shown
                                 ' again.
                                 updaterHelper.ApplicationExit()
                                 Return
-                            Case FirmwareUpdateMode.FirmwareWillUpdate
+                            Case FirmwareUpdateMode.IgnoreForever
                                 Globals.Controller.FirmwareLocked.PendingIoValue = True
                         End Select
                         _DisplayParent(True)

@@ -6,6 +6,13 @@ Public Class AppBootstrapper
 
 #Region "Constructor"
 
+    ''' <summary>
+    ''' Offline, without settings, into Splat's global locator: what the updater's MainForm needs.
+    ''' </summary>
+    Public Sub New()
+        Me.New(True, Nothing, Nothing)
+    End Sub
+
     Public Sub New(ByVal isOffline As Boolean, ByVal offlineSettings As ApplicationSettingsBase, ByVal onlineSettings As ApplicationSettingsBase, Optional dependencyResolver As IMutableDependencyResolver = Nothing)
         ' Without a resolver, registrations go into Splat's global locator.
         dependencyResolver = If(dependencyResolver, Locator.CurrentMutable)

@@ -170,12 +170,12 @@ Public Class MainForm
     ''' Ignoring closes the form without relaunching the caller. Only OK restarts it.
     ''' </summary>
     Private Sub IgnoreOnceButton_Click(sender As Object, e As EventArgs) Handles IgnoreOnceButton.Click
-        _Status(FirmwareUpdateMode.Ignored)
+        _Status(FirmwareUpdateMode.IgnoreOnce)
         Close()
     End Sub
 
     Private Sub IgnoreForeverButton_Click(sender As Object, e As EventArgs) Handles IgnoreForeverButton.Click
-        _Status(FirmwareUpdateMode.IgnoredForever)
+        _Status(FirmwareUpdateMode.IgnoreForever)
         Close()
     End Sub
 
