@@ -135,8 +135,11 @@ Public Class MainForm
                     .ReportsPath = System.IO.Path.Combine(basePath, "Reports"),
                     .TracesPath = System.IO.Path.Combine(basePath, "Traces"),
                     .TraceMasterPath = System.IO.Path.Combine(basePath, "TraceMaster"),
-                    .CurrentRecipe = "RecipieName"
+                    .CurrentRecipe = "RecipieName",
+                    .Language = CType(My.Settings.Language, LangIndex)
                 }
+                _traceMasterFileInfo = TraceMasterFileInfo.Initialize()
+                _traceMasterFileInfo.CurrentRecipieName = _appFactoryOptions.CurrentRecipe
                 _SaveSettings()
             End If
             _appEnv.ReportsPath = _appFactoryOptions.ReportsPath
@@ -345,6 +348,7 @@ Public Class MainForm
         _plotOptionsForm.Size = Me.Size
         _plotOptionsForm.DisplayLanguageOption = (Me.Tag Is Nothing)
         _plotOptionsForm.ShowDialog(Me)
+        _UpdateI18N()
     End Sub
 
     Private Sub _UpdateScroll()
@@ -774,6 +778,62 @@ Public Class MainForm
         _mainGraph.YAxes.AddRange({_positionAxis, _velocityAxis, _followingErrorAxis,
                                   _screwPositionAxis, _pressureAxis, _currentAxis, _startOfInjectionAxis})
     End Sub
+
+    ''' <summary>
+    ''' Draws one zone on a new graph: each allowed trace of the zone runs from its start offset at
+    ''' its sample rate on the axis of its name, and the axes get their ranges and options. Zoom,
+    ''' pan and inspect carry over from the graph it replaces.
+    ''' </summary>
+    Private Sub _Plot(zone As Integer)
+        _currentZoneNumber = zone
+        _UpdateScroll()
+        _InitializeGraph()
+        _InitializeAxes()
+        _RefreshTraces()
+
+        Dim injectionAssignment = (From c In _plottingCaptures From z In c.Zones
+                                   Where z.ZoneNumber = zone Select z.MotorNumber).FirstOrDefault()
+        Dim traces = _plottingTraces.Where(Function(t) PlotHelpers.AllowPlotThisPlot(t, injectionAssignment)).ToArray()
+        _mainGraph.Plots.AddRange(traces.Select(Function(t) CType(t.Plot, WaveformPlot)).ToArray())
+        For Each trace In traces
+            trace.Plot.XAxis = _timeAxis
+            trace.Plot.YAxis = _GetAxis(trace.Name)
+            trace.Plot.PlotY(_Convert(trace.Values, trace.Units), trace.StartOffset, trace.SampleRate * _sampleInterval)
+        Next
+
+        Dim pressureUnit = _pressureUnitsFromConfig.ToString
+        Dim pressureTrace = If(_plottingTraces.Any(Function(t) t.Name = "Pressure Profile"), "Pressure Profile", "Analog Input")
+        _timeAxis.Range = New Range(CDbl(_settingsSvc("ScaleTimeMinimum")), _GetTimeScale())
+        _positionAxis.Range = If(CBool(_settingsSvc("ScalePositionDefault")), _GetRange(_plottingTraces, "Position"),
+                                 _GetRange(_plottingTraces, "Position", "ScalePositionCustom"))
+        _velocityAxis.Range = _GetRange(_plottingTraces, "Velocity", "ScaleVelocity")
+        _followingErrorAxis.Range = _GetRange(_plottingTraces, "Following Error", "ScaleFollowingError")
+        _screwPositionAxis.Range = _GetRange(_plottingTraces, $"Screw Position {If(injectionAssignment = 2, 2, 1)}", "ScaleScrewPosition")
+        _pressureAxis.Range = _GetRange(_plottingTraces, pressureTrace, "ScalePressure", pressureUnit)
+        _currentAxis.Range = _GetRange(_plottingTraces, "Current", "ScaleCurrent")
+        _startOfInjectionAxis.Range = New Range(0, 1)
+
+        _ApplyOptions(injectionAssignment)
+        _SetDefaultPlotStyles(zone)
+        _HighlightFile(zone)
+
+        _mainGraph.Zoomable = ZoomButton.AlwaysHighlight
+        _mainGraph.Pan = PanButton.AlwaysHighlight
+        _mainGraph.DisplayCursor = InspectButton.AlwaysHighlight
+        _mainGraph.ZoomPan(_scrollPosition, _scrollSize)
+    End Sub
+
+    Private Function _GetAxis(traceName As String) As YAxis
+        Select Case traceName
+            Case "Position" : Return _positionAxis
+            Case "Velocity" : Return _velocityAxis
+            Case "Following Error" : Return _followingErrorAxis
+            Case "Current" : Return _currentAxis
+            Case "Screw Position 1", "Screw Position 2" : Return _screwPositionAxis
+            Case "Pressure Profile", "Analog Input" : Return _pressureAxis
+            Case Else : Return _startOfInjectionAxis
+        End Select
+    End Function
 #End Region
 
 #Region "Plot Options"

@@ -14,7 +14,7 @@ Public Class PlotFileParser
         If FileInfo.Length = 0 Then
             Throw New Exception(LanguageI18N.I18N_InvalidSampleFileNoContent)
         End If
-        Dim Capture = DataSerializer.Read(Of PlottingCapture)(filePath)
+        Dim Capture = DataSerializer.Read(Of PlottingCapture)(filePath, DataSerializerType.Json)
 
         ' Only traces that hold values get a WaveformPlot, with colour, width and style looked up
         ' by trace name.

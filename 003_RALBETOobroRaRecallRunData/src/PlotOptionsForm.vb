@@ -22,6 +22,14 @@ Public Class PlotOptionsForm
                                                                  RaiseEvent CloseDialog(result)
                                                                  Close()
                                                              End Sub
+        ' The language button opens the language choice; Done keeps the language in the settings.
+        AddHandler Me.RecallTracesPlotOptions1.Controls.Find("LanguageButton", True).First().Click,
+            Sub()
+                Using languageForm As New LanguageOptionsForm With {.Location = Location, .Size = Size}
+                    languageForm.ShowDialog(Me)
+                End Using
+                Splat.Locator.Current.GetService(Of ISettingsSvc)()("Language") = CInt(Language.ActiveLanguage)
+            End Sub
     End Sub
     ''' <summary>
     ''' Passes straight through to the inner control; the designer sets it to False.

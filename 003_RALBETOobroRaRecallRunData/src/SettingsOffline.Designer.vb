@@ -43,7 +43,7 @@ Friend NotInheritable Class SettingsOffline
     
     <Global.System.Configuration.UserScopedSettingAttribute(),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-     Global.System.Configuration.DefaultSettingValueAttribute(".txt")>  _
+     Global.System.Configuration.DefaultSettingValueAttribute(".json")>  _
     Public Property ValidFileTypes() As String
         Get
             Return CType(Me("ValidFileTypes"),String)
@@ -523,6 +523,54 @@ Friend NotInheritable Class SettingsOffline
         End Get
         Set
             Me("FilterByFilesCreatedTodayOnly") = value
+        End Set
+    End Property
+    
+    <Global.System.Configuration.UserScopedSettingAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+    Public Property DisplayCurrent() As Boolean
+        Get
+            Return CType(Me("DisplayCurrent"),Boolean)
+        End Get
+        Set
+            Me("DisplayCurrent") = value
+        End Set
+    End Property
+    
+    <Global.System.Configuration.UserScopedSettingAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+    Public Property DisplayOptionalAi() As Boolean
+        Get
+            Return CType(Me("DisplayOptionalAi"),Boolean)
+        End Get
+        Set
+            Me("DisplayOptionalAi") = value
+        End Set
+    End Property
+    
+    <Global.System.Configuration.UserScopedSettingAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Configuration.DefaultSettingValueAttribute("-10.001")>  _
+    Public Property ScaleCurrentMinimum() As Double
+        Get
+            Return CType(Me("ScaleCurrentMinimum"),Double)
+        End Get
+        Set
+            Me("ScaleCurrentMinimum") = value
+        End Set
+    End Property
+    
+    <Global.System.Configuration.UserScopedSettingAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Configuration.DefaultSettingValueAttribute("10.001")>  _
+    Public Property ScaleCurrentMaximum() As Double
+        Get
+            Return CType(Me("ScaleCurrentMaximum"),Double)
+        End Get
+        Set
+            Me("ScaleCurrentMaximum") = value
         End Set
     End Property
 End Class
