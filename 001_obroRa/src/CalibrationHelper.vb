@@ -224,7 +224,7 @@ Public Module CalibrationHelper
     Public Function CreateMotorWizardSteps(Optional SkipSteps As WizardForm.WizardStep() = Nothing) As WizardStepRun
         Dim estopStep As WizardForm.WizardStep = New WizardForm.WizardStep(Of ucWizMessageBox)
         Dim safetyGateStep As WizardForm.WizardStep = New WizardForm.WizardStep(Of ucWizCheckEstopSafetyGate)
-        Dim homeGate As WizardForm.WizardStep = New WizardForm.WizardStep(Of ucHomingWizardHomeEGatePlus)
+        Dim homeGate As WizardForm.WizardStep = New WizardForm.WizardStep(Of ucWizardhGateCalibration)
 
         estopStep.NextSteps = {safetyGateStep, homeGate}
         estopStep.GetNextStepFunction = Function()

@@ -5,4 +5,5 @@ Public Interface IStandardActuatorDefinitionsSvc
     ''' NextId has no setter here, so callers cannot assign it through this interface.
     ''' </summary>
     ReadOnly Property NextId As Integer
+    Default ReadOnly Property Item(id As Integer) As StandardActuatorDefinition
 End Interface
