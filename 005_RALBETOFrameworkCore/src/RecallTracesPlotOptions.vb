@@ -56,7 +56,7 @@ Public Class RecallTracesPlotOptions
 		' Any control whose Name starts with "Scale" is switched, including the group header, the
 		' row labels and the images-per-row input, so renaming a control changes whether auto
 		' scale disables it.
-		Dim c = From child In GetChildren(Me) Where child.Name.StartsWith("Scale")
+		Dim c = From child In ControlsHelpers.GetChildren(Me) Where child.Name.StartsWith("Scale")
 		For Each child In c
 			child.Enabled = enable
 		Next
@@ -113,13 +113,13 @@ Public Class RecallTracesPlotOptions
 	Private Sub _UpdateUiValues()
 		' Each control's Name is used as its settings key, so a renamed control reads and writes a
 		' different setting.
-		For Each btn As OptionButton In GetChildren(Of OptionButton)(Me)
+		For Each btn As OptionButton In ControlsHelpers.GetChildren(Of OptionButton)(Me)
 			btn.Checked = _settingsSvc(btn.Name)
 		Next
-		For Each btn As UI.CheckBox In GetChildren(Of UI.CheckBox)(Me)
+		For Each btn As UI.CheckBox In ControlsHelpers.GetChildren(Of UI.CheckBox)(Me)
 			btn.Checked = _settingsSvc(btn.Name)
 		Next
-		For Each NumInput As ucSTDNumericInput In GetChildren(Of ucSTDNumericInput)(Me)
+		For Each NumInput As ucSTDNumericInput In ControlsHelpers.GetChildren(Of ucSTDNumericInput)(Me)
 			' A Double is shown with the input's DecimalPlaces, so 10 with 3 places shows as
 			' "10.000"; other types are shown as they are. A Nothing setting would throw on
 			' GetType.
