@@ -142,12 +142,12 @@ Public Module SSE
                     Return Item.Pressure
                 Else
                     ' The unit set on the cavity pressure input decides between Pressure and
-                    ' Temperature. UNDEFINED gives no trigger, and any other unit throws.
+                    ' Temperature. NotUsed gives no trigger, and any other unit throws.
                     Dim index As Integer = aiObj.GetAnalogIndexFromID(cavityPressureID)
-                    Select Case CType(aiObj._Type(index).PendingUserValue, AiObject.eUnits)
-                        Case AiObject.eUnits.UNDEFINED : Return Item.None
-                        Case AiObject.eUnits.Pressure : Return Item.Pressure
-                        Case AiObject.eUnits.Temperature : Return Item.Temperature
+                    Select Case CType(aiObj._Type(index).PendingUserValue, AiObject.AiType)
+                        Case AiObject.AiType.NotUsed : Return Item.None
+                        Case AiObject.AiType.Pressure : Return Item.Pressure
+                        Case AiObject.AiType.Temperature : Return Item.Temperature
                         Case Else : Throw New NotImplementedException
                     End Select
                 End If
@@ -175,10 +175,10 @@ Public Module SSE
             Case Item.Pressure
                 ' With no active setup, Pressure and SOP are reported as allowed.
                 If Globals.gActiveSetup Is Nothing Then Return True
-                Return Globals.Controller.Capabilities.HasAnalogInputDefined.PendingValue And (Globals.Controller.UseAi.PendingUserValue Or Globals.Controller.Capabilities.HasMotorAnalogInput.PendingValue)
+                Return Globals.Controller.Capabilities.HasAnalogInputDefined(ValueSelector.PendingValue) And (Globals.Controller.UseAi.PendingUserValue Or Globals.Controller.Capabilities.HasMotorAnalogInput(ValueSelector.PendingValue))
 
             Case Item.DigitalIn
-                Return Globals.Controller.Capabilities.SupportsDigitalInput.PendingValue And Globals.Controller.UseXdi.PendingUserValue
+                Return Globals.Controller.Capabilities.SupportsDigitalInput(ValueSelector.PendingValue) And Globals.Controller.UseXdi.PendingUserValue
 
             Case Item.Temperature
                 Return If(Globals.GlobalAiObj IsNot Nothing, Globals.GlobalAiObj.HasTemperature, False)
@@ -189,12 +189,12 @@ Public Module SSE
                 If Not iMotor = -1 Then
                     ' A zone value other than 1 is checked against SOP2 and injection 2.
                     If Globals.Controller._ZoneAssignment(iMotor).PendingUserValue = 1 Then
-                        Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = PMacDeviceServer.AdditionalIMMSignalTypeEnum.eSOP1toPMac)
+                        Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = eAddIMMSignalType.SOP_Only)
                     Else
-                        Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = PMacDeviceServer.AdditionalIMMSignalTypeEnum.eSOP2toPMac) And Globals.Controller.inj_2_enabled.PendingUserValue
+                        Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = eAddIMMSignalType.SOP_Stage_1) And Globals.Controller.inj_2_enabled.PendingUserValue
                     End If
                 Else
-                    Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = PMacDeviceServer.AdditionalIMMSignalTypeEnum.eSOP1toPMac) Or (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = PMacDeviceServer.AdditionalIMMSignalTypeEnum.eSOP2toPMac)
+                    Return (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = eAddIMMSignalType.SOP_Only) Or (Globals.gActiveSetup.AdditionalIMMSignalType.PendingUserValue = eAddIMMSignalType.SOP_Stage_1)
                 End If
 
             Case Item.SP, Item.Pre_Set1, Item.Pre_Set2, Item.Pre_Set3, Item.Pre_Set4, Item.Pre_Set5
@@ -206,29 +206,29 @@ Public Module SSE
                 Else
                     ' For all motors, injection 1 counts only when every motor is assigned to it,
                     ' while injection 2 needs at least one.
-                    Return (Globals.Imm._ScrewData(0).AnalogInputInstalled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj1.Count = Globals.giNumMotors)) Or (Globals.Imm._ScrewData(1).AnalogInputInstalled.PendingUserValue And Globals.Controller.inj_2_enabled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj2.Count > 0))
+                    Return (Globals.Imm._ScrewData(0).AnalogInputInstalled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj(1).Count = Globals.giNumMotors)) Or (Globals.Imm._ScrewData(1).AnalogInputInstalled.PendingUserValue And Globals.Controller.inj_2_enabled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj(2).Count > 0))
                 End If
 
             Case Item.SOI, Item.EOI
                 If Not iMotor = -1 Then
                     Return (Globals.Controller._ZoneAssignment(iMotor).PendingUserValue = 1) Or (Globals.Controller.inj_2_enabled.PendingUserValue And Globals.Controller._ZoneAssignment(iMotor).PendingUserValue = 2)
                 Else
-                    Return (Globals.Controller.ZoneAssignmentToInj1.Count = Globals.giNumMotors) Or (Globals.Controller.inj_2_enabled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj2.Count > 0))
+                    Return (Globals.Controller.ZoneAssignmentToInj(1).Count = Globals.giNumMotors) Or (Globals.Controller.inj_2_enabled.PendingUserValue And (Globals.Controller.ZoneAssignmentToInj(2).Count > 0))
                 End If
 
             Case Item.LowSensitivity, Item.MediumSensitivity, Item.HighSensitivity, Item.CustomSensitivity
-                Return Globals.Controller.Capabilities.UsesPID.PendingValue
+                Return Globals.Controller.Capabilities.UsesPID(ValueSelector.PendingValue)
 
             Case Item.PreProfile
                 ' PreProfile and Boost read LiveValue, where the other capability checks read
                 ' PendingValue.
-                Return Globals.Controller.Capabilities.SupportsPressureProfiling.LiveValue
+                Return Globals.Controller.Capabilities.SupportsPressureProfiling(ValueSelector.LiveValue)
 
             Case Item.Boost
-                Return Globals.Controller.Capabilities.SupportsBoost.LiveValue
+                Return Globals.Controller.Capabilities.SupportsBoost(ValueSelector.LiveValue)
 
             Case Item.FullFlow
-                Return Globals.Controller.Capabilities.HasFullFlowPosition.PendingValue
+                Return Globals.Controller.Capabilities.HasFullFlowPosition(ValueSelector.PendingValue)
 
             Case Else
                 ' Items with no rule here, such as Timer and MoveTo, are always allowed.

@@ -224,7 +224,7 @@ Public Class frmSplashScreen
                     'namespace. If enabled => the initial recipe files will be intially loaded.
                     'Otherwise, the recipes are disabled.
                     RFS = True
-                    UserFunction.UseNewRecipeManager = True
+                    RALBETO.Framework.Core.UI.UserFunction.UseNewRecipeManager = True
                 Case "\T"
                     UseThermal = True
             End Select
@@ -584,13 +584,13 @@ Public Class frmSplashScreen
                                                    Select Case updaterResult
                                                        Case FirmwareUpdateMode.None
                                                            frm = New frmLogin
-                                                       Case FirmwareUpdateMode.InstallationCompleted
+                                                       Case FirmwareUpdateMode.Updating
                                                            'Close Splash Screen and returns FirmwareUpdateRequired
                                                            updaterHelpers.ApplicationExit()
                                                            Return
-                                                       Case FirmwareUpdateMode.InstallationFailed
+                                                       Case FirmwareUpdateMode.IgnoreOnce
                                                            frm = New frmLogin
-                                                       Case FirmwareUpdateMode.FirmwareLocked
+                                                       Case FirmwareUpdateMode.IgnoreForever
                                                            Controller.FirmwareLocked.PendingIoValue = True
                                                            frm = New frmLogin
                                                    End Select
