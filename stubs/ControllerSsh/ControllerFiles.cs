@@ -17,11 +17,11 @@ namespace ControllerSsh
 
         public string Root { get; }
 
-        /// <summary>The controller path in canonical form: absolute, no "." or "..".</summary>
-        public static string Canonical(string path)
+        /// <summary>The controller path in canonical form: absolute, no "." or ".."; relative ones start at cwd.</summary>
+        public static string Canonical(string path, string cwd = Home)
         {
             if (string.IsNullOrEmpty(path)) path = ".";
-            if (!path.StartsWith("/")) path = Home + "/" + path;
+            if (!path.StartsWith("/")) path = cwd + "/" + path;
             var parts = new System.Collections.Generic.List<string>();
             foreach (var part in path.Split(new[] { '/' }, StringSplitOptions.RemoveEmptyEntries))
             {

@@ -18,6 +18,8 @@ namespace ControllerSsh
         private readonly SimulatedController _controller;
         private readonly ControllerFiles _files;
         private readonly string _user;
+        private string _cwd = ControllerFiles.Home;
+        private int? _exit;
 
         public ControllerShell(SimulatedController controller, ControllerFiles files, string user)
         {
@@ -31,11 +33,28 @@ namespace ControllerSsh
         /// <summary>Runs one command line; returns its exit status, or Exit when the session is to end.</summary>
         public int Run(string line, TextWriter output)
         {
+            return RunList(line, output, new string[0]);
+        }
+
+        /// <summary>A line of commands joined by &amp;&amp; and ||; args are a script's $1, $2, ….</summary>
+        private int RunList(string line, TextWriter output, IList<string> args)
+        {
             line = line.Trim();
             if (line.StartsWith("(") && line.EndsWith(")")) line = line.Substring(1, line.Length - 2).Trim();
-            if (line.Length == 0) return 0;
+            if (line.Length == 0 || line.StartsWith("#")) return 0;
             line = Regex.Replace(line, @"\$\(pgrep (\S+)\)", m => string.Join(" ", Pids(m.Groups[1].Value)));
+            line = Regex.Replace(line, @"\$(\d|@)", m => m.Groups[1].Value == "@" ? string.Join(" ", args) :
+                int.Parse(m.Groups[1].Value) - 1 < args.Count && m.Groups[1].Value != "0" ? args[int.Parse(m.Groups[1].Value) - 1] : string.Empty);
 
+            var parts = Regex.Split(line, @"(&&|\|\|)(?=(?:[^'""]*['""][^'""]*['""])*[^'""]*$)");
+            var status = RunPipeline(parts[0], output);
+            for (int i = 1; i + 1 < parts.Length && status != Exit && _exit == null; i += 2)
+                if ((parts[i] == "&&") == (status == 0)) status = RunPipeline(parts[i + 1], output);
+            return status;
+        }
+
+        private int RunPipeline(string line, TextWriter output)
+        {
             var pipeline = line.Split('|').Select(p => p.Trim()).ToArray();
             if (pipeline.Length == 2 && pipeline[1].StartsWith("grep "))
             {
@@ -46,7 +65,7 @@ namespace ControllerSsh
                     output.WriteLine(l);
                 return 0;
             }
-            return Run(line, output, pipeline);
+            return Run(line.Trim(), output, pipeline);
         }
 
         private int Run(string line, TextWriter output, string[] pipeline)
@@ -102,12 +121,44 @@ namespace ControllerSsh
                     output.WriteLine($"{words[1]}: no process found");
                     return 1;
                 case "rm":
-                    if (_files.Delete(words.Last())) return 0;
+                    if (_files.Delete(Absolute(words.Last()))) return 0;
                     output.WriteLine($"rm: cannot remove '{words.Last()}': No such file or directory");
                     return 1;
-                case "reboot":
                 case "exit":
+                    _exit = words.Count > 1 ? int.Parse(words[1]) : 0;
+                    return _exit.Value;
+                case "reboot":
+                    _controller.Reboot();
                     return Exit;
+                case "cd":
+                    var dir = Absolute(words.Count > 1 ? words[1] : ControllerFiles.Home);
+                    if (!Directory.Exists(_files.Local(dir)))
+                    {
+                        output.WriteLine($"-sh: cd: {words[1]}: No such file or directory");
+                        return 1;
+                    }
+                    _cwd = dir;
+                    return 0;
+                case "tar":
+                    if (words.Count < 3 || !words[1].Contains("x") || !words[1].EndsWith("f"))
+                    {
+                        output.WriteLine("tar: only -xf FILE is supported");
+                        return 2;
+                    }
+                    var archive = _files.Local(Absolute(words[2]));
+                    if (!File.Exists(archive))
+                    {
+                        output.WriteLine($"tar: {words[2]}: Cannot open: No such file or directory");
+                        return 2;
+                    }
+                    using (var stream = File.OpenRead(archive))
+                    using (var tar = ICSharpCode.SharpZipLib.Tar.TarArchive.CreateInputTarArchive(stream, Encoding.UTF8))
+                        tar.ExtractContents(_files.Local(_cwd));
+                    return 0;
+                case "sh":
+                    return RunScript(words, output);
+                case "md5sum":
+                    return CheckSums(words, output);
             }
             if (program.EndsWith("gather_csv"))
             {
@@ -117,11 +168,62 @@ namespace ControllerSsh
                     output.WriteLine("gather_csv: -u file expected");
                     return 1;
                 }
-                _files.Write(file, string.Concat(_controller.Gather().Select(l => l + "\n")));
+                _files.Write(Absolute(file), string.Concat(_controller.Gather().Select(l => l + "\n")));
                 return 0;
             }
             output.WriteLine($"-sh: {program}: command not found");
             return 127;
+        }
+
+        /// <summary>A script's lines in order; its status is that of the last command or of exit.</summary>
+        private int RunScript(List<string> words, TextWriter output)
+        {
+            var script = _files.Local(Absolute(words[1]));
+            if (!File.Exists(script))
+            {
+                output.WriteLine($"sh: 0: cannot open {words[1]}: No such file");
+                return 2;
+            }
+            var status = 0;
+            foreach (var line in File.ReadAllLines(script))
+            {
+                status = RunList(line, output, words.Skip(2).ToList());
+                // The controller goes down after a reboot; the script ends there.
+                if (status == Exit) return 0;
+                if (_exit != null) break;
+            }
+            status = _exit ?? status;
+            _exit = null;
+            return status;
+        }
+
+        /// <summary>md5sum -c FILE: each "hash  path" line checked against the file's MD5.</summary>
+        private int CheckSums(List<string> words, TextWriter output)
+        {
+            var list = _files.Local(Absolute(words.Last()));
+            if (words.Count < 3 || words[1] != "-c" || !File.Exists(list))
+            {
+                output.WriteLine($"md5sum: {words.Last()}: No such file or directory");
+                return 1;
+            }
+            var failed = 0;
+            using (var md5 = System.Security.Cryptography.MD5.Create())
+            {
+                foreach (var entry in File.ReadAllLines(list).Where(l => l.Length > 34))
+                {
+                    var path = entry.Substring(34);
+                    var local = _files.Local(Absolute(path));
+                    var ok = File.Exists(local) && BitConverter.ToString(md5.ComputeHash(File.ReadAllBytes(local))).Replace("-", "").ToLowerInvariant() == entry.Substring(0, 32);
+                    output.WriteLine($"{path}: {(ok ? "OK" : "FAILED")}");
+                    if (!ok) failed++;
+                }
+            }
+            return failed == 0 ? 0 : 1;
+        }
+
+        private string Absolute(string path)
+        {
+            return ControllerFiles.Canonical(path, _cwd);
         }
 
         private IEnumerable<int> Pids(string program)

@@ -96,6 +96,13 @@ namespace ControllerSsh
             }
         }
 
+        /// <summary>A restart: the machine simulation ends and the clock goes back to this machine's.</summary>
+        public void Reboot()
+        {
+            Kill(MachineSimulation);
+            _clockOffset = TimeSpan.Zero;
+        }
+
         public void Stop()
         {
             _server.Stop();
