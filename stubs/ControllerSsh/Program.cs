@@ -1,6 +1,6 @@
 // The controller stand-in (the real motion controller is a device): an SSH endpoint on 127.0.0.1
 // in front of 002's simulated controller. Usage:
-//   mono ControllerSsh.exe --user root --password PASSWORD [--port 22] [--root folder] [--simulator-port 12281] [--synsim]
+//   mono ControllerSsh.exe --user root --password PASSWORD [--port 22] [--root folder] [--simulator-port 0] [--synsim]
 using System;
 using System.Collections.Generic;
 
@@ -15,7 +15,7 @@ namespace ControllerSsh
                 options[args[i]] = i + 1 < args.Length && !args[i + 1].StartsWith("--") ? args[++i] : "true";
             if (!options.ContainsKey("--user") || !options.ContainsKey("--password"))
             {
-                Console.Error.WriteLine("usage: ControllerSsh --user NAME --password PASSWORD [--port 22] [--root folder] [--simulator-port 12281] [--synsim]");
+                Console.Error.WriteLine("usage: ControllerSsh --user NAME --password PASSWORD [--port 22] [--root folder] [--simulator-port 0] [--synsim]");
                 return 2;
             }
             string Option(string name, string value) => options.TryGetValue(name, out var given) ? given : value;
@@ -23,7 +23,7 @@ namespace ControllerSsh
             var files = new ControllerFiles(Option("--root", "controller"));
             // The simulated controller reads its machine (Simulator/imm.xml) and setup beside the program.
             Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory;
-            var controller = new SimulatedController(int.Parse(Option("--simulator-port", "12281")), options.ContainsKey("--synsim"));
+            var controller = new SimulatedController(int.Parse(Option("--simulator-port", "0")), options.ContainsKey("--synsim"));
             var endpoint = new SshEndpoint(controller, files, options["--user"], options["--password"]);
             var port = int.Parse(Option("--port", "22"));
             var listening = endpoint.Listen(port);
