@@ -1,0 +1,88 @@
+Imports System.IO
+Imports System.Threading
+Imports ControllerSsh
+Imports RALBETO.Framework.Core
+Imports RSG
+Imports Xunit
+
+''' <summary>
+''' The controller stand-in (stubs/ControllerSsh) on 127.0.0.1:22 with the login the program sends,
+''' in front of 002's simulated controller.
+''' </summary>
+Public NotInheritable Class ControllerStandInFixture
+    Implements IDisposable
+
+    Public Const User As String = "root"
+    Public Const Password As String = "<PASSWORD>"
+    Public ReadOnly Files As ControllerFiles
+    Private ReadOnly _controller As SimulatedController
+
+    Public Sub New()
+        Files = New ControllerFiles(Path.Combine(Path.GetTempPath(), "controller-" & Guid.NewGuid().ToString("N")))
+        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        _controller = New SimulatedController(0, False)
+        Dim listening = New SshEndpoint(_controller, Files, User, Password).Listen(22)
+        Thread.Sleep(500)
+        Assert.False(listening.IsFaulted)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _controller.Stop()
+        Directory.Delete(Files.Root, True)
+    End Sub
+End Class
+
+Public Class ControllerStandInTests
+    Implements IClassFixture(Of ControllerStandInFixture)
+
+    Private ReadOnly _fixture As ControllerStandInFixture
+    Private ReadOnly _logger As New LoggingSvc(New Splat.WrappingFullLogger(New Splat.DebugLogger()), New User("test"))
+
+    Public Sub New(fixture As ControllerStandInFixture)
+        _fixture = fixture
+    End Sub
+
+    ''' <summary>The answer of a remote command, or Nothing when it was rejected or took over 10 s.</summary>
+    Private Shared Function Answer(promise As IPromise(Of UpdateEventArgs)) As String
+        Dim result As String = Nothing
+        Dim done As New ManualResetEventSlim()
+        promise.Then(Sub(e) result = e.ControllerMessage).Finally(Sub() done.Set())
+        done.Wait(10000)
+        Return result
+    End Function
+
+    ' A38: ucIMMSimulation's commands start, find and stop the controller-side machine simulation.
+    <Fact>
+    Public Sub MachineSimulationRunsOnTheControllerThroughRemoteCommand()
+        Using command As New RemoteCommand(_logger, "127.0.0.1", ControllerStandInFixture.User, ControllerStandInFixture.Password)
+            Assert.Equal("", Answer(command.ExecuteRemoteCommandAsync("(nohup '/var/ftp/usrflash/Project/C Language/Background Programs/synsim.out' &> /dev/null &)", "")))
+            Assert.Matches("^\d+$", Answer(command.ExecuteRemoteCommandAsync("echo $(pgrep synsim.out)", "")))
+            Assert.Equal("", Answer(command.ExecuteRemoteCommandAsync("killall synsim.out", "")))
+            Assert.Equal("", Answer(command.ExecuteRemoteCommandAsync("echo $(pgrep synsim.out)", "")))
+            ' Nothing left to stop: killall exits with 1 and the promise is rejected.
+            Assert.Null(Answer(command.ExecuteRemoteCommandAsync("killall synsim.out", "")))
+        End Using
+        Using command As New RemoteCommand(_logger, "127.0.0.1", ControllerStandInFixture.User, "wrong")
+            Assert.Null(Answer(command.ExecuteRemoteCommandAsync("echo $(pgrep synsim.out)", "")))
+        End Using
+    End Sub
+
+    ' C1-C2: the shipped package is uploaded, unpacked and its script run on the controller.
+    <Fact>
+    Public Sub PackageUpdateRunsOnTheController()
+        Dim storage = Path.Combine(_fixture.Files.Root, "..", Path.GetFileName(_fixture.Files.Root) & "-updater")
+        Dim updater As New RALBETO.Updater.UpdateManager(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ralbeto.package.tar"), _logger, storage)
+        updater.Connect("127.0.0.1", 22, ControllerStandInFixture.User, "wrong")
+        Assert.False(updater.Connected)
+
+        updater.Connect("127.0.0.1", 22, ControllerStandInFixture.User, ControllerStandInFixture.Password)
+        Assert.True(updater.Connected)
+        Dim finished As New ManualResetEventSlim()
+        AddHandler updater.Finished, Sub(s, e) finished.Set()
+        updater.Run("run load default")
+        Assert.True(finished.Wait(30000))
+        Assert.Equal(CInt(FirmwareUpdateStatus.Pass), updater.Status)
+        Assert.True(File.Exists(_fixture.Files.Local("/var/ftp/" & UpdaterGlobal.PLC5Path.Replace("\"c, "/"c))))
+        Directory.Delete(storage, True)
+    End Sub
+End Class
