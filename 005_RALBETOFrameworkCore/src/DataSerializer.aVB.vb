@@ -39,6 +39,13 @@ Public Class DataSerializer
         Return result
     End Function
 
+    ''' <summary>
+    ''' Reads a JSON file (the run-data files).
+    ''' </summary>
+    Public Shared Function Read(Of T)(ByVal filePath As String) As T
+        Return Read(Of T)(filePath, DataSerializerType.Json)
+    End Function
+
     Public Shared Function Read(Of T)(ByVal filePath As String, ByVal serializerType As DataSerializerType) As T
         Dim result As T = Nothing
         Select Case serializerType
