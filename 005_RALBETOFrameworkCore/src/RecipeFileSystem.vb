@@ -355,6 +355,14 @@ Public MustInherit Class WindowsRecipeFileSystem
     Return _GetItems(CurrentDirectory)
   End Function
 
+  ''' <summary>
+  ''' The items of a sub directory of the current directory (of the current directory itself for
+  ''' a null item).
+  ''' </summary>
+  Public Overrides Function GetItems(item As IRecipeFileListItem) As IEnumerable(Of IRecipeFileListItem)
+    Return _GetItems(GetFullPath(item))
+  End Function
+
   Protected Function _GetItems(path As String) As IEnumerable(Of IRecipeFileListItem)
     ' Returns Nothing rather than an empty list when the store is unavailable, and callers
     ' iterating the result must check for that.
