@@ -52,9 +52,9 @@ Public Class LanguageTests
     End Sub
 
     <Fact>
-    Public Sub TheShippedLanguageFileHoldsEveryKeyOfLanguageI18N()
-        Dim keys = File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RALBETO.Framework.Core.Language.txt")).
-            Select(Function(l) l.Split(ControlChars.Tab)(0)).ToList()
+    Public Sub TheShippedLanguageFilesHoldEveryKeyOfLanguageI18N()
+        Dim keys = Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.Language.txt").
+            SelectMany(Function(f) File.ReadAllLines(f)).Select(Function(l) l.Split(ControlChars.Tab)(0)).ToList()
         Dim missing = GetType(LanguageI18N).GetProperties(BindingFlags.Public Or BindingFlags.Static).
             Select(Function(p) p.Name.Substring("I18N_".Length)).Where(Function(k) Not keys.Contains(k)).ToList()
         Assert.Empty(missing)
