@@ -19,8 +19,12 @@ Public Class WaveformPlot
     ''' </summary>
     Private _lastX As Double
 
+    ''' <summary>
+    ''' Plots show in the cursor readout unless AnnotationEnabled is turned off.
+    ''' </summary>
     Public Sub New()
         Name = Guid.NewGuid.ToString
+        AnnotationEnabled = True
     End Sub
 
     <Description("The width of the line connecting the data points of the plot.")>
