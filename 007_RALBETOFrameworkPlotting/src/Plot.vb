@@ -1,6 +1,4 @@
 Imports System.Threading
-Imports RALBETO.Framework.Core.Mapping
-Imports RALBETO.Framework.Core.Extensions
 Imports System.Reflection
 Imports System.ComponentModel
 Imports System.Text
