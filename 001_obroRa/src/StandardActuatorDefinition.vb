@@ -4,5 +4,5 @@
 Public Class StandardActuatorDefinition
     Public Property Id As Integer
     Public Property Name As String
-    Public Property Resolution As Double
+    Public Property Resolution As Single
 End Class

@@ -42,8 +42,8 @@ Public Class ucWizRequestRemoteSupportStep2
             Await _wiFi.ScanAsync()
             _adapter = Await _wiFi.GetFirstAdapterAsync()
             lstNetworks.Items.Clear()
-            For Each name In _wiFi.GetAvailableNetworkNames(_adapter)
-                lstNetworks.Items.Add(name)
+            For Each networkName In _wiFi.GetAvailableNetworkNames(_adapter)
+                lstNetworks.Items.Add(networkName)
             Next
         Catch ex As Exception
             Me.Log.Error($"WiFi error! {ex.Message}")
