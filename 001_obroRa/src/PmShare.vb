@@ -18,7 +18,7 @@ Public Class PmShare
             ' read.
             If (_pmRmsFile Is Nothing) Then
                 Dim exeDir = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-                Dim rmsFileName = IO.Path.Combine(exeDir, "User\TraceMaster", "RmsHistory.txt")
+                Dim rmsFileName = IO.Path.Combine(exeDir, "User/TraceMaster", "RmsHistory.txt")
                 _pmRmsFile = New PmRmsFile(rmsFileName, False, NumCyclesInRmsHistory)
             End If
             Return _pmRmsFile
@@ -54,7 +54,7 @@ Public Class PmShare
                     Return Nothing
                 End If
                 Dim exeDir = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-                Dim masterFileName = IO.Path.Combine(exeDir, "User\TraceMaster", ftmFileName)
+                Dim masterFileName = IO.Path.Combine(exeDir, "User/TraceMaster", ftmFileName)
                 If (Not IO.File.Exists(masterFileName)) Then
                     Return Nothing
                 End If

@@ -427,10 +427,10 @@ Public Class TraceDataStorage
         If Directory.Exists(_archiveFilesPath) Then
           ' File.Move throws if the target already exists, so an archived file with the same name
           ' is removed first.
-          If File.Exists(_archiveFilesPath & "\" & files(x).Name.ToString) Then 'delete archive file if it already exists
-            File.Delete(_archiveFilesPath & "\" & files(x).Name.ToString)
+          If File.Exists(_archiveFilesPath & "/" & files(x).Name.ToString) Then 'delete archive file if it already exists
+            File.Delete(_archiveFilesPath & "/" & files(x).Name.ToString)
           End If
-          File.Move(files(x).FullName.ToString, _archiveFilesPath & "\" & files(x).Name.ToString) ' new archive file
+          File.Move(files(x).FullName.ToString, _archiveFilesPath & "/" & files(x).Name.ToString) ' new archive file
         End If
       End If
     Next x

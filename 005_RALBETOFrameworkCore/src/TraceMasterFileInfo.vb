@@ -9,7 +9,7 @@ Public Class TraceMasterFileInfo
     ''' This is relative and is combined under TraceMasterFolderRootPath, with a backslash separator
     ''' inside the constant.
     ''' </summary>
-    Public Const TraceMasterFolderName As String = "User\TraceMaster"
+    Public Const TraceMasterFolderName As String = "User/TraceMaster"
     Private _TraceMasterFolderRootPath As String
     Private _TraceMasterFileExtension As String
     Private _traceMasterFileNamePrefix As String
