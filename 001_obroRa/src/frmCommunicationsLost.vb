@@ -1,6 +1,7 @@
 Imports RALBETO.Framework.Core
 Imports RALBETO.Framework.Core.CoreEnum
 Imports RALBETO.Framework.Core.UI
+Imports RALBETO.Updater
 
 ''' <summary>
 ''' Full-screen notice shown on a lost link or a recipe change; it closes with OK once the

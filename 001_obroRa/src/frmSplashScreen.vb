@@ -4,6 +4,7 @@ Imports System.Diagnostics
 Imports System.Threading
 Imports obroRa.Networking
 Imports Splat
+Imports RALBETO.Updater
 
 Public Class frmSplashScreen
     Implements IEnableLogger
