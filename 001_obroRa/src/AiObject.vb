@@ -18,8 +18,6 @@ Public Class AiObject
         NotUsed
         Pressure
         Temperature
-        ' A motor's own analog input is a pressure input; NA is an unused one.
-        HasAi = Pressure : NA = NotUsed
     End Enum
 
     Public Enum AiColumn

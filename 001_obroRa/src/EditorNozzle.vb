@@ -41,7 +41,7 @@ Imports RALBETO.Framework.Core.UI
     ''' </summary>
     Public Sub UpdateShape()
         If Globals.Controller._control_mode(Me.ID).PendingUserValue = eControlMode.Disabled Then
-            Me.Shape = NozzleShape.Rectangle
+            Me.Shape = NozzleShape.Square
         Else
             Me.Shape = NozzleShape.Circle
         End If

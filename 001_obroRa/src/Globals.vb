@@ -375,8 +375,6 @@ Public Module Globals
     Public Enum RunMode
         LiveController
         NewSimulator
-        ' The live controller under the other names that callers use.
-        SystemController = LiveController : Production = LiveController : Maintenance = LiveController : Service_Mode = LiveController : Application = LiveController
     End Enum
 
     ''' <summary>
@@ -408,7 +406,6 @@ Public Module Globals
         KeepPinClosedControl 'Keep pin closed during production (CL control is not used, and pin valve is closed)
         <ComponentModel.Description("I18N_ControlModeOpenLoopNoFeedback")>
         OpenedLoopNoPosFeedback 'Open loop selected without Position feedback
-        PinPosNoPID = OpenedLoopControl
     End Enum
 
     Public AutoSave As AutoSaveMode = AutoSaveMode.SaveToDisk
@@ -437,7 +434,6 @@ Public Module Globals
         NotPresent
         Disabled
         Enabled
-        Undefined = NotPresent
     End Enum
 
     Public LogRoot As New LogRootData
@@ -1515,7 +1511,7 @@ Public Module Globals
     <Runtime.CompilerServices.Extension>
     Public Function ToPlotsEnum(ByVal pmMonitorType As PM_MonitorType, ByVal pmPlotType As PM_Plot_Type) As Plots
         Select pmMonitorType
-            Case PM_MonitorType.PRECNTRL
+            Case PM_MonitorType.PressureControl
                 Select pmPlotType
                     Case PM_Plot_Type.Low
                         Return Plots.PM_PreCntrl_Minus

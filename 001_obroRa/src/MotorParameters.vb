@@ -280,7 +280,7 @@ Partial Public Class MotorParameters
                         Dim indx = Array.IndexOf(Globals.Controller._enabled, Me)
                         ' Enabling sets the analog input type to HasAi and disabling sets NA.
                         ' Nothing changes when the controller has no motor analog input.
-                        Globals.GlobalAiObj._type(indx).PendingUserValue = If(Value, CInt(AiObject.AiType.HasAi), CInt(AiObject.AiType.NA))
+                        Globals.GlobalAiObj._type(indx).PendingUserValue = If(Value, CInt(AiObject.AiType.Pressure), CInt(AiObject.AiType.NotUsed))
                     End If
                 End If
             End Set
@@ -630,7 +630,7 @@ Partial Public Class MotorParameters
     End Function
     Public Function ZoneAssignmentToMold(iMotor As Integer, iStep As Integer) As Boolean
         If _enabled(iMotor).PendingUserValue = True Then ' start of cycle force close or end of mold open (or aux cycle)
-            If _ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MOStart Or _ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.AuxCycleStart Then
+            If _ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_OFF Or _ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_OFF Then
                 Return True
             End If
         End If
@@ -1469,7 +1469,7 @@ Partial Public Class MotorParameters
 
     End Sub
     Public Sub SetToDefaultControlModeAndEnable(iMotor As Integer)
-        Globals.Controller._control_mode(iMotor).PendingUserValue = Globals.ControlMode.PinPosNoPID
+        Globals.Controller._control_mode(iMotor).PendingUserValue = Globals.ControlMode.OpenedLoopControl
         Globals.Controller._enabled(iMotor).PendingUserValue = True
 
     End Sub
@@ -1490,15 +1490,15 @@ Partial Public Class MotorParameters
 
         'step 0
         If Globals.Controller.Capabilities.HasFullFlowPosition(ValueSelector.PendingValue) Then
-            _ss_move_type(0, iMotor).PendingUserValue = StepSequencer.MoveToType.MT_FULL_FLOW_POS
+            _ss_move_type(0, iMotor).PendingUserValue = StepSequencer.MoveToType.MOVE_Full_Flow
             _ss_move_to(0, iMotor).PendingUserValue = Globals.Controller._Full_Flow_Position.PendingUserValue
         Else
-            _ss_move_type(0, iMotor).PendingUserValue = StepSequencer.MoveToType.MT_FULLY_OPENED
+            _ss_move_type(0, iMotor).PendingUserValue = StepSequencer.MoveToType.MOVE_OPENED
         End If
 
         'step 1
-        _ss_move_type(1, iMotor).PendingUserValue = StepSequencer.MoveToType.MT_FULLY_CLOSED
-        _ss_start_event(1, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.EndOfInj
+        _ss_move_type(1, iMotor).PendingUserValue = StepSequencer.MoveToType.MOVE_CLOSED
+        _ss_start_event(1, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.SOI1_OFF
     End Sub
 
     Public Sub SetDefault(ByVal iStep As Integer, ByVal iMotor As Integer)
@@ -1515,9 +1515,9 @@ Partial Public Class MotorParameters
         ' Step 0 starts on StartOfInj and later steps start on EndOFMov. RepairSequenceSteps
         ' likewise turns EndOFMov on step 0 into StartOfInj.
         If iStep = 0 Then
-            Globals.Controller._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.StartOfInj
+            Globals.Controller._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.SOI1_ON
         Else
-            _ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.EndOFMov
+            _ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.IMMEDIATELY
         End If
         _ss_start_sp(iStep, iMotor).PendingUserValue = 0.0
         _ss_cavityPressureID(iStep, iMotor).PendingUserValue = 0
@@ -1529,7 +1529,7 @@ Partial Public Class MotorParameters
     End Sub
 
     Public Sub SetMoveToDefault(ByVal iStep As Integer, ByVal iMotor As Integer)
-        _ss_move_type(iStep, iMotor).PendingUserValue = StepSequencer.MoveToType.MT_DISABLED
+        _ss_move_type(iStep, iMotor).PendingUserValue = StepSequencer.MoveToType.None
         _ss_move_to(iStep, iMotor).PendingUserValue = 0.0
     End Sub
 
@@ -1889,8 +1889,8 @@ Partial Public Class MotorParameters
     Private Sub RepairSequenceSteps(ByVal iMotor As Integer)
         ' Step 0 may not use EndOFMov; it becomes StartOfInj, the same step 0 default as in
         ' SetTriggerToDefault.
-        If Globals.Controller._ss_start_event(0, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.EndOFMov Then
-            Globals.Controller._ss_start_event(0, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.StartOfInj
+        If Globals.Controller._ss_start_event(0, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.IMMEDIATELY Then
+            Globals.Controller._ss_start_event(0, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.SOI1_ON
         End If
     End Sub
 
@@ -2318,17 +2318,17 @@ Partial Public Class MotorParameters
             Dim foundError As Boolean = False ' When starting move is before profile step
             For iStep As Integer = 0 To Me._ss_num_steps(iMotor).PendingUserValue - 1
                 If iStep <= profileStep Then
-                    If Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MoldClosed Or Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.StartOfInj Then
+                    If Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_ON Or Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.SOI1_ON Then
                         errors.AddError(iStep, SSE.ItemClass.Move, SSError.PressureProfileMustExistWhileInjection)
                         foundError = True
                         Exit For
                     ElseIf Not foundStartTrigger Then
-                        If Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MOStart Or Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.AuxCycleStart Then
+                        If Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_OFF Or Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_OFF Then
                             foundStartTrigger = True
                         End If
                     End If
                 Else
-                    If Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MoldClosed Or Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.StartOfInj Then
+                    If Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_ON Or Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.SOI1_ON Then
                         errors.AddError(iStep, SSE.ItemClass.Move, SSError.PressureProfileMustExistWhileInjection)
                         ' Setting foundStartTrigger here keeps the error below from being added a
                         ' second time.

@@ -86,9 +86,9 @@ Public Class PmType
             ' Shows pending user values, which may not yet be applied. An unhandled start type
             ' throws.
             Select Case PM_StartTime.PendingUserValue
-                Case RALBETO.Framework.Core.PM_StartTime.StartOfInjection
+                Case RALBETO.Framework.Core.PM_StartTime.SOI
                     Return LanguageI18N.I18N_startOfInjection
-                Case RALBETO.Framework.Core.PM_StartTime.StartDelay
+                Case RALBETO.Framework.Core.PM_StartTime.FixedTime
                     Return String.Format("{0} sec", StartDelay.PendingUserValue)
                 Case RALBETO.Framework.Core.PM_StartTime.StartOfProfile
                     Return LanguageI18N.I18N_startOfProfile
@@ -101,7 +101,7 @@ Public Class PmType
     ReadOnly Property EndInfo As String
         Get
             Select Case PM_EndTime.PendingUserValue
-                Case RALBETO.Framework.Core.PM_EndTime.EndOfInjection
+                Case RALBETO.Framework.Core.PM_EndTime.EOI
                     Return LanguageI18N.I18N_endOfInjection
                 Case RALBETO.Framework.Core.PM_EndTime.FixedTime
                     Return String.Format("{0} secs", EndDelay.PendingUserValue)

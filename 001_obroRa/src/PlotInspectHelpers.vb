@@ -31,7 +31,7 @@ Public Class PlotInspectHelpers
                 If plotInspect.InteractionModeNone Then
                   RaiseEvent PlotsInteractionChanged(PlotInspectInteraction.None)
                 ElseIf plotInspect.DisplayPlotInspector Then
-                  RaiseEvent PlotsInteractionChanged(PlotInspectInteraction.PlotInspector)
+                  RaiseEvent PlotsInteractionChanged(PlotInspectInteraction.Inspector)
                 ElseIf plotInspect.Zoomable Then
                   RaiseEvent PlotsInteractionChanged(PlotInspectInteraction.Zoom)
                 ElseIf plotInspect.Pan Then

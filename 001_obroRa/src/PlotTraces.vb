@@ -7,7 +7,7 @@ Public Module PM_Extensions
         Select Case end_time
             Case PM_EndTime.EndOfProfile
                 Return LanguageI18N.I18N_endOfProfile
-            Case PM_EndTime.EndOfInjection
+            Case PM_EndTime.EOI
                 Return LanguageI18N.I18N_endOfInjection
             Case PM_EndTime.FixedTime
                 Return LanguageI18N.I18N_fixedTime

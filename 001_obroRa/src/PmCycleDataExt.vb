@@ -36,8 +36,8 @@ Public Module PmCycleDataExt
         For i As Integer = first_cycle To last_cycle - 1
             For j As Integer = 1 To 4
                 ' Tolerance is j / i as a Double, e.g. motor 2 at cycle 4 gives 0.5.
-                test_data.Add(New PmCycleData(PM_MonitorType.PM_CYCLE_TIME, j, i, j / i, Date.Now, False))
-                test_data.Add(New PmCycleData(PM_MonitorType.PM_TOLERANCE, j, i, j / i, Date.Now, False))
+                test_data.Add(New PmCycleData(PM_MonitorType.PinPosition, j, i, j / i, Date.Now, False))
+                test_data.Add(New PmCycleData(PM_MonitorType.PressureControl, j, i, j / i, Date.Now, False))
             Next j
         Next i
 

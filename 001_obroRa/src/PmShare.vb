@@ -133,10 +133,10 @@ Public Class PmShare
         ' Only one history is plotted per motor, ProcessPM before AntiCavPM, and only while the
         ' motor itself is enabled.
         If (Controller._enabled(MotorIndex).PendingUserValue) Then
-            If (gActiveSetup.ProcessMonitoring.MotorPM(MotorIndex)(PM_MotorParam.ProcessPM).Enabled.PendingUserValue) Then
-                PlotOnedOutOfToleranceHistory(wfg, MotorIndex, PM_MonitorType.ProcessPM1, rmsReporting, plotErrorBounds)
-            ElseIf (gActiveSetup.ProcessMonitoring.MotorPM(MotorIndex)(PM_MotorParam.AntiCavPM).Enabled.PendingUserValue) Then
-                PlotOnedOutOfToleranceHistory(wfg, MotorIndex, PM_MonitorType.AntiCavPM1, rmsReporting, plotErrorBounds)
+            If (gActiveSetup.ProcessMonitoring.MotorPM(MotorIndex)(PM_MotorParam.PinPosition).Enabled.PendingUserValue) Then
+                PlotOnedOutOfToleranceHistory(wfg, MotorIndex, PM_MonitorType.PinPosition, rmsReporting, plotErrorBounds)
+            ElseIf (gActiveSetup.ProcessMonitoring.MotorPM(MotorIndex)(PM_MotorParam.PressureControl).Enabled.PendingUserValue) Then
+                PlotOnedOutOfToleranceHistory(wfg, MotorIndex, PM_MonitorType.PressureControl, rmsReporting, plotErrorBounds)
             End If
         End If
     End Sub
@@ -546,10 +546,10 @@ Public Class PmShare
                 Select Case startTimeParam
                     Case RALBETO.Framework.Core.PM_StartTime.SOI
                         Return PmShare.SOI
-                    Case RALBETO.Framework.Core.PM_StartTime.SOP
+                    Case RALBETO.Framework.Core.PM_StartTime.StartOfProfile
                         Return PmShare.SOP(MotorIndex)
                     Case Else
-                        If (monitorType = PM_MonitorType.ProcessPM1) Then
+                        If (monitorType = PM_MonitorType.PinPosition) Then
                             Return SOI + gActiveSetup.ProcessMonitoring.MotorPM(MotorIndex)(monitorType.ToMotorParam).StartDelay.PendingUserValue
                         Else
                             Return SOP(MotorIndex) + gActiveSetup.ProcessMonitoring.MotorPM(MotorIndex)(monitorType.ToMotorParam).StartDelay.PendingUserValue
@@ -569,12 +569,12 @@ Public Class PmShare
         Get
             Try
                 Select Case PmShare.PM_EndTime(MotorIndex, monitorType.ToMotorParam)
-                    Case RALBETO.Framework.Core.PM_EndTime.EOP
+                    Case RALBETO.Framework.Core.PM_EndTime.EndOfProfile
                         ' EOP takes a zone number, hence the + 1 here.
                         Return PmShare.EOP(MotorIndex + 1)
                     Case RALBETO.Framework.Core.PM_EndTime.EOI
                         Return PmShare.EOI
-                    Case RALBETO.Framework.Core.PM_EndTime.EndOfTrace
+                    Case RALBETO.Framework.Core.PM_EndTime.EndOfMaster
                         If (PmShare.MasterTrace(MotorIndex, monitorType) Is Nothing) Then
                             Return PmShare.EOI
                         Else
@@ -608,7 +608,7 @@ Public Class PmShare
                 Dim logger As ILoggingSvc = Locator.Current.GetService(Of ILoggingSvc)()
                 logger.LogErrorException("PmShare.PM_StartTime:", ex)
                 ' Note the error default here is SOP, while the unknown-type default above is SOI.
-                Return PM_StartTime.SOP
+                Return PM_StartTime.StartOfProfile
             End Try
 
         End Get
@@ -623,7 +623,7 @@ Public Class PmShare
             Catch ex As Exception
                 Dim logger As ILoggingSvc = Locator.Current.GetService(Of ILoggingSvc)()
                 logger.LogErrorException("PmShare.PM_EndTime:", ex)
-                Return PM_EndTime.EOP
+                Return PM_EndTime.EndOfProfile
             End Try
         End Get
     End Property
@@ -654,8 +654,8 @@ Public Class PmShare
         ' Both monitor types are switched off for every motor, then Commit applies the pending
         ' values.
         For i As Integer = 0 To giNumMotorsMinusOne
-            gActiveSetup.ProcessMonitoring.MotorPM(i)(PM_MotorParam.ProcessPM).Enabled.PendingUserValue = False
-            gActiveSetup.ProcessMonitoring.MotorPM(i)(PM_MotorParam.AntiCavPM).Enabled.PendingUserValue = False
+            gActiveSetup.ProcessMonitoring.MotorPM(i)(PM_MotorParam.PinPosition).Enabled.PendingUserValue = False
+            gActiveSetup.ProcessMonitoring.MotorPM(i)(PM_MotorParam.PressureControl).Enabled.PendingUserValue = False
         Next
         CommittableVarBase.Commit()
     End Sub

@@ -419,7 +419,7 @@ Public Class RecipeSvc
         Dim directoriesItems As IEnumerable(Of FileExplorerItem) =
             (From di As DirectoryInfo In New DirectoryInfo(currentDirectoryPath).GetDirectories()
              Where di.Attributes = FileAttributes.Directory
-             Select New FileExplorerItem(di.Name, di.LastWriteTime.ToString(), di.FullName, FileExplorerItemType.Folder))
+             Select New FileExplorerItem(di.Name, di.LastWriteTime.ToString(), di.FullName, FileExplorerItemType.Directory))
 
         Return directoriesItems
     End Function

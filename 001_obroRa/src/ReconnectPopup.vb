@@ -29,7 +29,7 @@ Public Class ReconnectPopup
         lblReconnecting.Text = _reconnecting
         ' Outside production only a plain Exit button shows; in production it becomes Shutdown
         ' next to Exit to Windows.
-        If TheRunMode <> RunMode.Production Then
+        If TheRunMode <> RunMode.LiveController Then
             btnExit.Text = LanguageI18N.I18N_Exit
             btnExitToWindows.Visible = False
         Else

@@ -154,7 +154,7 @@ Public Class Setup_PM_Motor
     ''' The default property indexes PmTypes by PM_MotorParam value, so each enum value must
     ''' equal its position in this array.
     ''' </summary>
-    Private Shared _monitorTypes() As PM_MotorParam = {PM_MotorParam.Position, PM_MotorParam.Pressure}
+    Private Shared _monitorTypes() As PM_MotorParam = {PM_MotorParam.PinPosition, PM_MotorParam.PressureControl}
 
     Public Sub New(ByVal id As Integer)
         Me.ID = id
@@ -189,13 +189,13 @@ Public Class Setup_PM_Motor
     Public Sub Reset()
         ' Only the Position monitor is reset; Enabled and the Pressure monitor keep their
         ' values. Values are set as pending IO values and applied by the Commit below.
-        Me.PmTypes(PM_MotorParam.Position).NegativeTol.PendingIoValue = 1
-        Me.PmTypes(PM_MotorParam.Position).PlusTol.PendingIoValue = 1
-        Me.PmTypes(PM_MotorParam.Position).EndDelay.PendingIoValue = 0.0
-        Me.PmTypes(PM_MotorParam.Position).StartDelay.PendingIoValue = 0.0
-        Me.PmTypes(PM_MotorParam.Position).TimeFilter.PendingIoValue = 0.5
-        Me.PmTypes(PM_MotorParam.Position).PM_StartTime.PendingIoValue = PM_StartTime.StartOfInjection
-        Me.PmTypes(PM_MotorParam.Position).PM_EndTime.PendingIoValue = PM_EndTime.EndOfInjection
+        Me.PmTypes(PM_MotorParam.PinPosition).NegativeTol.PendingIoValue = 1
+        Me.PmTypes(PM_MotorParam.PinPosition).PlusTol.PendingIoValue = 1
+        Me.PmTypes(PM_MotorParam.PinPosition).EndDelay.PendingIoValue = 0.0
+        Me.PmTypes(PM_MotorParam.PinPosition).StartDelay.PendingIoValue = 0.0
+        Me.PmTypes(PM_MotorParam.PinPosition).TimeFilter.PendingIoValue = 0.5
+        Me.PmTypes(PM_MotorParam.PinPosition).PM_StartTime.PendingIoValue = PM_StartTime.SOI
+        Me.PmTypes(PM_MotorParam.PinPosition).PM_EndTime.PendingIoValue = PM_EndTime.EOI
         CommittableVarBase.Commit()
     End Sub
 
@@ -344,9 +344,9 @@ Public Class Setup_PmType
     Public ReadOnly Property StartInfo As String
         Get
             Select Case PM_StartTime.PendingUserValue
-                Case Global.RALBETO.Framework.Core.PM_StartTime.StartOfInjection 'Start Of Injection
+                Case Global.RALBETO.Framework.Core.PM_StartTime.SOI 'Start Of Injection
                     Return LanguageI18N.I18N_startOfInjection
-                Case Global.RALBETO.Framework.Core.PM_StartTime.AfterSeconds '"Start After Delay"
+                Case Global.RALBETO.Framework.Core.PM_StartTime.FixedTime '"Start After Delay"
                     ' The delay mode shows the delay value rather than a translated label; any
                     ' start mode not listed throws.
                     Return String.Format("{0} sec", StartDelay.PendingUserValue)
@@ -364,11 +364,11 @@ Public Class Setup_PmType
     Public ReadOnly Property EndInfo As String
         Get
             Select Case PM_EndTime.PendingUserValue
-                Case Global.RALBETO.Framework.Core.PM_EndTime.EndOfInjection '"End Of Injection"
+                Case Global.RALBETO.Framework.Core.PM_EndTime.EOI '"End Of Injection"
                     Return LanguageI18N.I18N_endOfInjection
-                Case Global.RALBETO.Framework.Core.PM_EndTime.EndAfterXseconds ' "End After Delay"
+                Case Global.RALBETO.Framework.Core.PM_EndTime.FixedTime ' "End After Delay"
                     Return String.Format("{0} secs", EndDelay.PendingUserValue)
-                Case Global.RALBETO.Framework.Core.PM_EndTime.EndOfMasterfile ' "End Of Master File"
+                Case Global.RALBETO.Framework.Core.PM_EndTime.EndOfMaster ' "End Of Master File"
                     Return LanguageI18N.I18N_endOfMasterFile
                 Case Global.RALBETO.Framework.Core.PM_EndTime.EndOfProfile ' "End of Profile"
                     Return LanguageI18N.I18N_endOfProfile
@@ -422,15 +422,15 @@ Public Class Setup_PmType
     End Function
 
     Public Function IsPressureType() As Boolean
-        Return Me.MonitorType = PM_MotorParam.Pressure
+        Return Me.MonitorType = PM_MotorParam.PressureControl
     End Function
 
     Public ReadOnly Property UnitSymbol As CoreEnum.StdUnitsEnum
         Get
             Select Case MonitorType
-                Case PM_MotorParam.Position
+                Case PM_MotorParam.PinPosition
                     Return CoreEnum.StdUnitsEnum.Milimeter
-                Case PM_MotorParam.Pressure
+                Case PM_MotorParam.PressureControl
                     Return CoreEnum.StdUnitsEnum.PressurePsi
                 Case Else
                     Throw New Exception(String.Format("PM_MonitorType{0} Not handled", MonitorType))

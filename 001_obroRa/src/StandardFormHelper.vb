@@ -152,7 +152,7 @@ Public Class StandardFormHelper
     Public Function PromptOnExit() As Boolean
         Dim retval As Boolean = False
         ' In service mode the shutdown prompt is shown and ExitMode is left unchanged.
-        If (TheRunMode <> RunMode.Service_Mode) Then
+        If (TheRunMode <> RunMode.LiveController) Then
 
             If MessageBox.Show(LanguageI18N.I18N_Exit + " obroRa", MessageBoxButtons.OKCancel, Parent) = DialogResult.OK Then
                 frmSplashScreen.ExitMode = frmSplashScreen.ExitType.Desktop

@@ -13,8 +13,6 @@ Public Class StepSequencer
         POS_PROFILE = 6
         PRE_PROFILE = 7
         MOVE_Full_Flow = 10 'Value confirm with UI teams 
-        ' The same moves under the other names that callers use.
-        MT_DISABLED = None : MT_FULLY_OPENED = MOVE_OPENED : MT_FULLY_CLOSED = MOVE_CLOSED : MT_FULL_FLOW_POS = MOVE_Full_Flow
     End Enum
 
     Public Enum MoveType
@@ -42,10 +40,6 @@ Public Class StepSequencer
         SwitchOverPointForInj1
         DigitalIn
         SwitchOverPointForInj2
-
-        ' The same triggers under the other names that callers use: start/end of injection, mold
-        ' closed, mold open (the cycle start of a step before a profile) and end of the previous move.
-        StartOfInj = SOI1_ON : EndOfInj = SOI1_OFF : MoldClosed = MC_ON : MOStart = MC_OFF : AuxCycleStart = MC_OFF : EndOFMov = IMMEDIATELY
     End Enum
 
 End Class

@@ -150,7 +150,7 @@ Public Class cwDataPlotDisplay
                 .Plots(6).LineStyle = LineStyle.Solid
 
                 TimeAxis.Visible = My.Settings.bDisplayXAxis
-                PlotHelper.ApplyPlotColor(cwPlot, PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.Position))
+                PlotHelper.ApplyPlotColor(cwPlot, PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.PinPosition))
                 ' Zero overlays are used when overlay plotting is disabled.
                 .NumberOfOverlays = If(My.Settings.PlotOverlayEnabled, My.Settings.PlotOverlayNumberOfPlots, 0)
             End With
@@ -320,10 +320,10 @@ Public Class cwDataPlotDisplay
                 PressureProfileCollection.PlotProfile(MotorIndex, PressurePlot, True, pressureProfileOffset(MotorIndex))
             End If
 
-            If PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.Position) Then
-                PmShare.PlotOutOfToleranceForCycle(cwPlot, MotorIndex, PM_MonitorType.Position, 0, False, False)
+            If PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.PinPosition) Then
+                PmShare.PlotOutOfToleranceForCycle(cwPlot, MotorIndex, PM_MonitorType.PinPosition, 0, False, False)
             End If
-            If PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.Pressure) Then
+            If PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.PressureControl) Then
                 PmShare.PlotOutOfToleranceForCycle(cwPlot, MotorIndex, PM_MonitorType.PressureControl, pressureProfileOffset(MotorIndex), False, False)
             End If
 
@@ -694,15 +694,15 @@ Public Class cwDataPlotDisplay
 
                 cwPlot.Plots(0).PlotY(tempArray, 0, increment)
 
-                If PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.Position) Then
-                    PmShare.PlotOutOfToleranceForCycle(cwPlot, MotorIndex, PM_MonitorType.Position, 0, True, True)
+                If PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.PinPosition) Then
+                    PmShare.PlotOutOfToleranceForCycle(cwPlot, MotorIndex, PM_MonitorType.PinPosition, 0, True, True)
                     If gathered.PMPinPositionTol(MotorIndex) IsNot Nothing Then
                         PmShare.PlotOOToleranceRegions(gathered.PMPinPositionTol(MotorIndex), cwPlot)
                     End If
 
                 End If
 
-                If PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.Pressure) Then
+                If PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.PressureControl) Then
                     Dim pressurePlotAll = PressureProfileCollection.GetProfile(MotorIndex, True)
 
                     pressurePlotAll.OffsetElapsedTime += pressureProfileOffset(MotorIndex)

@@ -165,7 +165,7 @@ Public Class cwDetailedCyclePlot
                 .YAxes(3).Visible = False
 
                 ' Apply plot color for PMac enabled monitors
-                PlotHelper.ApplyPlotColor(Me.cwPlot, PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.CP))
+                PlotHelper.ApplyPlotColor(Me.cwPlot, PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.PinPosition))
 
                 .YAxes(3).CaptionBackColor = PlottingTraceColors.ScrewPosition(Globals.Controller._ZoneAssignment(Me.MotorIndex).UserValue)
 
@@ -415,9 +415,9 @@ Public Class cwDetailedCyclePlot
                 ' These monitor checks sit inside the actual-position branch. With position
                 ' plotting off, no CP or PC out-of-tolerance regions are drawn, even when those
                 ' monitors are enabled.
-                If PmShare.MonitorIsEnabled(Me.MotorIndex, PM_MotorParam.CP) Then
+                If PmShare.MonitorIsEnabled(Me.MotorIndex, PM_MotorParam.PinPosition) Then
                     ' Check for out of tolerance for position loop plots
-                    PmShare.PlotOutOfToleranceForCycle(cwPlot, Me.MotorIndex, PM_MonitorType.CP, 0, True, True)
+                    PmShare.PlotOutOfToleranceForCycle(cwPlot, Me.MotorIndex, PM_MonitorType.PinPosition, 0, True, True)
 
                     ' Display the position loop tolerance bands
                     If GatherData.PMPinPositionTol(Me.MotorIndex) IsNot Nothing Then
@@ -427,13 +427,13 @@ Public Class cwDetailedCyclePlot
 
                 ' Check whether pressure control monitoring is enabled and either display plot if enabled
                 ' or clear out old plot data.  Also check if instance is disposed before attempting to plot.
-                If PmShare.MonitorIsEnabled(Me.MotorIndex, PM_MotorParam.PC) Then
+                If PmShare.MonitorIsEnabled(Me.MotorIndex, PM_MotorParam.PressureControl) Then
                     ' Check for out of tolerance for pressure control plots
                     Dim objSelectedProfile As PressureProfilePlot = PressureProfileCollection.GetProfile(_selectedMotorIndex, True)
                     ' The injection-start offset is added to the profile's elapsed-time offset
                     ' before the PC tolerance check uses it.
                     objSelectedProfile.OffsetElapsedTime += pressureProfileOffset(_selectedMotorIndex)
-                    PmShare.PlotOutOfToleranceForCycle(cwPlot, Me.MotorIndex, PM_MonitorType.PC, objSelectedProfile.OffsetElapsedTime, True, True)
+                    PmShare.PlotOutOfToleranceForCycle(cwPlot, Me.MotorIndex, PM_MonitorType.PressureControl, objSelectedProfile.OffsetElapsedTime, True, True)
 
                     ' Display the position loop tolerance bands
                     If GatherData.PMPressureControlTol(Me.MotorIndex) IsNot Nothing Then

@@ -39,7 +39,7 @@ Public Class frmCallJaldenex
 
             ' Only Application mode offers exit to Windows, and there the main button means
             ' shutdown.
-            If TheRunMode <> RunMode.Application Then
+            If TheRunMode <> RunMode.LiveController Then
                 btnExit.Text = _Labelize(LanguageI18N.I18N_Exit)
                 btnExitToWin.Visible = False
             Else

@@ -50,7 +50,7 @@ Public Class frmCommunicationsLost
         lblNotification.Text = LanguageI18N.I18N_ConnectingToController
         btnExitToWin.Text = LanguageI18N.I18N_ExitToWin
         ' Only Maintenance mode shows Exit to Windows, and there the Exit button reads Shutdown.
-        If TheRunMode <> RunMode.Maintenance Then
+        If TheRunMode <> RunMode.LiveController Then
             btnExit.Text = LanguageI18N.I18N_Exit
             btnExitToWin.Visible = False
         Else

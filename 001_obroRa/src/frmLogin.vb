@@ -103,7 +103,7 @@ Public Class frmLogin : Inherits Form
         lblSetupUserOnly.Visible = shouldForbidProdUser
         btnProduction.Visible = Not shouldForbidProdUser
         ' A language change resets this to I18N_btExit until UpdateUI runs again.
-        btExit.Text = If(Globals.TheRunMode = RunMode.Production, LanguageI18N.I18N_Shutdown, LanguageI18N.I18N_Exit)
+        btExit.Text = If(Globals.TheRunMode = RunMode.LiveController, LanguageI18N.I18N_Shutdown, LanguageI18N.I18N_Exit)
         Me.CommonHeader.UpdateProductionInfo()
     End Sub
 

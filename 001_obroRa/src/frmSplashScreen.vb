@@ -113,7 +113,7 @@ Public Class frmSplashScreen
         btnExitToWin.Text = I18N_ExitToWin
         btnSetupUser.Text = I18N_SetupUserTitle
         ' Only SystemController mode offers exit to Windows and labels Exit as Shutdown.
-        If TheRunMode <> RunMode.SystemController Then
+        If TheRunMode <> RunMode.LiveController Then
             btnExit.Text = I18N_Exit
             btnExitToWin.Visible = False
         Else
@@ -673,7 +673,7 @@ Public Class frmSplashScreen
         Try
             ' Exiting to Windows or shutting down happens only in SystemController mode without a
             ' debugger; otherwise just the application closes.
-            If Not (Debugger.IsAttached Or TheRunMode <> RunMode.SystemController) Then
+            If Not (Debugger.IsAttached Or TheRunMode <> RunMode.LiveController) Then
                 If ExitMode = ExitType.Desktop Then
                     Dim m_settings As ISettingsSvc = Locator.Current.GetService(Of ISettingsSvc)(Nothing)
                     If m_settings IsNot Nothing Then

@@ -157,7 +157,7 @@ Public Class ucJaldenexOption
 
             ' An Undefined state is left as it is, which matches LoadValue hiding the checkbox in
             ' that case.
-            If _pmac.MoldMgrState <> Globals.FeatureState.Undefined Then
+            If _pmac.MoldMgrState <> Globals.FeatureState.NotPresent Then
                 _pmac.MoldMgrState = If(cbUseMoldMgr.Checked, Globals.FeatureState.Enabled, Globals.FeatureState.Disabled)
             End If
 
@@ -294,7 +294,7 @@ Public Class ucJaldenexOption
         lblPID_Jog_Speed.Visible = Globals.Controller.Capabilities.SupportsPressureProfiling(ValueSelector.PendingValue)
         sngPID_Jog_Speed.Visible = Globals.Controller.Capabilities.SupportsPressureProfiling(ValueSelector.PendingValue)
 
-        lblUseMoldMgr.Visible = _pmac.MoldMgrState <> Globals.FeatureState.Undefined
+        lblUseMoldMgr.Visible = _pmac.MoldMgrState <> Globals.FeatureState.NotPresent
         cbUseMoldMgr.Visible = lblUseMoldMgr.Visible
 
         If lblUseMoldMgr.Visible Then

@@ -220,15 +220,15 @@ Partial Public Class ucMoldEditor
             If Not hasOneOpenableNozzle Then
                 If nozzle.NozzleColor = Color.Blue Then
                     If nozzle.Selected Then
-                        hasOneOpenableNozzle = (nozzle.Shape = MoldMapNozzle.NozzleShape.Open)
+                        hasOneOpenableNozzle = (nozzle.Shape = MoldMapNozzle.NozzleShape.Circle)
                     Else
-                        hasOneOpenableNozzle = (nozzle.Shape = MoldMapNozzle.NozzleShape.Closed)
+                        hasOneOpenableNozzle = (nozzle.Shape = MoldMapNozzle.NozzleShape.Square)
                     End If
                 End If
             End If
             ' A Closed nozzle counts if it is selected and not blue, or unselected and blue.
             If Not hasOneEnableableNozzle Then
-                If nozzle.Shape = MoldMapNozzle.NozzleShape.Closed Then
+                If nozzle.Shape = MoldMapNozzle.NozzleShape.Square Then
                     If nozzle.Selected Then
                         hasOneEnableableNozzle = (nozzle.NozzleColor <> Color.Blue)
                     Else

@@ -125,7 +125,7 @@ Public Class ucProductionRunModeGridPlots
                 Case PlotInspectInteraction.None
                     item.cwPlot.DisplayCursor = False
                     plotinspect.InteractionModeNone = True
-                Case PlotInspectInteraction.Cursor
+                Case PlotInspectInteraction.Inspector
                     item.cwPlot.DisplayCursor = True
                     plotinspect.DisplayPlotInspector = True
                 Case PlotInspectInteraction.Zoom

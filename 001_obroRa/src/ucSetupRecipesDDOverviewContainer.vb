@@ -260,7 +260,7 @@ Partial Public Class ucSetupRecipesDDOverviewContainer
                 Case PlotInspectInteraction.None
                     _cwDataPlot.cwPlot.DisplayCursor = False
                     _delegate.InteractionModeNone = True
-                Case PlotInspectInteraction.Pointer
+                Case PlotInspectInteraction.Inspector
                     _cwDataPlot.cwPlot.DisplayCursor = True
                     _delegate.DisplayPlotInspector = True
                 Case PlotInspectInteraction.Zoom

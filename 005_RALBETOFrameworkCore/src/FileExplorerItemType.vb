@@ -4,5 +4,4 @@
 Public Enum FileExplorerItemType
     [File]
     Directory
-    Folder = Directory
 End Enum

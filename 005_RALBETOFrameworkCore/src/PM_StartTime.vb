@@ -5,6 +5,4 @@ Public Enum PM_StartTime
     SOI
     StartOfProfile
     FixedTime
-    ' The same start times under the other names that callers use.
-    StartOfInjection = SOI : SOP = StartOfProfile : StartDelay = FixedTime : AfterSeconds = FixedTime
 End Enum

@@ -3,8 +3,6 @@ Public Enum PM_EndTime
     EndOfMaster
     EndOfProfile
     FixedTime
-    ' The same end times under the other names that callers use.
-    EndOfInjection = EOI : EOP = EndOfProfile : EndAfterXseconds = FixedTime : EndOfMasterfile = EndOfMaster : EndOfTrace = EndOfMaster
 End Enum
 
 Public Enum PM_ScrewIndex
@@ -18,15 +16,9 @@ End Enum
 Public Enum PM_MonitorType
     PinPosition
     PressureControl
-    ' The same monitor types under the other names that callers use.
-    Position = PinPosition : CP = PinPosition : ProcessPM1 = PinPosition : PM_CYCLE_TIME = PinPosition
-    PC = PressureControl : PRECNTRL = PressureControl : AntiCavPM1 = PressureControl : PM_TOLERANCE = PressureControl
 End Enum
 
 Public Enum PM_MotorParam
     PinPosition
     PressureControl
-    ' The same parameters under the other names that callers use.
-    Position = PinPosition : CP = PinPosition : ProcessPM = PinPosition
-    Pressure = PressureControl : PC = PressureControl : AntiCavPM = PressureControl
 End Enum

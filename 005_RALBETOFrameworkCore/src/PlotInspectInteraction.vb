@@ -6,6 +6,4 @@ Public Enum PlotInspectInteraction
     Inspector
     Zoom
     Pan
-    ' The inspector under the other names that callers use.
-    PlotInspector = Inspector : Cursor = Inspector : Pointer = Inspector
 End Enum

@@ -15,8 +15,7 @@ Public Class MoldMapNozzle
     Public Enum NozzleShape
         Circle = 0
         Square = 1
-        ' The same shapes under the names the program's nozzles use; no nozzle takes Hidden.
-        Rectangle = Square : Closed = Square : Open = Circle
+        ' No nozzle takes Hidden.
         Hidden = 2
     End Enum
 
