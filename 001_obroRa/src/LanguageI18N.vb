@@ -1560,6 +1560,12 @@ Public Module LanguageI18N
         End Get
     End Property
 
+    Public ReadOnly Property I18N_LoadRecipe As String
+        Get
+            Return Language.sTxt("LoadRecipe")
+        End Get
+    End Property
+
     Public ReadOnly Property I18N_LoadRecipeFromController As String
         Get
             Return Language.sTxt("LoadRecipeFromController")
@@ -1635,6 +1641,30 @@ Public Module LanguageI18N
     Public ReadOnly Property I18N_mcInstalled As String
         Get
             Return Language.sTxt("mcInstalled")
+        End Get
+    End Property
+
+    Public ReadOnly Property I18N_MenuAutomaticmode As String
+        Get
+            Return Language.sTxt("MenuAutomaticmode")
+        End Get
+    End Property
+
+    Public ReadOnly Property I18N_MenuManualMode As String
+        Get
+            Return Language.sTxt("MenuManualMode")
+        End Get
+    End Property
+
+    Public ReadOnly Property I18N_MenuRecipes As String
+        Get
+            Return Language.sTxt("MenuRecipes")
+        End Get
+    End Property
+
+    Public ReadOnly Property I18N_MenuSettings As String
+        Get
+            Return Language.sTxt("MenuSettings")
         End Get
     End Property
 
@@ -2991,6 +3021,12 @@ Public Module LanguageI18N
     Public ReadOnly Property I18N_ShotSize As String
         Get
             Return Language.sTxt("ShotSize")
+        End Get
+    End Property
+
+    Public ReadOnly Property I18N_ShowAllPlots As String
+        Get
+            Return Language.sTxt("ShowAllPlots")
         End Get
     End Property
 
