@@ -1,4 +1,3 @@
-Imports Splat
 Imports RALBETO.Framework.Core
 Imports RALBETO.Framework.Networking
 Imports RALBETO.Framework.Threading

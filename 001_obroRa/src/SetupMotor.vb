@@ -1,4 +1,3 @@
-Imports Splat
 Imports obroRa.XML
 Imports RALBETO.Updater
 ''' <summary>

@@ -1,4 +1,3 @@
-Imports Splat
 Imports RALBETO.Framework.Plotting
 Imports RALBETO.Framework.Core
 

@@ -1,5 +1,3 @@
-Imports Splat
-
 Public Class ucProductInfo
 
     Private ReadOnly _myDesignMode As Boolean

@@ -1,4 +1,3 @@
-Imports Splat
 Imports System.IO.Ports
 Imports RALBETO.Framework.Core
 Imports RALBETO.Framework.Core.UI
