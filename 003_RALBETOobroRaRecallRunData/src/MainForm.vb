@@ -908,7 +908,7 @@ Public Class MainForm
     Private Sub _RemoveCapture()
         Dim removableCaptures As New List(Of PlottingCapture)
 
-        For Each capture In _plottingCaptures
+        For Each capture As PlottingCapture In _plottingCaptures
             If Not _ListContainsItem(CInt(capture.Cycle)) Then
                 removableCaptures.Add(capture)
 
@@ -921,7 +921,7 @@ Public Class MainForm
             End If
         Next
 
-        For Each capture In removableCaptures
+        For Each capture As PlottingCapture In removableCaptures
             _plottingCaptures.Remove(capture)
         Next
 
@@ -1297,7 +1297,7 @@ Public Class MainForm
             BaseWorkspaceForm.ShowPopup(viewer, Sub(popup As Control, result As DialogResult, context As Object)
                                                 End Sub)
         Else
-            viewer.CreateForm(Me)
+            OutOfWorkspaceFormHelpers.CreateForm(viewer, Me)
         End If
     End Sub
 

@@ -28,7 +28,7 @@ Public Class PlotOptionsForm
                 Using languageForm As New LanguageOptionsForm With {.Location = Location, .Size = Size}
                     languageForm.ShowDialog(Me)
                 End Using
-                Splat.Locator.Current.GetService(Of ISettingsSvc)()("Language") = CInt(Language.ActiveLanguage)
+                CType(Splat.Locator.Current.GetService(GetType(ISettingsSvc)), ISettingsSvc)("Language") = CInt(Language.ActiveLanguage)
             End Sub
     End Sub
     ''' <summary>
