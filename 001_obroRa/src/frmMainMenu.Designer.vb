@@ -42,6 +42,7 @@ Partial Class frmMainMenu
         Me.flpMenu.MinimumSize = New System.Drawing.Size(20, 20)
         Me.flpMenu.Name = "flpMenu"
         Me.flpMenu.Size = New System.Drawing.Size(20, 20)
+        Me.flpMenu.WrapContents = False
         Me.flpMenu.TabIndex = 0
         '
         'CommonHeader
