@@ -14,6 +14,7 @@ Public Class UpdateManager
     Private ReadOnly _logger As ILoggingSvc
     Private ReadOnly _packagePath As String
     Private _ssh As SshClient
+    Private _port As Integer = 22
 
     Public Event StateChanged As UpdaterEventHandler Implements IUpdateManager.StateChanged
     Public Event Finished As UpdaterEventHandler Implements IUpdateManager.Finished
@@ -76,6 +77,7 @@ Public Class UpdateManager
     ''' A failed connection is logged, not thrown: Connected tells.
     ''' </summary>
     Public Sub Connect(host As String, port As Integer, username As String, password As String) Implements IUpdateManager.Connect
+        _port = port
         _ssh = New SshClient(host, port, username, password)
         Try
             _ssh.Connect()
@@ -90,9 +92,17 @@ Public Class UpdateManager
         End Get
     End Property
 
+    ''' <summary>
+    ''' The controller answers when its SSH port (the one given to Connect) takes a connection
+    ''' within a second.
+    ''' </summary>
     Public Function Ping(host As String) As Boolean Implements IUpdateManager.Ping
-        Using pinger As New Net.NetworkInformation.Ping()
-            Return pinger.Send(host, 1000).Status = Net.NetworkInformation.IPStatus.Success
+        Using client As New Net.Sockets.TcpClient()
+            Try
+                Return client.ConnectAsync(host, _port).Wait(1000) AndAlso client.Connected
+            Catch ex As AggregateException
+                Return False
+            End Try
         End Using
     End Function
 
