@@ -7,8 +7,6 @@ Imports System.IO
 Imports RALBETO.Framework.Networking
 Imports RALBETO.Framework.Core.UI
 Imports obroRa.Networking
-Imports obroRa.Networking.PMAC_Commands
-Imports obroRa.Networking.PMAC_Commands.PMAC_Commands
 Imports RALBETO.Framework.Core
 Imports Splat
 
@@ -323,7 +321,7 @@ Public Module Globals
 
         Return removableMediaRoot
     End Function
-    Public Enum Yaxis
+    Public Enum YaxisIndex
         Pos
         Vel
         Fe
@@ -436,6 +434,49 @@ Public Module Globals
         NotPresent
         Disabled
         Enabled
+    End Enum
+
+    Public LogRoot As New LogRootData
+
+    ''' <summary>
+    ''' The run log's root: the cycle parameter profile selected for it.
+    ''' </summary>
+    Public Class LogRootData
+        Public ReadOnly CycleParams As New CycleParamsLog
+
+        Public Class CycleParamsLog
+            Public Property SelectedProfile As String
+        End Class
+    End Class
+
+    ''' <summary>
+    ''' The controller's calibration status codes (PMAC_Commands.Calibration_Status) under the names
+    ''' the alarms use.
+    ''' </summary>
+    Public Enum CalibrationStatus
+        NOT_DEFINED = Calibration_Status.k_cal_not_calibrated
+        PROGRESS = Calibration_Status.k_cal_status_OK
+        ERR_DID_NOT_MOVE = Calibration_Status.k_cal_status_Not_Responding
+        ERR_NOT_ENOUGH_MOVEMENT = Calibration_Status.k_cal_status_Invalid_Range
+        ERR_REVERSE = Calibration_Status.k_cal_status_Reverse
+        ERR_STUCK_AT_LIMIT = Calibration_Status.k_cal_stuck_at_limit
+        ERR_CANT_FIND_LIMIT = Calibration_Status.k_cal_cant_find_limit
+        ERR_DIDNT_CLOSE = Calibration_Status.k_cal_failed_to_close
+        ERR_MOTOR_DIDNT_ENABLE = Calibration_Status.k_cal_motor_did_not_enable
+        ERR_HOME_CURRENT_TIMEOUT = Calibration_Status.k_cal_motor_did_not_reach_current
+        ERR_MOTOR_DIDNT_MOVE_FROM_STOP = Calibration_Status.k_cal_motor_did_not_move_from_hardstop
+    End Enum
+
+    ''' <summary>
+    ''' The controller's preload status codes (PMAC_Commands.PreLoad_Status) under the names the
+    ''' alarms use.
+    ''' </summary>
+    Public Enum PreloadStatus
+        NOT_DEFINED = PreLoad_Status.k_preload_init
+        PROGRESS = PreLoad_Status.k_preload_status_OK
+        ERR_FAILED_TO_GET_BACK = PreLoad_Status.k_preload_failed_to_move_back
+        ERR_FAILED_TO_FIND_GATE = PreLoad_Status.k_preload_failed_to_find_gate
+        ERR_REACHED_MAX_CALIB_TRAVEL = PreLoad_Status.k_preload_reached_max_travel
     End Enum
 
     Public Enum FilterType
@@ -1467,9 +1508,10 @@ Public Module Globals
     ''' <summary>
     ''' Low maps to the Minus plot and High to the Plus plot. Any other monitor or plot type throws.
     ''' </summary>
+    <Runtime.CompilerServices.Extension>
     Public Function ToPlotsEnum(ByVal pmMonitorType As PM_MonitorType, ByVal pmPlotType As PM_Plot_Type) As Plots
         Select pmMonitorType
-            Case PM_MonitorType.PRECNTRL
+            Case PM_MonitorType.PressureControl
                 Select pmPlotType
                     Case PM_Plot_Type.Low
                         Return Plots.PM_PreCntrl_Minus
@@ -1495,6 +1537,15 @@ Public Module Globals
                 Throw New Exception("ToMotorParam")
         End Select
 
+    End Function
+
+    ''' <summary>
+    ''' The name of the captured trace that a monitor type checks (see TraceDataStorage).
+    ''' </summary>
+    <Runtime.CompilerServices.Extension>
+    Public Function ToPlottingTraceName(ByVal pmMonitorType As PM_MonitorType) As String
+        If pmMonitorType = PM_MonitorType.PressureControl Then Return "Pressure Profile"
+        Return "Position"
     End Function
 
     ''' <summary>

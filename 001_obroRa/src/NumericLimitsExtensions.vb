@@ -1,5 +1,5 @@
 Imports RALBETO.Framework.Core
-Imports PMAC_Commands
+Imports obroRa.PMAC_Commands
 Public Module NumericLimitsExtensions
 
 #Region "Add keys here for NumericLimits.vb keys for PMAC_Property Database value"
@@ -49,6 +49,7 @@ Public Module NumericLimitsExtensions
     ''' Performs NumericLimit assignments.
     ''' </summary>
     ''' <param name="controls"></param>
+    <Runtime.CompilerServices.Extension>
     Public Sub SetupNumericLimits(controls As IEnumerable(Of Control))
         ' Only controls implementing INumericInput2 are considered. Each control's Tag names the
         ' limits it gets.
@@ -82,7 +83,7 @@ Public Module NumericLimitsExtensions
         ' A missing container does nothing. names must not be Nothing, or GetEnumerator throws.
         If control Is Nothing Then Return
 
-        Dim controls = (control.GetChildren()).Where(Function(c) TypeOf c Is INumericInput2)
+        Dim controls = (ControlsHelpers.GetChildren(control)).Where(Function(c) TypeOf c Is INumericInput2)
         Dim en = controls.GetEnumerator()
         Dim ls = names.GetEnumerator()
         ' And, not AndAlso, so both enumerators advance on every pass.

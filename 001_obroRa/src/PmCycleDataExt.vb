@@ -4,12 +4,14 @@ Imports RALBETO.Framework.Threading
 
 Public Module PmCycleDataExt
 
+    <Runtime.CompilerServices.Extension>
     Function ToStorageString(ByVal pm_cycle_data As PmCycleData) As String
         ' Field order must match the token indexes in ToPmCycleData. Tolerance keeps two
         ' decimals, so it does not round-trip exactly.
         Return $"{pm_cycle_data.PlottingTraceName}{vbTab}{pm_cycle_data.MotorId}{vbTab}{pm_cycle_data.CycleNumber}{vbTab}{pm_cycle_data.ToleranceResult.ToString("0.00")}{vbTab}{pm_cycle_data.TimeStamp.ToString("s")}{vbTab}{pm_cycle_data.OutOfTolerance}"
     End Function
 
+    <Runtime.CompilerServices.Extension>
     Function ToPmCycleData(ByVal serialized As String) As PmCycleData
         Try
             Dim tokenized = serialized.Split(vbTab)
@@ -34,8 +36,8 @@ Public Module PmCycleDataExt
         For i As Integer = first_cycle To last_cycle - 1
             For j As Integer = 1 To 4
                 ' Tolerance is j / i as a Double, e.g. motor 2 at cycle 4 gives 0.5.
-                test_data.Add(New PmCycleData(PM_MonitorType.PM_CYCLE_TIME, j, i, j / i, Date.Now, False))
-                test_data.Add(New PmCycleData(PM_MonitorType.PM_TOLERANCE, j, i, j / i, Date.Now, False))
+                test_data.Add(New PmCycleData(PM_MonitorType.PinPosition, j, i, j / i, Date.Now, False))
+                test_data.Add(New PmCycleData(PM_MonitorType.PressureControl, j, i, j / i, Date.Now, False))
             Next j
         Next i
 

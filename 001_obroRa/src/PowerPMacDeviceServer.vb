@@ -1076,7 +1076,7 @@ Partial Public Class PowerPMacDeviceServer
             End If
         End If
 
-        list.AddBits(GatherVariableType.StartOfInjection, Controller.start_inj1, Controller.start_inj2, Controller.sop)
+        list.AddBits(GatherVariableType.StartOfInjection, {Controller.start_inj1, Controller.start_inj2, Controller.sop})
 
         list.AddAddress(GatherVariableType.StartOfInjection, "p466")
 
@@ -1322,7 +1322,7 @@ Partial Public Class PowerPMacDeviceServer
         '
         Dim setupPpmac = gActiveSetup.FilePath
 
-        Dim sourceXml As New Xml.XmlDocument
+        Dim sourceXml As New System.Xml.XmlDocument
 
         Try
             sourceXml.Load(setupPpmac)

@@ -15,6 +15,11 @@ Public Class StepSequencer
         MOVE_Full_Flow = 10 'Value confirm with UI teams 
     End Enum
 
+    Public Enum MoveType
+        ' The controller's step sequencer has no indexer move (see MoveToType), so no step takes it.
+        Indexer = -1
+    End Enum
+
     Public Enum MoveTriggerType
         None = 0
 

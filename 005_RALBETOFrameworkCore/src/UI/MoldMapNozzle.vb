@@ -15,6 +15,8 @@ Public Class MoldMapNozzle
     Public Enum NozzleShape
         Circle = 0
         Square = 1
+        ' No nozzle takes Hidden.
+        Hidden = 2
     End Enum
 
     Public Class AnnotationChangedEventArgs
