@@ -67,22 +67,59 @@ Public Class ControllerStandInTests
         End Using
     End Sub
 
-    ' C1-C2: the shipped package is uploaded, unpacked and its script run on the controller.
+    ' C1-C2: the shipped package is uploaded, unpacked and its script run on the controller, step by step.
     <Fact>
     Public Sub PackageUpdateRunsOnTheController()
-        Dim storage = Path.Combine(_fixture.Files.Root, "..", Path.GetFileName(_fixture.Files.Root) & "-updater")
+        Dim storage = _Storage()
         Dim updater As New RALBETO.Updater.UpdateManager(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ralbeto.package.tar"), _logger, storage)
         updater.Connect("127.0.0.1", 22, ControllerStandInFixture.User, "wrong")
         Assert.False(updater.Connected)
 
-        updater.Connect("127.0.0.1", 22, ControllerStandInFixture.User, ControllerStandInFixture.Password)
-        Assert.True(updater.Connected)
-        Dim finished As New ManualResetEventSlim()
-        AddHandler updater.Finished, Sub(s, e) finished.Set()
-        updater.Run("run load default")
-        Assert.True(finished.Wait(30000))
+        Dim states = _Run(updater)
+
         Assert.Equal(CInt(FirmwareUpdateStatus.Pass), updater.Status)
+        Assert.Equal({LanguageI18N.I18N_UpdaterUploadedPackageToController, LanguageI18N.I18N_UpdaterExtractedPackageOnController,
+                      LanguageI18N.I18N_UpdaterExecutedUpdateScriptOnController, LanguageI18N.I18N_Finished}, states)
         Assert.True(File.Exists(_fixture.Files.Local("/var/ftp/" & UpdaterGlobal.PLC5Path.Replace("\"c, "/"c))))
         Directory.Delete(storage, True)
     End Sub
+
+    ' C2: a package whose files don't match its checksums fails on the controller, and says so.
+    <Fact>
+    Public Sub DamagedPackageUpdateFails()
+        Dim storage = _Storage()
+        Dim source = Path.Combine(storage, "source")
+        PackageManager.ExtractPackage(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ralbeto.package.tar"), source)
+        File.AppendAllText(Path.Combine(source, UpdaterGlobal.PLC5Path.Replace("\"c, Path.DirectorySeparatorChar)), "p455=1")
+        Dim updater As New RALBETO.Updater.UpdateManager(PackageManager.CreatePackage(source, storage, UpdaterGlobal.PackageName), _logger, storage)
+
+        Dim states = _Run(updater)
+
+        Assert.Equal(CInt(FirmwareUpdateStatus.Fail), updater.Status)
+        Assert.Equal({LanguageI18N.I18N_UpdaterUploadedPackageToController, LanguageI18N.I18N_UpdaterExtractedPackageOnController,
+                      LanguageI18N.I18N_UpdaterUpdateFailed}, states)
+        Assert.Contains("FAILED", File.ReadAllText(Path.Combine(storage, UpdaterGlobal.LogFileName)))
+        Directory.Delete(storage, True)
+    End Sub
+
+    Private Function _Storage() As String
+        Return Path.Combine(Path.GetDirectoryName(_fixture.Files.Root), Path.GetFileName(_fixture.Files.Root) & "-updater-" & Guid.NewGuid().ToString("N"))
+    End Function
+
+    ''' <summary>Connects as the updater does and runs the update: the states it reports, the last one Finished's.</summary>
+    Private Function _Run(updater As RALBETO.Updater.UpdateManager) As List(Of String)
+        Dim states As New List(Of String)
+        Dim finished As New ManualResetEventSlim()
+        updater.SuppressControllerMessages = True
+        updater.Connect("127.0.0.1", 22, ControllerStandInFixture.User, ControllerStandInFixture.Password)
+        Assert.True(updater.Connected)
+        AddHandler updater.StateChanged, Sub(s, e) states.Add(e.Message)
+        AddHandler updater.Finished, Sub(s, e)
+                                         states.Add(e.Message)
+                                         finished.Set()
+                                     End Sub
+        updater.Run("run load default")
+        Assert.True(finished.Wait(30000))
+        Return states
+    End Function
 End Class
