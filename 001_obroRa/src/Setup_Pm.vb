@@ -525,21 +525,23 @@ Public Class UpdaterHelpers
         _process.StartInfo.RedirectStandardOutput = True
         _process.StartInfo.RedirectStandardError = True
         Dim UpdaterOperationMode As FirmwareUpdateMode = FirmwareUpdateMode.None
-        ' The lambda captures UpdaterOperationMode, so each stdout line is passed the latest
-        ' mode parsed from stderr, not the value at subscription time.
-        AddHandler _process.OutputDataReceived, Sub(sender, e)
-                                                    updaterDataHandler.Invoke(sender, e, UpdaterOperationMode)
-                                                End Sub
-
-        AddHandler _process.ErrorDataReceived, Sub(sender As Object, e As DataReceivedEventArgs)
+        ' The updater writes its mode to stdout. This handler is attached first, so it runs first
+        ' and each stdout line is passed the mode parsed from that line.
+        AddHandler _process.OutputDataReceived, Sub(sender As Object, e As DataReceivedEventArgs)
                                                    If String.IsNullOrEmpty(e.Data) Then Return
-                                                   ' Each non-empty stderr line must be a
+                                                   ' Each non-empty stdout line must be a
                                                    ' FirmwareUpdateMode member name or a number;
                                                    ' anything else makes Enum.Parse throw on the reader
                                                    ' thread. Empty lines and the final Nothing at end
                                                    ' of stream are skipped above.
                                                    UpdaterOperationMode = [Enum].Parse(GetType(FirmwareUpdateMode), e.Data)
                                                End Sub
+
+        ' The lambda captures UpdaterOperationMode, so each stdout line is passed the latest
+        ' mode, not the value at subscription time.
+        AddHandler _process.OutputDataReceived, Sub(sender, e)
+                                                    updaterDataHandler.Invoke(sender, e, UpdaterOperationMode)
+                                                End Sub
 
         _process.Start()
         ' The asynchronous reads may only begin after Start; the handlers must be attached
@@ -548,7 +550,7 @@ Public Class UpdaterHelpers
         _process.BeginErrorReadLine()
 
         ' The handlers run on background threads after Start, so this returns the mode parsed
-        ' from stderr only by the time this line runs, often still None. Later stderr lines
+        ' from stdout only by the time this line runs, often still None. Later stdout lines
         ' change only the captured local, which the output handler passes on.
         Return UpdaterOperationMode
     End Function
