@@ -19,7 +19,12 @@ namespace System.Windows.Forms.DataVisualization.Charting
         public SeriesChartType ChartType { get; set; } = SeriesChartType.Column;
         public string ChartTypeName { get => ChartType.ToString(); set => ChartType = (SeriesChartType)Enum.Parse(typeof(SeriesChartType), value); }
         public string ChartArea { get; set; } = string.Empty;
-        public bool Enabled { get; set; } = true;
+        // Showing, hiding and restyling a series redraws its chart, as the chart does.
+        public bool Enabled { get => _enabled; set { _enabled = value; Chart?.Invalidate(); } }
+        bool _enabled = true;
+        public new Color Color { get => base.Color; set { base.Color = value; Chart?.Invalidate(); } }
+        public new int BorderWidth { get => base.BorderWidth; set { base.BorderWidth = value; Chart?.Invalidate(); } }
+        public new ChartDashStyle BorderDashStyle { get => base.BorderDashStyle; set { base.BorderDashStyle = value; Chart?.Invalidate(); } }
         public bool IsVisibleInLegend { get; set; } = true;
 
         public string AxisLabel { get; set; } = string.Empty;
