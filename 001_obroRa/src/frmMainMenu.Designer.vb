@@ -43,6 +43,7 @@ Partial Class frmMainMenu
         Me.flpMenu.Name = "flpMenu"
         Me.flpMenu.Size = New System.Drawing.Size(20, 20)
         Me.flpMenu.TabIndex = 0
+        Me.flpMenu.WrapContents = False
         '
         'CommonHeader
         '

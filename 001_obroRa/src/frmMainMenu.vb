@@ -168,7 +168,7 @@ Public Class frmMainMenu
         Next m
     End Sub
 
-    Private Sub flpMenu_SizeChanged(sender As Object, e As EventArgs)
+    Private Sub flpMenu_SizeChanged(sender As Object, e As EventArgs) Handles flpMenu.SizeChanged
 
         Helper.CenterInParent(flpMenu)
         ' Horizontal centering is kept, but the vertical position is pinned at 210.
