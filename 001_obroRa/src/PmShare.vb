@@ -59,7 +59,7 @@ Public Class PmShare
                     Return Nothing
                 End If
 
-                _traceMasterPlottingCapture = DataSerializer.Read(Of PlottingCapture)(masterFileName, DataSerializerType.Xml)   'Load our saved data points
+                _traceMasterPlottingCapture = PlottingCaptureExt.ReadPlottingCaptureFromFile(masterFileName)   'Load our saved data points
             End If
             Return _traceMasterPlottingCapture
         Catch ex As Exception
