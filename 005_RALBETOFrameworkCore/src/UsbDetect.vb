@@ -12,7 +12,9 @@ Public Class UsbDetect
 
 #Region "Private fields"
 
-    Private _managementEventWatcher As New ManagementEventWatcher
+    Private _managementEventWatcher As ManagementEventWatcher
+    ' A folder standing in for the stick where WMI is not to be had (appSetting RemovableMediaFolder).
+    Private ReadOnly _mediaFolder As String = Configuration.ConfigurationManager.AppSettings("RemovableMediaFolder")
     Private _driveName As String
     Private _driveLetter As String
     Private _isDetected As Boolean
@@ -45,7 +47,7 @@ Public Class UsbDetect
                 _driveLetter = String.Empty
             Else
                 ' For example "E:" becomes "E:\". Nothing or empty is stored as an empty string.
-                _driveLetter = If(value.EndsWith("\"), value, String.Format("{0}\", value))
+                _driveLetter = If(value.EndsWith(Path.DirectorySeparatorChar), value, value & Path.DirectorySeparatorChar)
             End If
         End Set
     End Property
@@ -60,6 +62,8 @@ Public Class UsbDetect
 #End Region
 
     Public Sub New()
+        If Not String.IsNullOrEmpty(_mediaFolder) Then Return
+        _managementEventWatcher = New ManagementEventWatcher
 
         ' WITHIN 1 makes WMI poll every second. __InstanceOperationEvent also covers
         ' modifications, but the handler acts only on creation and deletion.
@@ -107,6 +111,11 @@ Public Class UsbDetect
         Try
 
             Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
+            If Not String.IsNullOrEmpty(_mediaFolder) Then
+                Me.DriveLetter = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, _mediaFolder)
+                _isDetected = Directory.Exists(Me.DriveLetter)
+                Return
+            End If
             Dim drives() As DriveInfo = DriveInfo.GetDrives()
 
             For Each drive In drives
@@ -298,8 +307,8 @@ Public Class UsbDetect
             Me.Log.Debug("UsbDetect disposed")
 
             ' Stop comes before Dispose so that no event reaches the handler during teardown.
-            _managementEventWatcher.Stop()
-            _managementEventWatcher.Dispose()
+            _managementEventWatcher?.Stop()
+            _managementEventWatcher?.Dispose()
         End If
         Me.disposedValue = True
     End Sub
