@@ -75,7 +75,7 @@ Public Class CK3RecipeFileSystem
 
     Public Overrides ReadOnly Property IsAvailable As Boolean
         Get
-            Return PowerPMacDeviceServer.SshConnectionInfo IsNot Nothing
+            Return CK3FileSystem.IsAvailable
         End Get
     End Property
 
@@ -133,8 +133,8 @@ Public Class CK3RecipeFileSystem
     Public Overrides Function GetItems() As IEnumerable(Of IRecipeFileListItem)
         If Not IsAvailable Then Return Nothing
         Return CK3FileSystem.List(RecipePath).
-            Where(Function(f) f.IsRegularFile AndAlso f.Name.ToLower().EndsWith(".xml")).
-            Select(Function(f) DirectCast(New CK3Recipe(f.Name, f.LastWriteTime), IRecipeFileListItem)).ToList()
+            Where(Function(f) f.Key.ToLower().EndsWith(".xml")).
+            Select(Function(f) DirectCast(New CK3Recipe(f.Key, f.Value), IRecipeFileListItem)).ToList()
     End Function
 
     Public Overrides Function GetItems(item As IRecipeFileListItem) As IEnumerable(Of IRecipeFileListItem)
