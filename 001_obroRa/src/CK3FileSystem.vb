@@ -85,8 +85,15 @@ Public NotInheritable Class CK3FileSystem
         End SyncLock
     End Sub
 
+    ''' <summary>
+    ''' A file of this machine (the mold map's image files) is renamed in place.
+    ''' </summary>
     Public Shared Sub Rename(fromPath As String, toPath As String)
         SyncLock _lock
+            If IO.Path.IsPathRooted(fromPath) AndAlso File.Exists(fromPath) Then
+                File.Move(fromPath, toPath)
+                Return
+            End If
             If _Local(fromPath) IsNot Nothing Then
                 File.Move(_Local(fromPath), _Local(toPath))
                 Return
