@@ -44,7 +44,6 @@ Partial Class frmMainMenu
         Me.flpMenu.Size = New System.Drawing.Size(20, 20)
         Me.flpMenu.WrapContents = False
         Me.flpMenu.TabIndex = 0
-        Me.flpMenu.WrapContents = False
         '
         'CommonHeader
         '
