@@ -494,7 +494,7 @@ Public Class UpdaterHelpers
 
     Public Function StartUpdaterProcess(owner As Windows.Forms.Control, updaterDataHandler As Action(Of Object, DataReceivedEventArgs, FirmwareUpdateMode), majorUpdate As Boolean) As FirmwareUpdateMode
         _process = New Process
-        _process.StartInfo.FileName = My.Settings.UpdaterProgram ' "ralbeto.updater"
+        _process.StartInfo.FileName = IO.Path.Combine(Application.StartupPath, My.Settings.UpdaterProgram) ' "ralbeto.updater", beside the program
         _ownerControl = owner
 
         Dim updater = Splat.DependencyResolverMixins.GetService(Of IUpdateManager)(Splat.Locator.Current, Nothing)
