@@ -43,6 +43,17 @@ Public Class FileOpen
     ''' <summary>With one set, a Delete (Rename) button hands the selected files to it.</summary>
     Public Property DeleteAction As Action(Of IEnumerable(Of String))
     Public Property RenameAction As Action(Of IEnumerable(Of String))
+        Get
+            Return _renameAction
+        End Get
+        Set(value As Action(Of IEnumerable(Of String)))
+            ' The explorer form hands its action on in its own Load, which may come after this
+            ' control's Load.
+            _renameAction = value
+            If _buttons.ContainsKey("Rename") Then _buttons("Rename").Visible = value IsNot Nothing
+        End Set
+    End Property
+    Private _renameAction As Action(Of IEnumerable(Of String))
 
     Public Sub New()
         BackColor = Color.FromArgb(247, 247, 247)

@@ -108,6 +108,7 @@ Public Class TraceMasterBuilder
             Dim trace As PlottingTrace = masterProfile(entry.Key.Item1)(entry.Key.Item2)
 
             trace.Values = entry.Value.Values
+            trace.Cycle = CInt(masterProfile.Cycle)
             trace.Units = entry.Value.Units
             trace.SampleRate = entry.Value.SampleRate
             trace.Description = entry.Value.Description
