@@ -375,8 +375,6 @@ Public Module Globals
     Public Enum RunMode
         LiveController
         NewSimulator
-        ' The live controller under the other names that callers use.
-        SystemController = LiveController : Production = LiveController : Maintenance = LiveController : Service_Mode = LiveController : Application = LiveController
     End Enum
 
     ''' <summary>
@@ -408,7 +406,6 @@ Public Module Globals
         KeepPinClosedControl 'Keep pin closed during production (CL control is not used, and pin valve is closed)
         <ComponentModel.Description("I18N_ControlModeOpenLoopNoFeedback")>
         OpenedLoopNoPosFeedback 'Open loop selected without Position feedback
-        PinPosNoPID = OpenedLoopControl
     End Enum
 
     Public AutoSave As AutoSaveMode = AutoSaveMode.SaveToDisk
@@ -437,8 +434,20 @@ Public Module Globals
         NotPresent
         Disabled
         Enabled
-        Undefined = NotPresent
     End Enum
+
+    Public LogRoot As New LogRootData
+
+    ''' <summary>
+    ''' The run log's root: the cycle parameter profile selected for it.
+    ''' </summary>
+    Public Class LogRootData
+        Public ReadOnly CycleParams As New CycleParamsLog
+
+        Public Class CycleParamsLog
+            Public Property SelectedProfile As String
+        End Class
+    End Class
 
     ''' <summary>
     ''' The controller's calibration status codes (PMAC_Commands.Calibration_Status) under the names
@@ -1502,7 +1511,7 @@ Public Module Globals
     <Runtime.CompilerServices.Extension>
     Public Function ToPlotsEnum(ByVal pmMonitorType As PM_MonitorType, ByVal pmPlotType As PM_Plot_Type) As Plots
         Select pmMonitorType
-            Case PM_MonitorType.PRECNTRL
+            Case PM_MonitorType.PressureControl
                 Select pmPlotType
                     Case PM_Plot_Type.Low
                         Return Plots.PM_PreCntrl_Minus
