@@ -43,7 +43,10 @@ Public Module ImageHelpers
     Public Function GetImageNonLocking(path As String) As Image
         Using stream As New MemoryStream(File.ReadAllBytes(path))
             Using loaded = Image.FromStream(stream)
-                Return New Bitmap(loaded)
+                ' The copy keeps the file's resolution (Mono gives a new bitmap none).
+                Dim copy As New Bitmap(loaded)
+                copy.SetResolution(loaded.HorizontalResolution, loaded.VerticalResolution)
+                Return copy
             End Using
         End Using
     End Function
