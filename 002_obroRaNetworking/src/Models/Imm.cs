@@ -512,7 +512,9 @@ namespace obroRa.Networking.Models {
                 case CycleState.Idle:
                     break;
                 case CycleState.Cooling:
-                    _StartCooling();
+                    // Entered with the mold-open action already pending; one is enough.
+                    if (_delayedActions.Count == 0)
+                        _StartCooling();
                     break;
                 case CycleState.Pause:
                 case CycleState.MoldClosed:
@@ -520,7 +522,8 @@ namespace obroRa.Networking.Models {
                     _CheckIfInManual();
                     break;
                 case CycleState.MoldClosing:
-                    _StartMoldClosing();
+                    if (_delayedActions.Count == 0)
+                        _StartMoldClosing();
                     break;
                 case CycleState.Injecting:
                     _EvaluateInjectingState();
