@@ -1,0 +1,158 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports RALBETO.Framework.Core
+Imports RALBETO.Framework.Core.UI
+Imports Splat
+
+''' <summary>
+''' The program as it runs with \SIM: its services, the in-process simulated controller and the
+''' connection that reads the controller's parameters.
+''' </summary>
+Public Class SimulatedProgram
+
+    Private Shared ReadOnly _lock As New Object
+    Private Shared _started As Boolean
+    Private Shared _answerer As Timer
+
+    ''' <summary>The texts of the program's message boxes, each answered with its first button.</summary>
+    Public Shared ReadOnly Messages As New Concurrent.ConcurrentQueue(Of String)
+
+    Private Shared Sub _Answer(state As Object)
+        Try
+            For Each box In Application.OpenForms.OfType(Of RALBETO.Framework.Core.UI.MessageBox).ToList
+                If box.IsHandleCreated AndAlso box.Tag Is Nothing Then
+                    box.Tag = "answered"
+                    box.BeginInvoke(Sub()
+                                        Messages.Enqueue(String.Join(" ", ControlsHelpers.GetChildren(box).OfType(Of Label).Select(Function(l) l.Text)))
+                                        box.AcceptButton.PerformClick()
+                                    End Sub)
+                End If
+            Next
+        Catch ex As InvalidOperationException ' the open forms changed meanwhile
+        End Try
+    End Sub
+
+    Public Shared Sub Start()
+        SyncLock _lock
+            If _started Then Return
+            ' A test host is not the program's folder (the menu file is looked up beside the host):
+            ' the message about it, and those the tests provoke, are answered and kept.
+            _answerer = New Timer(AddressOf _Answer, Nothing, 200, 200)
+            Dim root = AppDomain.CurrentDomain.BaseDirectory
+            Globals.SetPaths(root)
+            For Each folder In {sSoftwareSetupPath, sMoldSetupPath, sConnectionSetup, sTracePath, sSystemActiveReports, sLogPath}
+                Directory.CreateDirectory(folder)
+            Next
+            Globals.TheRunMode = Globals.RunMode.NewSimulator
+            ' The services AppBootstrapper registers that these jobs use (it needs an entry
+            ' assembly, which a test host has not).
+            Dim resolver = Locator.CurrentMutable
+            resolver.RegisterConstant(Of IStandardActuatorDefinitionsSvc)(New StandardActuatorDefinitionsSvc(Path.Combine(sSystem, "StandardActuatorDefinitions")))
+            Dim rm As New Resources.ResourceManager("obroRa.Resources", GetType(AppBootstrapper).Assembly)
+            resolver.RegisterConstant(Of IUpdateManager)(New RALBETO.Updater.UpdateManager(DirectCast(rm.GetObject("ralbeto_package"), Byte()), New LoggingSvc(New WrappingFullLogger(New DebugLogger()), Nothing), sUserPath))
+            Assert.True(Reload(Sub() ConnectionMgr.Current.StartConnection(Nothing, True)))
+            _started = True
+        End SyncLock
+    End Sub
+
+    ''' <summary>Runs a connection or recipe reload and waits until it has read the controller.</summary>
+    Public Shared Function Reload(Optional start As Action = Nothing) As Boolean
+        Dim finished As New ManualResetEvent(False)
+        Dim handler As EventHandler = Sub(s, e) finished.Set()
+        AddHandler ConnectionMgr.Current.ConnectionFinished, handler
+        Try
+            If start Is Nothing Then ConnectionMgr.Current.StartReloadRecipe() Else start()
+            Return Until(Function() finished.WaitOne(0), 60) AndAlso ConnectionMgr.Current.IsConnected
+        Finally
+            RemoveHandler ConnectionMgr.Current.ConnectionFinished, handler
+        End Try
+    End Function
+
+    ''' <summary>Keeps the user interface going until the condition holds, for at most the given seconds.</summary>
+    Public Shared Function Until(condition As Func(Of Boolean), Optional seconds As Integer = 10) As Boolean
+        Dim deadline = Date.Now.AddSeconds(seconds)
+        Do
+            If condition() Then Return True
+            Application.DoEvents()
+            Thread.Sleep(50)
+        Loop While Date.Now < deadline
+        Return condition()
+    End Function
+
+    ''' <summary>The controller's value of a variable, asked over the connection.</summary>
+    Public Shared Function Read(name As String) As Double
+        Return ConnectionMgr.Current.DeviceServer.GetValue({name})(0)
+    End Function
+
+    ''' <summary>Waits for the controller to hold the value.</summary>
+    Public Shared Function Holds(name As String, value As Double) As Boolean
+        Return Until(Function() Math.Abs(Read(name) - value) < 0.0001)
+    End Function
+
+    ''' <summary>Shows a panel the way the workspace does, on a form of its own.</summary>
+    Public Shared Function Show(Of T As Control)(panel As T) As T
+        Dim host As New Form With {.Width = 1920, .Height = 1000}
+        host.Controls.Add(panel)
+        host.Show()
+        Application.DoEvents()
+        Return panel
+    End Function
+
+    ''' <summary>Closes the panel the way the workspace does: KillMe, then its form.</summary>
+    Public Shared Sub Close(panel As Control)
+        Dim host = panel.FindForm
+        CallByName(panel, "KillMe", CallType.Method)
+        If host IsNot Nothing Then host.Close()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A control of the panel by its designer name.</summary>
+    Public Shared Function Part(Of T)(panel As Control, name As String) As T
+        Return CType(panel.GetType.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(panel), T)
+    End Function
+
+    ''' <summary>Types a value on the program's keypad for the input, as a user would.</summary>
+    Public Shared Sub Type(input As ucSTDNumericInput, value As String)
+        KeyPadForm.Simulate(input, value, 10, 10)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>True when the input's limits refuse the value (the keypad then says so).</summary>
+    Public Shared Function Refuses(input As ucSTDNumericInput, value As Double) As Boolean
+        Dim message As String = Nothing
+        Return Not NumericValidator.Validate(input, value, message) AndAlso Not String.IsNullOrEmpty(message)
+    End Function
+End Class
+
+<CollectionDefinition("Program", DisableParallelization:=True)>
+Public Class ProgramCollection
+End Class
+
+''' <summary>
+''' A24-A35: the system-settings tile, the system setup wizard and the AI calibration wizard, on the
+''' simulated controller.
+''' </summary>
+<Collection("Program")>
+Public Class SettingsTests
+
+    Public Sub New()
+        SimulatedProgram.Start()
+    End Sub
+
+    <Fact>
+    Public Sub A27_ControllerSettingsReachTheControllerAndSurviveAReload()
+        Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsController)
+        Dim velocity = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "sngOpenCloseVel")
+        Assert.True(SimulatedProgram.Refuses(velocity, 99))
+        SimulatedProgram.Type(velocity, "25")
+        SimulatedProgram.Part(Of OptionButton)(panel, "obYes").Checked = True
+        SimulatedProgram.Close(panel)
+
+        Assert.True(SimulatedProgram.Holds("p1127", 25))
+        Assert.True(SimulatedProgram.Reload())
+        Assert.Equal(25.0F, Globals.Controller._open_close_speed.IoValue)
+        Assert.True(Globals.Controller.closePinsWhenGateOpen.IoValue)
+    End Sub
+
+End Class
