@@ -141,6 +141,24 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub A24_CycleDataReachesTheControllerAndTheFileCountsAreKept()
+        Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsCycleData)
+        Dim extend = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "sngExtendDataCollection")
+        Dim activeFiles = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "iMaxActiveFiles")
+        Assert.True(SimulatedProgram.Refuses(activeFiles, 5))
+        SimulatedProgram.Type(extend, "1.5")
+        SimulatedProgram.Type(activeFiles, "40")
+        SimulatedProgram.Close(panel)
+
+        Assert.True(SimulatedProgram.Holds("p663", 1.5))
+        ' The simulated machine cools one second longer than the extended collection.
+        Assert.Equal(2500UI, CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm.CoolingDuration)
+        Assert.Equal(40, obroRa.My.MySettings.Default.iMaxActiveFiles)
+        Assert.True(SimulatedProgram.Reload())
+        Assert.Equal(1.5F, Globals.Controller._ExtendDataCollection.IoValue)
+    End Sub
+
+    <Fact>
     Public Sub A27_ControllerSettingsReachTheControllerAndSurviveAReload()
         Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsController)
         Dim velocity = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "sngOpenCloseVel")
@@ -153,6 +171,23 @@ Public Class SettingsTests
         Assert.True(SimulatedProgram.Reload())
         Assert.Equal(25.0F, Globals.Controller._open_close_speed.IoValue)
         Assert.True(Globals.Controller.closePinsWhenGateOpen.IoValue)
+    End Sub
+
+    <Fact>
+    Public Sub A28_ErrorDetectionReachesTheControllerAndSurvivesAReload()
+        Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsErrDetection)
+        Dim sequenceCheck = SimulatedProgram.Part(Of RALBETO.Framework.Core.UI.CheckBox)(panel, "chkSsNotDoneEnabled")
+        If Not sequenceCheck.IsSelected Then sequenceCheck.PerformClick()
+        Dim delay = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "sngCheckSSErrorDelay")
+        Assert.True(SimulatedProgram.Refuses(delay, 150))
+        SimulatedProgram.Type(delay, "3")
+        SimulatedProgram.Close(panel)
+
+        Assert.True(SimulatedProgram.Holds("p645", 3))
+        Assert.True(SimulatedProgram.Reload())
+        ' Checked at the end of injection (the default choice once enabled).
+        Assert.True(Globals.Controller.ss_notdone_on_EOI.IoValue)
+        Assert.Equal(3.0F, Globals.Controller._set_SS_delay.IoValue)
     End Sub
 
 End Class
