@@ -159,6 +159,46 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub A25_ScrewConfigurationIsKeptInTheSettings()
+        Dim panel = SimulatedProgram.Show(New ucSetupScrewConfiguration)
+        Dim shotSize = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "tboxShotSize")
+        Assert.True(SimulatedProgram.Refuses(shotSize, 150))
+        SimulatedProgram.Type(shotSize, "42")
+        SimulatedProgram.Type(SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "tboxPackTime"), "3.5")
+        SimulatedProgram.Close(panel)
+
+        obroRa.My.MySettings.Default.Reload()
+        Assert.Equal(42.0F, obroRa.My.MySettings.Default.ShotSize)
+        Dim reopened = SimulatedProgram.Show(New ucSetupScrewConfiguration)
+        Assert.Equal("3.5", SimulatedProgram.Part(Of ucSTDNumericInput)(reopened, "tboxPackTime").sValue)
+        SimulatedProgram.Close(reopened)
+    End Sub
+
+    <Fact>
+    Public Sub A26_ExtraInputsShowTheControllerSignals()
+        ' The machine's E-stop released and its gate closed, so the simulated controller updates
+        ' its analog inputs; digital inputs 1 and 3 on.
+        Dim simulator = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator
+        simulator.Imm.EStop = obroRa.Networking.Models.Imm.EStopCondition.NotPressed
+        simulator.Imm.SafetyGate = obroRa.Networking.Models.Imm.SafetyGateCondition.Closed
+        simulator.Controller.ECAT(0).IO(Globals._a_xdi).Data = 5
+
+        Dim analog = SimulatedProgram.Show(New ucInterfaceSignalsExtraAnalogInputs)
+        Dim digital = SimulatedProgram.Show(New ucInterfaceSignalsExtraDigitalInputs)
+        Dim analogRows = ControlsHelpers.GetChildren(analog).OfType(Of CardRow).Where(Function(r) TypeOf r.Parent Is FlowLayoutPanel).Select(Function(r) r.Info).ToList
+        Dim digitalRows = ControlsHelpers.GetChildren(digital).OfType(Of CardRow).Where(Function(r) TypeOf r.Parent Is FlowLayoutPanel).Select(Function(r) r.Info).ToList
+
+        Assert.Equal(Globals._max_xai, analogRows.Count)
+        ' Each analog row shows the controller's count over 1500 counts per volt.
+        Dim counts = ConnectionMgr.Current.DeviceServer.GetExtraAi(Enumerable.Range(1, Globals._max_xai))
+        Assert.True(SimulatedProgram.Until(Function() analogRows.Select(Function(r) r.Counts).SequenceEqual(counts.Select(Function(c) CInt(c))) AndAlso analogRows.All(Function(r) Math.Abs(r.Measurement - r.Counts / 1500) < 0.0001)))
+        ' 5 = inputs 1 and 3 on.
+        Assert.True(SimulatedProgram.Until(Function() digitalRows(0).Measurement = 1 AndAlso digitalRows(1).Measurement = 0 AndAlso digitalRows(2).Measurement = 1))
+        analog.FindForm.Close()
+        digital.FindForm.Close()
+    End Sub
+
+    <Fact>
     Public Sub A27_ControllerSettingsReachTheControllerAndSurviveAReload()
         Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsController)
         Dim velocity = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "sngOpenCloseVel")
