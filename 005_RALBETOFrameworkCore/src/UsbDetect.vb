@@ -12,7 +12,7 @@ Public Class UsbDetect
 
 #Region "Private fields"
 
-    Private _managementEventWatcher As New ManagementEventWatcher
+    Private _managementEventWatcher As ManagementEventWatcher
     Private _driveName As String
     Private _driveLetter As String
     Private _isDetected As Boolean
@@ -61,20 +61,26 @@ Public Class UsbDetect
 
     Public Sub New()
 
-        ' WITHIN 1 makes WMI poll every second. __InstanceOperationEvent also covers
-        ' modifications, but the handler acts only on creation and deletion.
-        _managementEventWatcher.Query = New WqlEventQuery(
-            "SELECT * FROM __InstanceOperationEvent WITHIN 1 WHERE TargetInstance ISA 'Win32_DiskDrive'")
+        Try
+            ' WITHIN 1 makes WMI poll every second. __InstanceOperationEvent also covers
+            ' modifications, but the handler acts only on creation and deletion.
+            _managementEventWatcher = New ManagementEventWatcher(New WqlEventQuery(
+                "SELECT * FROM __InstanceOperationEvent WITHIN 1 WHERE TargetInstance ISA 'Win32_DiskDrive'"))
 
-        AddHandler _managementEventWatcher.EventArrived,
-            Sub(sender, e)
-                ' EventArrived is raised on a WMI worker thread, so Detected and Deleted handlers
-                ' that touch controls must marshal to the UI thread.
-                _EventArrivedHandler(sender, e)
-            End Sub
+            AddHandler _managementEventWatcher.EventArrived,
+                Sub(sender, e)
+                    ' EventArrived is raised on a WMI worker thread, so Detected and Deleted handlers
+                    ' that touch controls must marshal to the UI thread.
+                    _EventArrivedHandler(sender, e)
+                End Sub
 
-        ' Events can arrive before CheckUsb has ever run.
-        _managementEventWatcher.Start()
+            ' Events can arrive before CheckUsb has ever run.
+            _managementEventWatcher.Start()
+        Catch ex As NotImplementedException
+            ' WMI events exist only on Windows (Mono does not implement them): a stick is then
+            ' found only by the scan in CheckUsb.
+            Me.Log.Info("USB insert/remove events are not available")
+        End Try
 
     End Sub
 
@@ -298,8 +304,10 @@ Public Class UsbDetect
             Me.Log.Debug("UsbDetect disposed")
 
             ' Stop comes before Dispose so that no event reaches the handler during teardown.
-            _managementEventWatcher.Stop()
-            _managementEventWatcher.Dispose()
+            If _managementEventWatcher IsNot Nothing Then
+                _managementEventWatcher.Stop()
+                _managementEventWatcher.Dispose()
+            End If
         End If
         Me.disposedValue = True
     End Sub
