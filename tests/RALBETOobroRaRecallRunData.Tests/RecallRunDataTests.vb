@@ -1,0 +1,246 @@
+Imports System.IO
+Imports System.Windows.Forms.DataVisualization.Charting
+Imports RALBETO.Framework.Core
+Imports RALBETO.Framework.Plotting
+Imports RALBETO.obroRa.RecallRunData
+Imports Splat
+Imports Xunit
+
+''' <summary>
+''' The viewer's jobs on run-data files written with the model's serializer: two cycles, each with
+''' start of injection (zone 0) and a position trace in zones 1 and 2. Dialogs are answered from a
+''' timer, as a user would.
+''' </summary>
+Public Class RecallRunDataTests
+    Implements IDisposable
+
+    ''' <summary>
+    ''' The folder the viewer's file explorer opens in when it runs on its own.
+    ''' </summary>
+    Private ReadOnly _folder As String = Path.Combine(Path.GetDirectoryName(GetType(MainForm).Assembly.Location), "Traces")
+    Private ReadOnly _oldDirectory As String = Environment.CurrentDirectory
+    Private ReadOnly _files As String()
+    Private ReadOnly _form As New MainForm
+
+    Public Sub New()
+        Directory.CreateDirectory(_folder)
+        Environment.CurrentDirectory = _folder
+        _files = {_WriteCapture(1, 1.0), _WriteCapture(2, 3.0)}
+        _form.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.OfType(Of Form)().ToList()
+            f.Close()
+        Next
+        Environment.CurrentDirectory = _oldDirectory
+        Directory.Delete(_folder, True)
+    End Sub
+
+    Private Function _WriteCapture(cycle As Integer, position As Double) As String
+        Dim capture As New PlottingCapture With {.Cycle = cycle.ToString, .TimeStamp = $"Mon 14-12-2026 10-0{cycle}-00",
+            .PressureUnit = "PSI", .SampleRate = 0.001, .NumberOfSamples = 3, .FileName = $"Mon 14-12-2026 10-0{cycle}-00.Recipe.{cycle}.json"}
+        For Each zone In {0, 1, 2}
+            capture.Zones.Add(New PlottingZone(zone, 1, ""))
+            Dim trace = New PlottingTrace(If(zone = 0, "Start of Injection 1", "Position"), 0.001, cycle, zone, "")
+            trace.Values.AddRange({0, position * zone, position})
+            capture.Zone(zone).Plots.Add(trace)
+        Next
+        capture.Zone(1).Plots.Add(New PlottingTrace("Velocity", 0.001, cycle, 1, ""))
+        DataSerializer.Save(capture, Path.Combine(_folder, capture.FileName), DataSerializerType.Json)
+        Return Path.Combine(_folder, capture.FileName)
+    End Function
+
+    Private Function _Find(Of T As Control)(name As String, Optional root As Control = Nothing) As T
+        Return CType(If(root, _form).Controls.Find(name, True).Single(), T)
+    End Function
+
+    Private Shared Function _All(Of T As Control)(root As Control) As IEnumerable(Of T)
+        Return root.Controls.OfType(Of T)().Concat(root.Controls.Cast(Of Control)().SelectMany(Function(c) _All(Of T)(c)))
+    End Function
+
+    Private ReadOnly Property _Graph As WaveformGraph
+        Get
+            Return _Find(Of WaveformGraph)("MainGraph")
+        End Get
+    End Property
+
+    Private ReadOnly Property _ListItems As String()
+        Get
+            Return _Find(Of ListBox)("FilesList").Items.OfType(Of String)().ToArray()
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Answers the next dialog of type T that opens.
+    ''' </summary>
+    Private Shared Sub _OnDialog(Of T As Form)(answer As Action(Of T))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                                   If dialog Is Nothing Then Return
+                                   timer.Dispose()
+                                   answer(dialog)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Picks files in the file explorer that the button opens, then presses Open.
+    ''' </summary>
+    Private Sub _Pick(button As String, ParamArray files As String())
+        _OnDialog(Of FileExplorerForm)(
+            Sub(explorer)
+                For Each item In _All(Of ListView)(explorer).Single().Items.Cast(Of ListViewItem)()
+                    item.Selected = files.Contains(CStr(item.Tag))
+                Next
+                _All(Of Button)(explorer).Single(Function(b) b.Text = LanguageI18N.I18N_Open).PerformClick()
+            End Sub)
+        _Find(Of Button)(button).PerformClick()
+    End Sub
+
+    Private Function _Series(plot As Object) As Series
+        Return _All(Of Chart)(_Graph).Single().Series(CStr(plot.Name))
+    End Function
+
+    <Fact>
+    Public Sub ACaptureIsReadWithAPlotForEachTraceThatHasValues()
+        Dim capture = PlotFileParser.ReadFile(_files(0))
+
+        Assert.Equal({0, 1, 2}, capture.Zones.Select(Function(z) z.ZoneNumber))
+        Dim position = CType(capture(1)("Position (1)").Plot, WaveformPlot)
+        Assert.Equal(PlottingTraceColors.GetColor("Position"), position.LineColor)
+        Assert.Null(capture(1)("Velocity (1)").Plot)
+    End Sub
+
+    <Fact>
+    Public Sub AFileThatIsNoCaptureIsRefused()
+        Dim empty = Path.Combine(_folder, "empty.json")
+        File.WriteAllText(empty, "")
+        Dim other = Path.Combine(_folder, "other.json")
+        File.WriteAllText(other, "{""Name"":1}")
+
+        Assert.Equal(LanguageI18N.I18N_InvalidSampleFileNoContent, Assert.ThrowsAny(Of Exception)(Function() PlotFileParser.ReadFile(empty)).Message)
+        Assert.Contains(LanguageI18N.I18N_ZonesCountIsZero, Assert.ThrowsAny(Of Exception)(Function() _form.LoadPlottingCapture(other)).Message)
+    End Sub
+
+    <Fact>
+    Public Sub OpenedFilesArePlottedZoneByZone()
+        _Pick("SelectFilesButton", _files)
+        Dim captures = _files.Select(Function(f) PlotFileParser.ReadFile(f)).ToArray()
+
+        Assert.Equal({"1", "2"}, _ListItems.Select(Function(i) i.Split(" "c)(0)))
+        Assert.Equal(4, _Graph.Plots.Count)
+        Assert.All(_Graph.Plots, Sub(p) Assert.Equal(3, _Series(p).Points.Count))
+        Assert.Equal(2, _Graph.Plots.Where(Function(p) p.YAxis Is _Graph.YAxes(0)).Count)
+
+        _Find(Of NavigationBar)("PinNavBar").SelectionIndex = 1
+        Assert.Equal({0.0, 6.0, 3.0}, _Series(_Graph.Plots.Last()).Points.Select(Function(p) p.YValues(0)))
+    End Sub
+
+    <Fact>
+    Public Sub AppendedFilesJoinAndARenameReachesTheDisk()
+        _Pick("SelectFilesButton", _files(0))
+        _Pick("AppendFilesButton", _files(1))
+        Assert.Equal(2, _ListItems.Length)
+
+        _OnDialog(Of KeyBoardForm)(Sub(keyboard)
+                                       _All(Of TextBox)(keyboard).Single(Function(t) t.Enabled).Text = "Other"
+                                       _Find(Of Button)("btnOK", keyboard).PerformClick()
+                                   End Sub)
+        _OnDialog(Of FileExplorerForm)(
+            Sub(explorer)
+                _All(Of ListView)(explorer).Single().Items.Cast(Of ListViewItem)().First(Function(i) CStr(i.Tag) = _files(0)).Selected = True
+                _All(Of Button)(explorer).Single(Function(b) b.Text = LanguageI18N.I18N_Rename).PerformClick()
+                _All(Of Button)(explorer).Single(Function(b) b.Text = LanguageI18N.I18N_Cancel).PerformClick()
+            End Sub)
+        _Find(Of Button)("AppendFilesButton").PerformClick()
+
+        Assert.True(File.Exists(_files(0).Replace(".Recipe.", ".Other.")))
+    End Sub
+
+    <Fact>
+    Public Sub ACycleIsHiddenAndRemoved()
+        _Pick("SelectFilesButton", _files)
+        Dim list = _Find(Of ListBox)("FilesList")
+
+        list.SelectedIndex = 0
+        _Find(Of Button)("ToggleVisibilityButton").PerformClick()
+        Assert.EndsWith("*", _ListItems(0).Split(" "c)(0))
+        Assert.False(_Series(_Graph.Plots.First()).Enabled)
+
+        list.SelectedIndex = 1
+        _Find(Of Button)("ClearButton").PerformClick()
+        Assert.Equal(1, _ListItems.Length)
+        Assert.Equal(2, _Graph.Plots.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ZoomCarriesOverToAnotherZoneUntilReset()
+        _Pick("SelectFilesButton", _files)
+
+        _Find(Of Button)("ZoomButton").PerformClick()
+        _Find(Of NavigationBar)("PinNavBar").SelectionIndex = 1
+        Assert.True(_Graph.Zoomable)
+
+        _Find(Of Button)("ResetButton").PerformClick()
+        Assert.False(_Graph.Zoomable)
+    End Sub
+
+    <Fact>
+    Public Sub PlotOptionsAreSavedAndReloaded()
+        Dim settings = Locator.Current.GetService(Of ISettingsSvc)()
+        Dim velocity = Not CBool(settings("DisplayVelocity"))
+
+        settings("DisplayVelocity") = velocity
+        settings.Save()
+        settings.Reload()
+
+        Assert.Equal(velocity, settings("DisplayVelocity"))
+        Assert.Equal("ddd dd-MM-yyyy HH-mm-ss", settings("TraceFileDateFormat"))
+    End Sub
+
+    <Fact>
+    Public Sub TheLanguageButtonOpensTheLanguageChoice()
+        Dim options As New PlotOptionsForm(Nothing, Nothing) With {.DisplayLanguageOption = True}
+        options.Show()
+        Dim chosen = False
+        _OnDialog(Of LanguageOptionsForm)(Sub(languageForm)
+                                               chosen = True
+                                               _Find(Of Button)("ApplyButton", languageForm).PerformClick()
+                                           End Sub)
+
+        _Find(Of Button)("LanguageButton", options).PerformClick()
+
+        Assert.True(chosen)
+        Assert.Empty(Application.OpenForms.OfType(Of LanguageOptionsForm)())
+        Assert.Equal(CInt(Language.ActiveLanguage), Locator.Current.GetService(Of ISettingsSvc)()("Language"))
+    End Sub
+
+    <Fact>
+    Public Sub TheReportHoldsOnePlotPerZone()
+        _Pick("SelectFilesButton", _files)
+
+        _Find(Of Button)("ReportButton").PerformClick()
+
+        Dim viewer = Application.OpenForms.OfType(Of Form)().SelectMany(Function(f) _All(Of ReportViewer)(f)).Single()
+        Assert.Equal(2, viewer.ReportContent.Split({"<img"}, StringSplitOptions.None).Length - 1)
+    End Sub
+
+    <Fact>
+    Public Sub TheTraceMasterMergesTheCapturesAndIsLoaded()
+        _Pick("SelectFilesButton", _files)
+        _OnDialog(Of UI.MessageBox)(Sub(box) box.DialogResult = DialogResult.OK)
+        _OnDialog(Of TraceMasterOptionsForm)(Sub(options)
+                                                  _Find(Of Label)("TraceMasterFileNameLabel", options).Text = "master"
+                                                  _Find(Of Button)("DoneButton", options).PerformClick()
+                                              End Sub)
+
+        _Find(Of Button)("TraceMasterButton").PerformClick()
+
+        Assert.Equal({"1", "2", "0"}, _ListItems.Select(Function(i) i.Split(" "c)(0)))
+        Dim master = PlotFileParser.ReadFile(Directory.GetFiles(Path.Combine(_folder, "User", "TraceMaster")).Single())
+        Assert.Equal({0.0, 2.0, 2.0}, master(1)("Position (1)").Values)
+    End Sub
+End Class
