@@ -104,6 +104,7 @@ Partial Class ucPinSelector
         Me.TableLayoutPanel2.ResumeLayout(False)
         Me.TableLayoutPanel1.ResumeLayout(False)
         Me.ResumeLayout(False)
+        Me.PerformLayout()
     End Sub
 
     Private WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel

@@ -127,6 +127,7 @@ Partial Class ucProductionManualModePinCheck
         Me.Size = New System.Drawing.Size(1500, 800)
         Me.tlpMain.ResumeLayout(False)
         Me.ResumeLayout(False)
+        Me.PerformLayout()
     End Sub
 
 

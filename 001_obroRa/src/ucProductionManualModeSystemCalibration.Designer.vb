@@ -133,6 +133,7 @@ Partial Class ucProductionManualModeSystemCalibration
         Me.TableLayoutPanel1.ResumeLayout(False)
         Me.tlpMain.ResumeLayout(False)
         Me.ResumeLayout(False)
+        Me.PerformLayout()
     End Sub
 
 

@@ -340,8 +340,8 @@ namespace obroRa.Networking.Models
                 // this call.
                 _packTime = packTime;
 
-                _StartMovement();
                 MotionState = MotionStates.Injecting;
+                _StartMovement();
 
                 return true;
             }

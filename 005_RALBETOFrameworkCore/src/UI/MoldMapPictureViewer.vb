@@ -323,7 +323,8 @@ Namespace UI
         End Sub
         '針對我畫布上的translate
         Private Sub UpdateImage()
-            If _sourceImage IsNot Nothing Then
+            ' A panel with no area yet (Mono lays it out at zero size first) gets no bitmap.
+            If _sourceImage IsNot Nothing AndAlso _moldMap.Width > 0 AndAlso _moldMap.Height > 0 Then
                 Dim bitmap = CreateBitmap()
 
                 Dim g As Drawing.Graphics = Drawing.Graphics.FromImage(bitmap)
