@@ -323,7 +323,7 @@ Namespace UI
         End Sub
         '針對我畫布上的translate
         Private Sub UpdateImage()
-            ' A panel with no area yet (Mono lays it out at zero size first) gets no bitmap.
+            ' A map without area (Mono lays a docked map out at 0 x 0 first) has nothing to draw.
             If _sourceImage IsNot Nothing AndAlso _moldMap.Width > 0 AndAlso _moldMap.Height > 0 Then
                 Dim bitmap = CreateBitmap()
 
