@@ -148,7 +148,9 @@ namespace obroRa.Networking.Models {
                 // The full-back limit is negative, one mm behind zero (1.5 mm for k_Freedom), e.g.
                 // 300 cnts/mm gives -450 counts.
                 _full_back = backInc * resolution;
+                // A tapered pin, and an hGate pin driven closed by pressure, stops at its seat.
                 _hard_closed = (_controller.p_pin_type(_iMotor) == Controller.PinType.k_Tapered
+                        || _controller.p_Controller_Type == Controller.ControllerType.k_hGate
                     ? _controller.p_closed_pos(_iMotor)
                     : _controller.p_max_travel(_iMotor)) * resolution;
             }
