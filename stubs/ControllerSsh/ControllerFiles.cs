@@ -13,6 +13,15 @@ namespace ControllerSsh
         {
             Root = Path.GetFullPath(root);
             Directory.CreateDirectory(Local(Home));
+            // The controller's starting files, where the root does not hold them yet.
+            var start = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Controller");
+            if (Directory.Exists(start))
+                foreach (var file in Directory.GetFiles(start, "*", SearchOption.AllDirectories))
+                {
+                    var local = Path.Combine(Root, file.Substring(start.Length + 1));
+                    Directory.CreateDirectory(Path.GetDirectoryName(local));
+                    if (!File.Exists(local)) File.Copy(file, local);
+                }
         }
 
         public string Root { get; }

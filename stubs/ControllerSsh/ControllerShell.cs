@@ -128,7 +128,7 @@ namespace ControllerSsh
                     _exit = words.Count > 1 ? int.Parse(words[1]) : 0;
                     return _exit.Value;
                 case "reboot":
-                    _controller.Reboot();
+                    _controller.Reboot(_files.Local(SimulatedController.PlcPrograms));
                     return Exit;
                 case "cd":
                     var dir = Absolute(words.Count > 1 ? words[1] : ControllerFiles.Home);

@@ -15,6 +15,8 @@ namespace ControllerSsh
         public const string MachineSimulation = "synsim.out";
         // The controller program that the gpascii and gather commands reach.
         public const string ControllerProgram = "synfsave.out";
+        // Where the controller's project keeps its PLC programs.
+        public const string PlcPrograms = "/var/ftp/usrflash/Project/PMAC Script Language/PLC Programs";
 
         private readonly SimulatorServer _server;
         private readonly Client _gatherKey;
@@ -96,11 +98,22 @@ namespace ControllerSsh
             }
         }
 
-        /// <summary>A restart: the machine simulation ends and the clock goes back to this machine's.</summary>
-        public void Reboot()
+        /// <summary>
+        /// A restart: the machine simulation ends, the clock goes back to this machine's, and the
+        /// installed project's PLC programs (in plcFolder) make their P-variable settings (p454, the
+        /// firmware version an update brings); "$" marks a hexadecimal value.
+        /// </summary>
+        public void Reboot(string plcFolder)
         {
             Kill(MachineSimulation);
             _clockOffset = TimeSpan.Zero;
+            if (!System.IO.Directory.Exists(plcFolder)) return;
+            foreach (var file in System.IO.Directory.GetFiles(plcFolder, "*.plc"))
+                foreach (System.Text.RegularExpressions.Match m in System.Text.RegularExpressions.Regex.Matches(System.IO.File.ReadAllText(file), @"^\s*[pP](\d+)\s*=\s*(\$[0-9A-Fa-f]+|-?[\d.]+)\s*$", System.Text.RegularExpressions.RegexOptions.Multiline))
+                {
+                    var value = m.Groups[2].Value;
+                    GpAscii($"p{m.Groups[1].Value}={(value.StartsWith("$") ? Convert.ToInt64(value.Substring(1), 16).ToString() : value)}");
+                }
         }
 
         public void Stop()
