@@ -82,6 +82,7 @@ Partial Class ucSetupRecipesMoldMap
         '
         Me.btResetPins.Location = New System.Drawing.Point(1510, 528)
         Me.btResetPins.Size = New System.Drawing.Size(390, 60)
+        Me.btResetPins.Visible = False
         Me.btResetPins.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.btResetPins.Name = "btResetPins"
         Me.btResetPins.TabIndex = 5
