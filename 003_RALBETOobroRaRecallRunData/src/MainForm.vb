@@ -793,14 +793,6 @@ Public Class MainForm
 
         Dim injectionAssignment = (From c In _plottingCaptures From z In c.Zones
                                    Where z.ZoneNumber = zone Select z.MotorNumber).FirstOrDefault()
-        Dim traces = _plottingTraces.Where(Function(t) PlotHelpers.AllowPlotThisPlot(t, injectionAssignment)).ToArray()
-        _mainGraph.Plots.AddRange(traces.Select(Function(t) CType(t.Plot, WaveformPlot)).ToArray())
-        For Each trace In traces
-            trace.Plot.XAxis = _timeAxis
-            trace.Plot.YAxis = _GetAxis(trace.Name)
-            trace.Plot.PlotY(_Convert(trace.Values, trace.Units), trace.StartOffset, trace.SampleRate * _sampleInterval)
-        Next
-
         Dim pressureUnit = _pressureUnitsFromConfig.ToString
         Dim pressureTrace = If(_plottingTraces.Any(Function(t) t.Name = "Pressure Profile"), "Pressure Profile", "Analog Input")
         _timeAxis.Range = New Range(CDbl(_settingsSvc("ScaleTimeMinimum")), _GetTimeScale())
@@ -812,6 +804,14 @@ Public Class MainForm
         _pressureAxis.Range = _GetRange(_plottingTraces, pressureTrace, "ScalePressure", pressureUnit)
         _currentAxis.Range = _GetRange(_plottingTraces, "Current", "ScaleCurrent")
         _startOfInjectionAxis.Range = New Range(0, 1)
+
+        Dim traces = _plottingTraces.Where(Function(t) PlotHelpers.AllowPlotThisPlot(t, injectionAssignment)).ToArray()
+        _mainGraph.Plots.AddRange(traces.Select(Function(t) CType(t.Plot, WaveformPlot)).ToArray())
+        For Each trace In traces
+            trace.Plot.XAxis = _timeAxis
+            trace.Plot.YAxis = _GetAxis(trace.Name)
+            trace.Plot.PlotY(_Convert(trace.Values, trace.Units), trace.StartOffset, trace.SampleRate * _sampleInterval)
+        Next
 
         _ApplyOptions(injectionAssignment)
         _SetDefaultPlotStyles(zone)

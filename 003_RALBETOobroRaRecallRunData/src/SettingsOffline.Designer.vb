@@ -344,9 +344,9 @@ Friend NotInheritable Class SettingsOffline
     <Global.System.Configuration.UserScopedSettingAttribute(),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
      Global.System.Configuration.DefaultSettingValueAttribute("10")>  _
-    Public Property ScaleTimeMaximum() As Decimal
+    Public Property ScaleTimeMaximum() As Double
         Get
-            Return CType(Me("ScaleTimeMaximum"),Decimal)
+            Return CType(Me("ScaleTimeMaximum"),Double)
         End Get
         Set
             Me("ScaleTimeMaximum") = value
