@@ -85,6 +85,11 @@ Public Class CoreSettings
 
     Public Overrides Sub Save()
         SyncLock _lock
+            ' Mono's settings provider saves a setting still at its default as an empty value,
+            ' which then comes back instead of the default: each is set to its value first.
+            For Each setting As SettingsProperty In Properties
+                Me(setting.Name) = Me(setting.Name)
+            Next
             MyBase.Save()
         End SyncLock
     End Sub
