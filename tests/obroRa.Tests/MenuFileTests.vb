@@ -1,0 +1,25 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>
+''' A1: the menu file the program ships names, for every main menu, tab classes the workspace can
+''' create.
+''' </summary>
+Public Class MenuFileTests
+
+    <Fact>
+    Public Sub MenuFile_TabsNameControlsOfTheProgram()
+        Dim menuFile = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "User", "Users", "UserFunction.xml"))
+        Dim program = GetType(obroRa.frmWorkspace).Assembly
+
+        For Each menu In menuFile.Descendants("MainMenu")
+            Assert.Contains(menu.Elements("Tab"), Function(t) CStr(t.Attribute("Default")) = "true")
+            For Each tabElement In menu.Descendants("Tab")
+                Dim name = CStr(tabElement.Attribute("UIElement"))
+                Dim tabType = program.GetTypes().SingleOrDefault(Function(t) t.Name = name)
+                Assert.True(tabType IsNot Nothing AndAlso GetType(Control).IsAssignableFrom(tabType), name)
+                Assert.NotNull(tabType.GetConstructor(Type.EmptyTypes))
+            Next
+        Next
+    End Sub
+End Class
