@@ -52,6 +52,7 @@ Partial Class ucProductionManualModePinCheck
         '
         Me.btOpen.Anchor = System.Windows.Forms.AnchorStyles.None
         Me.btOpen.Size = New System.Drawing.Size(350, 80)
+        Me.btOpen.Font = New System.Drawing.Font("Source Sans Pro", 16.0!)
         Me.btOpen.Name = "btOpen"
         Me.btOpen.TabIndex = 1
         '
@@ -59,6 +60,7 @@ Partial Class ucProductionManualModePinCheck
         '
         Me.btClose.Anchor = System.Windows.Forms.AnchorStyles.None
         Me.btClose.Size = New System.Drawing.Size(350, 80)
+        Me.btClose.Font = New System.Drawing.Font("Source Sans Pro", 16.0!)
         Me.btClose.Name = "btClose"
         Me.btClose.TabIndex = 2
         '
@@ -66,6 +68,7 @@ Partial Class ucProductionManualModePinCheck
         '
         Me.btFullFlow.Anchor = System.Windows.Forms.AnchorStyles.None
         Me.btFullFlow.Size = New System.Drawing.Size(350, 80)
+        Me.btFullFlow.Font = New System.Drawing.Font("Source Sans Pro", 16.0!)
         Me.btFullFlow.Name = "btFullFlow"
         Me.btFullFlow.TabIndex = 3
         '
