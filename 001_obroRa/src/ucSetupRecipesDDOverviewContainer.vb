@@ -172,7 +172,7 @@ Partial Public Class ucSetupRecipesDDOverviewContainer
     End Sub
 
     Private Sub _populationWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles _populationWorker.DoWork
-        For i = tlpContent.Controls.Count To _activeMotors.Count - 1
+        For i = 0 To _activeMotors.Count - 1
             Dim mc As ucSetupRecipesDDOverview = CType(tlpContent.Controls(i), ucSetupRecipesDDOverview)
             If Not mc.Populated Then
                 ' The row index travels as the progress value, and ProgressChanged uses it to find
