@@ -24,6 +24,7 @@ namespace ControllerSsh
             // The simulated controller reads its machine (Simulator/imm.xml) and setup beside the program.
             Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory;
             var controller = new SimulatedController(int.Parse(Option("--simulator-port", "0")), options.ContainsKey("--synsim"));
+            controller.LoadProject(files.Local(SimulatedController.PlcPrograms));
             var endpoint = new SshEndpoint(controller, files, options["--user"], options["--password"]);
             var port = int.Parse(Option("--port", "22"));
             var listening = endpoint.Listen(port);

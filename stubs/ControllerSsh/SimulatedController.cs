@@ -50,6 +50,9 @@ namespace ControllerSsh
         /// <summary>One gpascii line; null when the controller rejects it.</summary>
         public string GpAscii(string line)
         {
+            // The live controller's program keeps its EtherCAT data in Sys.Ddata[n]; the simulated
+            // controller keeps the same data as ECAT[0].IO[n].Data.
+            line = System.Text.RegularExpressions.Regex.Replace(line, @"\bsys\.ddata\[(\d+)\]", "ECAT[0].IO[$1].Data", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
             lock (_lock) return _server.Controller.ProcessGpAsciiCommand(line);
         }
 
@@ -98,15 +101,20 @@ namespace ControllerSsh
             }
         }
 
-        /// <summary>
-        /// A restart: the machine simulation ends, the clock goes back to this machine's, and the
-        /// installed project's PLC programs (in plcFolder) make their P-variable settings (p454, the
-        /// firmware version an update brings); "$" marks a hexadecimal value.
-        /// </summary>
+        /// <summary>A restart: the machine simulation ends, the clock goes back to this machine's, and the project loads.</summary>
         public void Reboot(string plcFolder)
         {
             Kill(MachineSimulation);
             _clockOffset = TimeSpan.Zero;
+            LoadProject(plcFolder);
+        }
+
+        /// <summary>
+        /// The controller's start: the installed project's PLC programs (in plcFolder) make their
+        /// P-variable settings (p454, the firmware version an update brings); "$" marks a hexadecimal value.
+        /// </summary>
+        public void LoadProject(string plcFolder)
+        {
             if (!System.IO.Directory.Exists(plcFolder)) return;
             foreach (var file in System.IO.Directory.GetFiles(plcFolder, "*.plc"))
                 foreach (System.Text.RegularExpressions.Match m in System.Text.RegularExpressions.Regex.Matches(System.IO.File.ReadAllText(file), @"^\s*[pP](\d+)\s*=\s*(\$[0-9A-Fa-f]+|-?[\d.]+)\s*$", System.Text.RegularExpressions.RegexOptions.Multiline))
