@@ -101,7 +101,7 @@ Public Class cwDataPlotDisplay
 
         obroRa.PlotInspectHelpers.SaveCursor(cwPlot, Me)
 
-        MyBase.Dispose()
+        If Not Disposing Then MyBase.Dispose() ' a handle destroyed by Dispose itself (Mono destroys it while disposing) is not disposed again
     End Sub
 
     ''' <summary>

@@ -707,7 +707,7 @@ Public Class cwDetailedCyclePlot
         ' Save the cursor settings
         PlotInspectHelpers.SaveCursor(Me.cwPlot, Me)
 
-        MyBase.Dispose()
+        If Not Disposing Then MyBase.Dispose() ' a handle destroyed by Dispose itself (Mono destroys it while disposing) is not disposed again
 
     End Sub
 
