@@ -15,7 +15,7 @@ using Microsoft.DevTunnels.Ssh.Tcp;
 
 namespace ControllerSsh
 {
-    public class SshEndpoint
+    public class SshEndpoint : IDisposable
     {
         private readonly SimulatedController _controller;
         private readonly ControllerFiles _files;
@@ -70,6 +70,12 @@ namespace ControllerSsh
         public Task Listen(int port)
         {
             return _server.AcceptSessionsAsync(port, IPAddress.Loopback);
+        }
+
+        /// <summary>Stops listening and ends the sessions.</summary>
+        public void Dispose()
+        {
+            _server.Dispose();
         }
 
         private async Task Execute(SshChannel channel, string command)

@@ -1,0 +1,62 @@
+Imports System.IO
+Imports System.Threading
+Imports ControllerSsh
+Imports Splat
+Imports Xunit
+
+''' <summary>
+''' A39: the main program's live controller link (PowerPMacDeviceServer over SSH) against the
+''' controller stand-in on 127.0.0.1:22, with the controller address set to 127.0.0.1.
+''' </summary>
+Public Class LiveControllerTests
+
+    <Fact>
+    Public Sub ConnectsReadsGathersOverSshAndRefusesAWrongPassword()
+        Dim root = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
+        Globals.SetPaths(root)
+        Directory.CreateDirectory(Globals.sTracePath)
+        Globals.TheRunMode = Globals.RunMode.LiveController
+        Dim settings = CType(GetType(AppBootstrapper).Assembly.GetType("obroRa.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        settings("IPAddress") = "127.0.0.1"
+        Splat.Locator.CurrentMutable.RegisterConstant(Of RALBETO.Framework.Core.ILoggingSvc)(New RALBETO.Framework.Core.LoggingSvc(New Splat.WrappingFullLogger(New Splat.DebugLogger()), New RALBETO.Framework.Core.User("test")))
+
+        Dim files As New ControllerFiles(Path.Combine(Path.GetTempPath(), "controller-" & Guid.NewGuid().ToString("N")))
+        Environment.CurrentDirectory = root
+        Dim controller As New SimulatedController(0, False)
+        Dim server As New PowerPMacDeviceServer()
+        Try
+            ' The controller's password is not the one the program sends: the login is refused.
+            Using endpoint As New SshEndpoint(controller, files, "root", "not the program's")
+                endpoint.Listen(22)
+                Assert.Equal(PMacDeviceServer.ConnectionResult.NotConnected, server.Connect())
+            End Using
+
+            Using endpoint As New SshEndpoint(controller, files, ConnectionSvc.Current.Connection.UserName, ConnectionSvc.Current.Connection.Password)
+                endpoint.Listen(22)
+                Assert.Equal(PMacDeviceServer.ConnectionResult.Connected, server.Connect())
+
+                ' A controller value through gpascii: the firmware version the controller holds.
+                Dim version As Integer
+                Assert.True(server.GetValue(Of Integer)("p454", version))
+                Assert.Equal(controller.GpAscii("p454").Split("="c)(1).Trim(), version.ToString())
+
+                ' A gather set up through gpascii, run by gather_csv and fetched by SFTP.
+                For Each gpascii As String In {"Gather.Addr[0]=Motor[1].ActPos.a", "Gather.Addr[1]=sys.Ddata[12].a", "Gather.Items=2", "Gather.MaxSamples=1000", "Gather.Period=1", "Gather.Enable=2"}
+                    server.SendCommand(gpascii, 1000)
+                Next
+                Thread.Sleep(500)
+                Dim sample = CType(server.CollectGatherData(), PowerPMacGatherDataSample)
+                Assert.True(sample.Success)
+                Assert.True(sample.Samples > 0)
+                Assert.All(sample.DataCache, Sub(row) Assert.Equal(2, row.Length))
+
+                ' The mold manager's settings file on the controller (Mode=1).
+                Assert.Equal(Globals.FeatureState.Enabled, server.GetMoldMgrState())
+            End Using
+        Finally
+            server.Close()
+            controller.Stop()
+            Directory.Delete(files.Root, True)
+        End Try
+    End Sub
+End Class
