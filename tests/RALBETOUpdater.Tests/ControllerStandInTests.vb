@@ -15,19 +15,19 @@ Public NotInheritable Class ControllerStandInFixture
     Public Const User As String = "root"
     Public Const Password As String = "<PASSWORD>"
     Public ReadOnly Files As ControllerFiles
-    Private ReadOnly _controller As SimulatedController
+    Public ReadOnly Controller As SimulatedController
 
     Public Sub New()
         Files = New ControllerFiles(Path.Combine(Path.GetTempPath(), "controller-" & Guid.NewGuid().ToString("N")))
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
-        _controller = New SimulatedController(0, False)
-        Dim listening = New SshEndpoint(_controller, Files, User, Password).Listen(22)
+        Controller = New SimulatedController(0, False)
+        Dim listening = New SshEndpoint(Controller, Files, User, Password).Listen(22)
         Thread.Sleep(500)
         Assert.False(listening.IsFaulted)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        _controller.Stop()
+        Controller.Stop()
         Directory.Delete(Files.Root, True)
     End Sub
 End Class
@@ -81,6 +81,8 @@ Public Class ControllerStandInTests
         Assert.Equal({LanguageI18N.I18N_UpdaterUploadedPackageToController, LanguageI18N.I18N_UpdaterExtractedPackageOnController,
                       LanguageI18N.I18N_UpdaterExecutedUpdateScriptOnController, LanguageI18N.I18N_Finished}, states)
         Assert.True(File.Exists(_fixture.Files.Local("/var/ftp/" & UpdaterGlobal.PLC5Path.Replace("\"c, "/"c))))
+        ' Restarted, the controller runs the installed package: it reports the package's version (1.6.7).
+        Assert.Equal(CStr((1 << 16) + (6 << 8) + 7), _fixture.Controller.GpAscii("p454").Split("="c)(1).Trim())
         Directory.Delete(storage, True)
     End Sub
 
