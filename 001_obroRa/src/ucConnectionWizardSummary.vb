@@ -38,6 +38,15 @@ Public Class ucConnectionWizardSummary : Inherits frmConnectionWizard.WizardPane
     End Sub
 
     Private WithEvents _connectionMgr As ConnectionMgr = Nothing
+
+    ''' <summary>
+    ''' Setting the WithEvents field to Nothing unhooks its handlers, so the connections after this
+    ''' screen has closed no longer reach it (its handlers can no longer marshal to its window).
+    ''' </summary>
+    Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
+        _connectionMgr = Nothing
+        MyBase.OnHandleDestroyed(e)
+    End Sub
     Private WithEvents _endTimer As New Timer With {.Interval = 3000}
 
     Private _isConnected As Boolean
