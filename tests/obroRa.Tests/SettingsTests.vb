@@ -125,19 +125,15 @@ Public Class SimulatedProgram
     End Function
 End Class
 
-<CollectionDefinition("Program", DisableParallelization:=True)>
-Public Class ProgramCollection
-End Class
-
 ''' <summary>
 ''' A24-A35: the system-settings tile, the system setup wizard and the AI calibration wizard, on the
 ''' simulated controller.
 ''' </summary>
-<Collection("Program")>
 Public Class SettingsTests
 
     Public Sub New()
         SimulatedProgram.Start()
+        Globals.TheRunMode = Globals.RunMode.NewSimulator
     End Sub
 
     <Fact>
