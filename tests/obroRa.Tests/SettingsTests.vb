@@ -18,8 +18,32 @@ Public Class SimulatedProgram
     ''' <summary>The texts of the program's message boxes, each answered with its first button.</summary>
     Public Shared ReadOnly Messages As New Concurrent.ConcurrentQueue(Of String)
 
+    Public Shared Sub ClearMessages()
+        Dim text As String = Nothing
+        While Messages.TryDequeue(text)
+        End While
+    End Sub
+
+    ''' <summary>Entries for the program's keypad window, typed one per showing.</summary>
+    Public Shared ReadOnly KeypadEntries As New Concurrent.ConcurrentQueue(Of String)
+    Private Shared _keypadAnsweredAt As Date
+
+    ''' <summary>Types on a keypad and presses its OK key.</summary>
+    Public Shared Sub Enter(keypad As KeyPad, text As String)
+        keypad.txtDisplay.Text = text
+        Part(Of Button)(keypad, "btYes").PerformClick()
+        Application.DoEvents()
+    End Sub
+
     Private Shared Sub _Answer(state As Object)
         Try
+            Dim entry As String = Nothing
+            Dim keypadWindow = Application.OpenForms.OfType(Of KeyPadForm).FirstOrDefault(Function(f) f.Visible)
+            If keypadWindow IsNot Nothing AndAlso Date.Now > _keypadAnsweredAt.AddSeconds(1) AndAlso
+               Not Application.OpenForms.OfType(Of RALBETO.Framework.Core.UI.MessageBox).Any AndAlso KeypadEntries.TryDequeue(entry) Then
+                _keypadAnsweredAt = Date.Now
+                keypadWindow.BeginInvoke(Sub() Enter(ControlsHelpers.GetChildren(keypadWindow).OfType(Of KeyPad).First, entry))
+            End If
             For Each box In Application.OpenForms.OfType(Of RALBETO.Framework.Core.UI.MessageBox).ToList
                 If box.IsHandleCreated AndAlso box.Tag Is Nothing Then
                     box.Tag = "answered"
@@ -133,7 +157,10 @@ Public Class SettingsTests
 
     Public Sub New()
         SimulatedProgram.Start()
+        ' As the program has them (another test class registers others).
         Globals.TheRunMode = Globals.RunMode.NewSimulator
+        Dim logger = New NLogLogManager().GetLogger(Of NLogLogger)()
+        Locator.CurrentMutable.RegisterConstant(Of ILoggingSvc)(New LoggingSvc(logger, New User(Globals.gActiveUserName)))
     End Sub
 
     <Fact>
@@ -224,6 +251,71 @@ Public Class SettingsTests
         ' Checked at the end of injection (the default choice once enabled).
         Assert.True(Globals.Controller.ss_notdone_on_EOI.IoValue)
         Assert.Equal(3.0F, Globals.Controller._set_SS_delay.IoValue)
+    End Sub
+
+    <Fact>
+    Public Sub A30_ANewPasswordIsRequiredAtLoginAndTheOldOneRefused()
+        Dim settings = obroRa.My.MySettings.Default
+        Dim users = SimulatedProgram.Show(New ucSetupSettingsUsersGlobal)
+        SimulatedProgram.Part(Of OptionButton)(users, "btnPasswordYes").Checked = True
+        users.FindForm.Close()
+        Assert.True(settings.PasswordRequired)
+
+        Dim oldPassword = settings.ProductionPwd
+        Dim newPassword = If(oldPassword = "4321", "4322", "4321")
+        Dim passwords = SimulatedProgram.Show(New ucPwdManager)
+        Dim masterPrompt = ControlsHelpers.GetChildren(passwords).OfType(Of KeyPad).First
+        SimulatedProgram.Enter(masterPrompt, settings.MasterPwd & "9")
+        Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Messages.Contains(LanguageI18N.I18N_WrongPwd)))
+        Assert.False(SimulatedProgram.Part(Of Control)(passwords, "tblSimSettings").Visible)
+        SimulatedProgram.Enter(masterPrompt, settings.MasterPwd)
+        SimulatedProgram.Type(SimulatedProgram.Part(Of ucSTDNumericInput)(passwords, "intProductionPwd"), newPassword)
+        SimulatedProgram.Close(passwords)
+        Assert.Equal(newPassword, settings.ProductionPwd)
+
+        ' Login as production user: the old password is refused, the new one accepted.
+        SimulatedProgram.ClearMessages()
+        SimulatedProgram.KeypadEntries.Enqueue(oldPassword)
+        SimulatedProgram.KeypadEntries.Enqueue(newPassword)
+        Dim anchor = SimulatedProgram.Show(New Panel)
+        Dim passwordInput As New ucSTDNumericInput
+        anchor.Controls.Add(passwordInput)
+        Assert.True(Globals.ValidateUserPassword(CoreEnum.UserTypeEnum.ProductionUser, anchor, passwordInput))
+        Assert.Contains(LanguageI18N.I18N_WrongPwd, SimulatedProgram.Messages)
+        Assert.Equal(CoreEnum.UserTypeEnum.ProductionUser, Globals.gActiveUserGroup)
+        anchor.FindForm.Close()
+        settings.PasswordRequired = False
+    End Sub
+
+    <Fact>
+    Public Sub A31_TheChosenLanguageIsAppliedAndRemembered()
+        Dim panel = SimulatedProgram.Show(New ucSettingsLanguage)
+        Dim choices = ControlsHelpers.GetChildren(panel).OfType(Of OptionButton).ToList
+        Dim german = choices.First(Function(b) b.Text = LanguageObject.GetLanguageObject(LangIndex.German).Name)
+        Try
+            german.Checked = True
+            SimulatedProgram.Part(Of Button)(panel, "ApplyButton").PerformClick()
+            Assert.Equal(LangIndex.German, Language.ActiveLanguage)
+            Assert.Equal(CInt(LangIndex.German), obroRa.My.MySettings.Default.Language)
+            Assert.Equal(german.Text, SimulatedProgram.Part(Of Label)(panel, "CurrentLanguage").Text)
+        Finally
+            Language.ActiveLanguage = LangIndex.English
+            panel.FindForm.Close()
+        End Try
+        Assert.Equal(CInt(LangIndex.English), obroRa.My.MySettings.Default.Language)
+    End Sub
+
+    <Fact>
+    Public Sub A32_TheServiceOptionsStayClosedBehindAWrongCode()
+        Globals.JaldenexLogin = False
+        Dim panel = SimulatedProgram.Show(New ucJaldenexOption)
+        Dim codePrompt = ControlsHelpers.GetChildren(panel).OfType(Of KeyPad).First
+        SimulatedProgram.ClearMessages()
+        SimulatedProgram.Enter(codePrompt, "12345")
+        Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Messages.Contains(LanguageI18N.I18N_WrongPwd)))
+        Assert.False(Globals.JaldenexLogin)
+        Assert.False(SimulatedProgram.Part(Of Control)(panel, "tlpMain").Visible)
+        SimulatedProgram.Close(panel)
     End Sub
 
 End Class
