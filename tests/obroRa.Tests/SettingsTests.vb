@@ -126,7 +126,8 @@ Public Class SimulatedProgram
     ''' <summary>Closes the panel the way the workspace does: KillMe, then its form.</summary>
     Public Shared Sub Close(panel As Control)
         Dim host = panel.FindForm
-        CallByName(panel, "KillMe", CallType.Method)
+        Dim killMe = panel.GetType.GetMethod("KillMe")
+        If killMe IsNot Nothing Then killMe.Invoke(panel, Nothing)
         If host IsNot Nothing Then host.Close()
         Application.DoEvents()
     End Sub
@@ -251,6 +252,36 @@ Public Class SettingsTests
         ' Checked at the end of injection (the default choice once enabled).
         Assert.True(Globals.Controller.ss_notdone_on_EOI.IoValue)
         Assert.Equal(3.0F, Globals.Controller._set_SS_delay.IoValue)
+    End Sub
+
+    <Fact>
+    Public Sub A29_PressureUnitsSwitchTheValuesAndRemoteSupportGoesOnWithoutWiFi()
+        Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsObroraOps)
+        SimulatedProgram.Part(Of OptionButton)(panel, "opPsi").PerformClick()
+        Dim span As New AiObject.AiSpanVar
+        span.Initialize(1450.377F)
+        Assert.InRange(span.UserValue, 1449.5F, 1450.5F)
+        SimulatedProgram.Part(Of OptionButton)(panel, "opBar").PerformClick()
+        Assert.Equal(CInt(Globals.PressureUnitsType.BAR), obroRa.My.MySettings.Default.PressureUnits)
+        span.ChangeUnits(Globals.PressureUnitsType.BAR)
+        Assert.InRange(span.UserValue, 99.9F, 100.1F)
+        span.Disengage()
+        SimulatedProgram.Part(Of OptionButton)(panel, "opPsi").PerformClick()
+        ' No Wi-Fi adapter: no remote session to start from here.
+        Assert.False(SimulatedProgram.Part(Of Control)(panel, "RequestRemoteSupportButton").Visible)
+        SimulatedProgram.Close(panel)
+
+        ' The request wizard says to call service instead, and ends there.
+        Dim request As New frmWizRequestRemoteSupport
+        request.Show()
+        Application.DoEvents()
+        SimulatedProgram.Part(Of Button)(request, "btnNext").PerformClick()
+        Application.DoEvents()
+        Dim shown = ControlsHelpers.GetChildren(request).OfType(Of ucWizRequestRemoteSupportStep2a).Single
+        Assert.Contains(LanguageI18N.I18N_CallJaldenex, String.Join(" ", ControlsHelpers.GetChildren(shown).OfType(Of Label).Select(Function(l) l.Text)))
+        SimulatedProgram.Part(Of Button)(request, "btnNext").PerformClick()
+        Assert.True(SimulatedProgram.Until(Function() request.IsDisposed OrElse Not request.Visible))
+        Assert.Equal(DialogResult.OK, request.DialogResult)
     End Sub
 
     <Fact>
