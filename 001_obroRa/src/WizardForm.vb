@@ -435,6 +435,9 @@ Partial Public MustInherit Class WizardForm
     End Sub
 
     Private Sub TestNextStep(ByVal processingNeeded As List(Of WizardStep), ByVal predecessors As Dictionary(Of WizardStep, List(Of WizardStep)), ByVal currentStep As WizardStep, ByVal nextStep As WizardStep)
+        ' A step list may hold Nothing for a step this controller does not have; its selector
+        ' function never picks that index.
+        If nextStep Is Nothing Then Return
         ' check if one of the steps refer to themselves
         If currentStep Is nextStep Then
             Throw New Exception("Step " & currentStep.StepControl.Title & " refers to self")
