@@ -349,4 +349,64 @@ Public Class SettingsTests
         SimulatedProgram.Close(panel)
     End Sub
 
+    <Fact>
+    Public Sub A33_TheSimulatorPanelDrivesTheMachineAndTheProgramReacts()
+        Dim imm = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm
+        imm.SafetyGate = obroRa.Networking.Models.Imm.SafetyGateCondition.Closed
+        imm.EStop = obroRa.Networking.Models.Imm.EStopCondition.NotPressed
+        Dim panel = SimulatedProgram.Show(New ucSimulator)
+        Dim estop = SimulatedProgram.Part(Of ucSwitch)(panel, "switchEstop")
+        Dim click = GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic)
+
+        estop.Checked = False
+        click.Invoke(estop, {EventArgs.Empty})
+        Assert.Equal(obroRa.Networking.Models.Imm.EStopCondition.Pressed, imm.EStop)
+        Assert.True(SimulatedProgram.Until(Function() Not Globals.Controller.eStopOK.IoValue))
+        ' Manual moves are refused while the E-stop is pressed.
+        SimulatedProgram.ClearMessages()
+        Assert.True(Globals.Controller.IseStopOrSafetyGateOrTemperature())
+        Assert.NotEmpty(SimulatedProgram.Messages)
+
+        estop.Checked = True
+        click.Invoke(estop, {EventArgs.Empty})
+        Assert.True(SimulatedProgram.Until(Function() Globals.Controller.eStopOK.IoValue))
+        panel.FindForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub A35_AppliedAnalogInputsAreCalibratedByTheWizard()
+        ' No pressure on the input: the machine stopped, the raw input steady at 1234 counts.
+        Dim simulator = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator
+        simulator.Imm.EStop = obroRa.Networking.Models.Imm.EStopCondition.Pressed
+        simulator.Controller.ECAT(0).IO(Globals._a_xai).Data = 1234
+
+        Dim panel = SimulatedProgram.Show(New ucAISetup)
+        panel.UpdateLanguage()
+        Dim inputs = SimulatedProgram.Part(Of DataGridView)(panel, "dgvInputs")
+        inputs.Rows(0).Cells(2).Value = CInt(AiObject.AiType.Pressure)
+        inputs.Rows(0).Cells(3).Value = 0.0F
+        Assert.NotNull(panel.ValidateValues(False))
+        inputs.Rows(0).Cells(3).Value = 43500.0F
+        Assert.Null(panel.ValidateValues(False))
+
+        ' The calibration wizard's first step asks to go on.
+        Dim goOn As New Timer(Sub()
+                                  Dim wizard = Application.OpenForms.OfType(Of frmWizAICalibration).FirstOrDefault
+                                  If wizard IsNot Nothing AndAlso wizard.IsHandleCreated AndAlso wizard.Tag Is Nothing Then
+                                      wizard.Tag = "on"
+                                      wizard.BeginInvoke(Sub() SimulatedProgram.Part(Of Button)(wizard, "btnNext").PerformClick())
+                                  End If
+                              End Sub, Nothing, 500, 500)
+        Dim calibrated = False
+        AddHandler panel.CalibrationDone, Sub() calibrated = True
+        SimulatedProgram.Part(Of Button)(panel, "btnApply").PerformClick()
+        goOn.Dispose()
+
+        Assert.True(calibrated)
+        Assert.Equal(1234.0F, Globals.GlobalAiObj._offset(0).PendingUserValue)
+        Assert.True(SimulatedProgram.Holds(Globals.GlobalAiObj._offset(0).ProcessName, 1234))
+        Assert.Equal(CInt(AiObject.AiType.Pressure), Globals.GlobalAiObj._type(0).IoValue)
+        panel.FindForm.Close()
+    End Sub
+
 End Class
