@@ -80,12 +80,23 @@ Public Class ucAISetup
     End Sub
 
     ''' <summary>
-    ''' Sends the pending values to the controller.
+    ''' Sends the pending values to the controller, then the calibration wizard measures the zero
+    ''' offset of each input in use (its sample averages, in input order).
     ''' </summary>
     Private Sub btnApply_Click(sender As Object, e As EventArgs) Handles btnApply.Click
         If ValidateValues(True) IsNot Nothing Then Return
         CommittableVarBase.Commit()
         btnApply.Enabled = False
+        Using calibration As New frmWizAICalibration
+            If calibration.ShowDialog() = DialogResult.OK Then
+                Dim activeIndices = Ai.GetActiveIndices(ValueSelector.LiveValue).ToList
+                For i = 0 To Math.Min(calibration.SampleAverages.Length, activeIndices.Count) - 1
+                    Ai._offset(activeIndices(i)).PendingUserValue = calibration.SampleAverages(i)
+                Next
+                CommittableVarBase.Commit()
+                _LoadRows()
+            End If
+        End Using
         RaiseEvent CalibrationDone()
     End Sub
 
