@@ -1,0 +1,211 @@
+Imports System.Threading
+Imports RALBETO.Framework.Core
+Imports RALBETO.Framework.Core.UI
+Imports Splat
+Imports Xunit
+
+''' <summary>
+''' The start in simulator mode as the program joins it: paths beside the program, the services
+''' AppBootstrapper registers, the \SIM run mode and a committed connection setup, then the splash
+''' screen's connection to the simulated controller on 127.0.0.1 (App.config HostAddress).
+''' AppBootstrapper itself logs the entry assembly, which a test host's domain has not, so its
+''' registrations that the connection uses are made here.
+''' </summary>
+Public Class SimulatorStart
+    Implements IDisposable
+
+    Public ReadOnly Settings As ISettingsSvc
+    Public ReadOnly Finished As New AutoResetEvent(False)
+    Public ReadOnly Lost As New AutoResetEvent(False)
+
+    Public Sub New()
+        Dim root = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(IO.Path.DirectorySeparatorChar)
+        Globals.SetPaths(root)
+        IO.Directory.CreateDirectory(Globals.sSoftwareSetupPath)
+        IO.Directory.CreateDirectory(Globals.sMoldSetupPath)
+        Dim mySettings = GetType(AppBootstrapper).Assembly.GetType("obroRa.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Locator.CurrentMutable.RegisterConstant(Of ILogManager)(New NLogLogManager())
+        Settings = New SettingsSvc(True, CType(mySettings, Configuration.ApplicationSettingsBase), Nothing)
+        Locator.CurrentMutable.RegisterConstant(Settings)
+        Locator.CurrentMutable.RegisterConstant(Of IStandardActuatorDefinitionsSvc)(New StandardActuatorDefinitionsSvc(IO.Path.Combine(Globals.sSystem, "StandardActuatorDefinitions")))
+        Locator.CurrentMutable.RegisterConstant(New UsbDetect())
+        Dim recipeSvc As New RecipeSvc()
+        Locator.CurrentMutable.RegisterConstant(Of IRecipeSvc2)(recipeSvc)
+        Locator.CurrentMutable.RegisterConstant(Of IRecipeFileSchema)(recipeSvc)
+        Locator.CurrentMutable.RegisterConstant(Of IAppEnv)(New AppEnv())
+        Locator.CurrentMutable.RegisterConstant(New ErrorLoggingSvc())
+        Settings("ConnectionSelectionMode") = CInt(ConnectionSelectionMode.UseDefault)
+        Globals.TheRunMode = Globals.RunMode.NewSimulator
+        ' The menu file is read beside the running exe, here the test host's: its error box is answered.
+        Using New StartTests.DialogAnswers(StartTests.ClickButton(DialogResult.OK))
+            UserFunction.UseNewRecipeManager = False
+        End Using
+        AddHandler ConnectionMgr.Current.ConnectionFinished, Sub() Finished.Set()
+        AddHandler ConnectionMgr.Current.Disconnected, Sub() Lost.Set()
+        Connect()
+    End Sub
+
+    Public Function Connect() As Boolean
+        Return ConnectionMgr.Current.StartConnection(Nothing, False) AndAlso WaitPumping(Finished) AndAlso ConnectionMgr.Current.IsConnected
+    End Function
+
+    ''' <summary>Waits up to a minute while this thread's window messages run, as the UI thread's do.</summary>
+    Public Shared Function WaitPumping(signal As WaitHandle) As Boolean
+        Dim watch = Stopwatch.StartNew()
+        Do Until signal.WaitOne(20)
+            If watch.ElapsedMilliseconds > 60000 Then Return False
+            Application.DoEvents()
+        Loop
+        Return True
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ConnectionMgr.Current.Disconnect()
+    End Sub
+End Class
+
+''' <summary>Jobs A1–A5 of the main program, one test each.</summary>
+Public Class StartTests
+    Implements IClassFixture(Of SimulatorStart)
+
+    Private ReadOnly _start As SimulatorStart
+
+    Public Sub New(start As SimulatorStart)
+        _start = start
+    End Sub
+
+    <Fact>
+    Public Sub A1_ConnectsToSimulatedControllerThatIsReadyWithMotors()
+        Dim mgr = ConnectionMgr.Current
+        Assert.True(mgr.IsConnected)
+        Assert.False(mgr.SevereFailure)
+        Assert.Equal("_DefaultSimulation", mgr.SetupName)
+        Assert.Equal(1.0, mgr.DeviceServer.GetValue("p8161")(0)) ' controller ready, as CheckControllerReady asks
+        Assert.Equal(4, CInt(Globals.giNumMotors))
+        Assert.True(CheckControllerReady.CheckMotors(Nothing, Nothing)) ' motors found: no reboot prompt
+        Assert.Equal(PMAC_Commands.SystemInitialization.waiting_to_home, Globals._pmac.SystemInitialized)
+    End Sub
+
+    <Fact>
+    Public Sub A2_AddressCheckAcceptsLoopbackAndRefusesAnOctetOver255()
+        Dim octets = Enumerable.Range(0, 4).Select(Function(i) New ucSTDNumericInput()).ToArray()
+        Dim address As New IPAddress("127.0.0.1", octets)
+        Assert.True(address.validateIP())
+        Assert.Equal("127.0.0.1", address.ToString())
+        octets(3).sValue = "256"
+        Assert.False(address.validateIP())
+    End Sub
+
+    <Fact>
+    Public Sub A3_LoginChecksThePasswordWhenRequired()
+        Dim anchor As New Button, password As New ucSTDNumericInput
+        _start.Settings("PasswordRequired") = False
+        Assert.True(Globals.ValidateUserPassword(CoreEnum.UserTypeEnum.SetupUser, anchor, password))
+        Assert.Equal(CoreEnum.UserTypeEnum.Setup, Globals.gActiveUserGroup)
+
+        _start.Settings("PasswordRequired") = True
+        Try
+            ' A wrong password is refused with a message, the right one logs in.
+            Using answers As New DialogAnswers(EnterOnKeypad("4711"), ClickButton(DialogResult.OK), EnterOnKeypad(CStr(_start.Settings("ProductionPwd"))))
+                Assert.True(Globals.ValidateUserPassword(CoreEnum.UserTypeEnum.ProductionUser, anchor, password))
+                Assert.True(answers.Done)
+            End Using
+            Assert.Equal(CoreEnum.UserTypeEnum.Production, Globals.gActiveUserGroup)
+        Finally
+            _start.Settings("PasswordRequired") = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A4_LostConnectionIsReportedAndReconnects()
+        Dim server = DirectCast(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer)
+        _start.Lost.Reset()
+        server.Simulator.Stop(-1)
+        Assert.True(SimulatorStart.WaitPumping(_start.Lost))
+        Assert.False(ConnectionMgr.Current.IsConnected)
+        Assert.True(_start.Connect())
+        Assert.Equal(1.0, ConnectionMgr.Current.DeviceServer.GetValue("p8161")(0))
+    End Sub
+
+    <Fact>
+    Public Sub A5_ExitAsksFirstThenClosesTheFormToTheDesktop()
+        Using form As New Form
+            Dim helper As New StandardFormHelper(form, False)
+            form.Show()
+            Using answers As New DialogAnswers(ClickButton(DialogResult.Cancel))
+                Assert.False(helper.PromptOnExit())
+                Assert.True(answers.Done)
+            End Using
+            Assert.False(form.IsDisposed)
+            Using answers As New DialogAnswers(ClickButton(DialogResult.OK))
+                Assert.True(helper.PromptOnExit())
+                Assert.True(answers.Done)
+            End Using
+            Assert.Equal(DialogResult.Abort, form.DialogResult)
+            Assert.Equal(frmSplashScreen.ExitType.Desktop, frmSplashScreen.ExitMode)
+        End Using
+    End Sub
+
+    ''' <summary>Types the text into the open keypad and presses its OK button.</summary>
+    Private Shared Function EnterOnKeypad(text As String) As Func(Of Form, Boolean)
+        Return Function(f)
+                   If f.GetType().Name <> "KeyPadForm" Then Return False
+                   Find(Of TextBox)(f).Text = text
+                   Find(Of Button)(f, "btYes").PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Presses the button with the given result on the open message box.</summary>
+    Friend Shared Function ClickButton(result As DialogResult) As Func(Of Form, Boolean)
+        Return Function(f)
+                   If TypeOf f IsNot UI.MessageBox Then Return False
+                   Descendants(f).OfType(Of Button)().First(Function(b) b.DialogResult = result).PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Function Find(Of T As Control)(parent As Control, Optional name As String = Nothing) As T
+        Return Descendants(parent).OfType(Of T)().First(Function(c) name Is Nothing OrElse c.Name = name)
+    End Function
+
+    Private Shared Iterator Function Descendants(parent As Control) As IEnumerable(Of Control)
+        For Each c As Control In parent.Controls
+            Yield c
+            For Each d In Descendants(c)
+                Yield d
+            Next
+        Next
+    End Function
+
+    ''' <summary>
+    ''' Answers the modal dialogs the code opens, in order: a timer on the test thread ticks inside
+    ''' their message loop and hands the newest visible form to the next answer.
+    ''' </summary>
+    Friend NotInheritable Class DialogAnswers
+        Implements IDisposable
+
+        Private ReadOnly _answers As Queue(Of Func(Of Form, Boolean))
+        Private WithEvents _timer As New Windows.Forms.Timer With {.Interval = 200}
+
+        Public Sub New(ParamArray answers() As Func(Of Form, Boolean))
+            _answers = New Queue(Of Func(Of Form, Boolean))(answers)
+            _timer.Start()
+        End Sub
+
+        Private Sub _timer_Tick(sender As Object, e As EventArgs) Handles _timer.Tick
+            Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
+            If _answers.Count > 0 AndAlso top IsNot Nothing AndAlso _answers.Peek()(top) Then _answers.Dequeue()
+        End Sub
+
+        Public ReadOnly Property Done As Boolean
+            Get
+                Return _answers.Count = 0
+            End Get
+        End Property
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Dispose()
+        End Sub
+    End Class
+End Class
