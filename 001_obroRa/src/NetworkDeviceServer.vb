@@ -66,6 +66,8 @@ Public Class NetworkDeviceServer
         Simulator.Recipe = recipeName
         LogHost.Log(Me).Debug($"NetworkDeviceServer: starting with recipe {recipeName}")
         Simulator.RunLogic = runLogic
+        ' Reset before Start so the wait below is for this start, not an earlier simulator's exit.
+        _serverStartupComplete.Reset()
         If Not Simulator.Start() Then
             Return False
         End If

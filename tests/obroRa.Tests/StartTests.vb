@@ -46,6 +46,7 @@ Public Class SimulatorStart
     End Sub
 
     Public Function Connect() As Boolean
+        Finished.Reset()
         Return ConnectionMgr.Current.StartConnection(Nothing, False) AndAlso WaitPumping(Finished) AndAlso ConnectionMgr.Current.IsConnected
     End Function
 
@@ -98,15 +99,19 @@ Public Class StartTests
 
     <Fact>
     Public Sub A3_LoginChecksThePasswordWhenRequired()
-        Dim anchor As New Button, password As New ucSTDNumericInput
+        Dim anchor As New Button, password As New ucSTDNumericInput With {.iUnits = CoreEnum.StdUnitsEnum.Password}
+        Dim login As New Form ' the login screen's password input, as frmLogin holds it
+        login.Controls.AddRange({anchor, password})
+        login.Show()
         _start.Settings("PasswordRequired") = False
         Assert.True(Globals.ValidateUserPassword(CoreEnum.UserTypeEnum.SetupUser, anchor, password))
         Assert.Equal(CoreEnum.UserTypeEnum.Setup, Globals.gActiveUserGroup)
 
         _start.Settings("PasswordRequired") = True
+        _start.Settings("ProductionPwd") = "2468"
         Try
             ' A wrong password is refused with a message, the right one logs in.
-            Using answers As New DialogAnswers(EnterOnKeypad("4711"), ClickButton(DialogResult.OK), EnterOnKeypad(CStr(_start.Settings("ProductionPwd"))))
+            Using answers As New DialogAnswers(EnterOnKeypad("4711"), ClickButton(DialogResult.OK), EnterOnKeypad("2468"))
                 Assert.True(Globals.ValidateUserPassword(CoreEnum.UserTypeEnum.ProductionUser, anchor, password))
                 Assert.True(answers.Done)
             End Using
@@ -150,7 +155,9 @@ Public Class StartTests
     Private Shared Function EnterOnKeypad(text As String) As Func(Of Form, Boolean)
         Return Function(f)
                    If f.GetType().Name <> "KeyPadForm" Then Return False
-                   Find(Of TextBox)(f).Text = text
+                   Dim display = Find(Of TextBox)(f)
+                   display.Text = text
+                   If display.Text <> text Then Return False ' the keypad is still setting itself up
                    Find(Of Button)(f, "btYes").PerformClick()
                    Return True
                End Function
@@ -180,7 +187,7 @@ Public Class StartTests
 
     ''' <summary>
     ''' Answers the modal dialogs the code opens, in order: a timer on the test thread ticks inside
-    ''' their message loop and hands the newest visible form to the next answer.
+    ''' their message loop and offers the visible forms, newest first, to the next answer.
     ''' </summary>
     Friend NotInheritable Class DialogAnswers
         Implements IDisposable
@@ -194,8 +201,8 @@ Public Class StartTests
         End Sub
 
         Private Sub _timer_Tick(sender As Object, e As EventArgs) Handles _timer.Tick
-            Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
-            If _answers.Count > 0 AndAlso top IsNot Nothing AndAlso _answers.Peek()(top) Then _answers.Dequeue()
+            Dim open = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).Reverse().ToArray()
+            If _answers.Count > 0 AndAlso open.Any(Function(f) _answers.Peek()(f)) Then _answers.Dequeue()
         End Sub
 
         Public ReadOnly Property Done As Boolean
