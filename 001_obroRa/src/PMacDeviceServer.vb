@@ -325,7 +325,8 @@ Public MustInherit Class PMacDeviceServer
                 End If
             End If
 
-            CheckAlarms(-1, CLng(currentAlarms), _immHPUMap, alarms)
+            ' The HPU status bits are set while their signal is good, so an alarm is a clear bit.
+            CheckAlarms(-1, Not CLng(currentAlarms), _immHPUMap, alarms)
       Catch ex As Exception
         ' ignore exceptions the first time we get one so we can try to recover from them
         If _showHpuAlarmPollError Then

@@ -704,7 +704,8 @@ namespace obroRa.Networking.Models
         internal long GetHGateImmStatus()
         {
             var status = GetCommonImmStatus();
-            BitField.SetTo(ref status, 1, !HPU.MotorNotRunning);
+            // The pump motor runs while its run command output is on.
+            BitField.SetTo(ref status, 1, !HPU.MotorNotRunning && p_a_hpu_control >= 0 && ECAT[0].IO[p_a_hpu_control].Data != 0);
             if (p_HPU_oil_temp_enabled)
                 BitField.SetTo(ref status, 8, !HPU.FilterClogged);
             BitField.SetTo(ref status, 10, !HPU.AccumulatorNotCharged);
