@@ -1,0 +1,161 @@
+Imports System.Threading
+Imports Xunit
+
+''' <summary>
+''' Jobs A6–A11 of the main program (manual mode), one test each, through the classes the manual-mode
+''' screens call, against the in-process simulated controller on 127.0.0.1. The simulated machine
+''' is kept from injecting, as the purge wizards do, so no cycle refuses a pin move.
+''' </summary>
+Public Class ManualModeTests
+    Implements IClassFixture(Of SimulatorStart)
+
+    Private ReadOnly _server As NetworkDeviceServer
+
+    Public Sub New(start As SimulatorStart)
+        If Not ConnectionMgr.Current.IsConnected Then Assert.True(start.Connect())
+        _server = DirectCast(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer)
+        _server.Simulator.Imm.InjectionInhibit = True
+    End Sub
+
+    ''' <summary>A variable of the simulated controller, read back over gpascii.</summary>
+    Private Function Read(name As String) As Double
+        Return _server.GetValue(name)(0)
+    End Function
+
+    ''' <summary>Waits up to 20 s for the condition while window messages run, as the screens wait for polls.</summary>
+    Private Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
+        For i = 1 To 200
+            If condition() Then Return True
+            Thread.Sleep(100)
+            Application.DoEvents()
+        Next
+        Return condition()
+    End Function
+
+    Private Function PinMm(motor As Integer) As Double
+        Return (Read($"Motor[{motor}].ActPos") - Read($"Motor[{motor}].HomePos")) / Read($"p{6600 + motor - 1}")
+    End Function
+
+    <Fact>
+    Public Sub A6_PinCheckMovesOnlyTheSelectedPins()
+        Dim c = Globals.Controller
+        c.SelectAllNozzles(True)
+        c.CloseGate()
+        Assert.True(WaitFor(Function() Enumerable.Range(1, 4).All(Function(m) Math.Abs(PinMm(m) - 10) < 0.5)))
+
+        ' No pin selected: an open request moves nothing.
+        c.SelectAllNozzles(False)
+        Assert.True(WaitFor(Function() Read("p24") = 0))
+        c.OpenGate()
+        Thread.Sleep(1500)
+        Assert.True(Math.Abs(PinMm(2) - 10) < 0.5)
+
+        ' Pin 2 selected (as a PinCheckNozzle click does): only it opens, and the live map sees it.
+        c(1) = True
+        Assert.True(WaitFor(Function() Read("p24") = 2))
+        c.OpenGate()
+        Assert.True(WaitFor(Function() PinMm(2) < 0.5))
+        Assert.True(Math.Abs(PinMm(1) - 10) < 0.5)
+        Assert.True(WaitFor(Function() Globals._pmac.PinPositionsMmFromClosed(1) < -c._stroke(1).IoValue + c._LED_Tol.IoValue))
+    End Sub
+
+    <Fact>
+    Public Sub A7_PurgeBarrelWizardTurnsMotorControlOffAndBackOn()
+        Dim start As New wizPurgeBarrelStart()
+        start.PerformAction(New WizardForm.CompletedEventArgs(WizardForm.Action.NextStep))
+        Assert.True(WaitFor(Function() Read("p117") = 0 AndAlso Globals.Controller.HmiChanged.IoValue = 0))
+
+        Dim process As New wizPurgeBarrelProcess()
+        process.PerformAction(New WizardForm.CompletedEventArgs(WizardForm.Action.Finish))
+        Assert.True(WaitFor(Function() Read("p117") = (1 << 24) - 1))
+    End Sub
+
+    <Fact>
+    Public Sub A8_PurgeNozzleWizardOpensTheSelectedPinAndClosesAllAtTheEnd()
+        Dim c = Globals.Controller
+        c.SelectAllNozzles(True)
+        c.CloseGate()
+        Assert.True(WaitFor(Function() Math.Abs(PinMm(3) - 10) < 0.5))
+        c.SelectAllNozzles(False)
+        c(2) = True
+        Assert.True(WaitFor(Function() Read("p24") = 4))
+
+        Dim start As New wizPurgeNozzleStart()
+        start.PerformAction(New WizardForm.CompletedEventArgs(WizardForm.Action.NextStep))
+        Assert.True(WaitFor(Function() PinMm(3) < 0.5 AndAlso Read("p117") = 0))
+        Assert.True(Math.Abs(PinMm(1) - 10) < 0.5)
+
+        Dim process As New wizPurgeNozzleProcess()
+        process.PerformAction(New WizardForm.CompletedEventArgs(WizardForm.Action.Finish))
+        Assert.True(WaitFor(Function() Read("p24") = 15 AndAlso Math.Abs(PinMm(3) - 10) < 0.5 AndAlso Read("p117") <> 0))
+    End Sub
+
+    <Fact>
+    Public Sub A9_ActuatorCalibrationCalibratesEveryPinAndScrewStepsRunInOrder()
+        ' Without an HPU the hydraulic run goes from max travel to the calibration, then the summary.
+        Globals.Controller.HPU_available.PendingUserValue = False
+        CommittableVarBase.Commit()
+        Dim run = CalibrationHelper.CreateHydraulicWizardSteps()
+        Assert.IsType(Of ucWizardhGateCalibrationSummary)(run.LastStep.StepControl)
+
+        ' The calibration button's request, answered by the controller when it is done.
+        Globals.Controller.SelectAllNozzles(True)
+        Assert.True(WaitFor(Function() Read("p24") = 15))
+        Globals.Controller.HmiChanged.PendingIoValue = 10
+        CommittableVarBase.Commit()
+        Thread.Sleep(1000)
+        Assert.True(WaitFor(Function() Read("p609") = 0 AndAlso Globals.Controller.HmiChanged.PendingIoValue = 0))
+        Globals.Controller.ReadnuGateCalibration()
+        For i = 0 To 3
+            Assert.Equal(CInt(EnumCalibrationStatus.usSUCCESS), Globals.Controller._calibration_status(i).IoValue)
+            Assert.True(Globals.Controller._nuGate_Closed_Counts(i).IoValue - Globals.Controller._nuGate_Opened_Counts(i).IoValue >= 200)
+        Next
+
+        ' Screw position calibration: retract, enter, sample, extend, enter, sample, finish, summary.
+        Dim screw As New ScrewCalibrationWizardSteps(0)
+        Dim types As New List(Of Type)
+        Dim s = screw.Run.FirstStep
+        While s IsNot Nothing
+            types.Add(s.StepControl.GetType())
+            s = s.NextStep
+        End While
+        Assert.Equal({GetType(wizSPCalRetract), GetType(wizSPCalEnterRetracted), GetType(wizSPCalSampleRetracted), GetType(wizSPCalExtend),
+                      GetType(wizSPCalEnterExtended), GetType(wizSPCalSampleExtended), GetType(wizSPCalFinished), GetType(wizSPCalibrationSummary)}, types)
+    End Sub
+
+    <Fact>
+    Public Sub A10_ClosePositionAndStrokeReachTheController()
+        Dim c = Globals.Controller
+        Dim closed = c._closed_pos(0).IoValue, stroke = c._stroke(0).IoValue
+        Try
+            c._closed_pos(0).PendingUserValue = 9.5F
+            c._stroke(0).PendingUserValue = 5.5F
+            CommittableVarBase.Commit()
+            Assert.True(WaitFor(Function() Read("p6864") = 9.5 AndAlso Read("p6840") = 5.5))
+        Finally
+            c._closed_pos(0).PendingUserValue = closed
+            c._stroke(0).PendingUserValue = stroke
+            CommittableVarBase.Commit()
+        End Try
+        Assert.True(WaitFor(Function() Read("p6864") = closed))
+    End Sub
+
+    <Fact>
+    Public Sub A11_HpuSwitchRunsThePumpAndTheMotorAlarmFollows()
+        Dim c = Globals.Controller
+        c.HPU_available.PendingUserValue = True
+        CommittableVarBase.Commit()
+        Try
+            c.HPU_control.PendingIoValue = True
+            Assert.True(WaitFor(Function() Read("ecat[0].IO[3].data") = 1))
+            Assert.True(WaitFor(Function() Globals.HPU.MotorRunning))
+
+            c.HPU_control.PendingIoValue = False
+            Assert.True(WaitFor(Function() Read("ecat[0].IO[3].data") = 0))
+            Assert.True(WaitFor(Function() Not Globals.HPU.MotorRunning))
+        Finally
+            c.HPU_available.PendingUserValue = False
+            CommittableVarBase.Commit()
+        End Try
+    End Sub
+End Class
