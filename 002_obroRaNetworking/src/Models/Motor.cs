@@ -144,9 +144,10 @@ namespace obroRa.Networking.Models {
             }
             else {
                 double resolution = _controller.p_cnts_per_mm(_iMotor);
-                double backInc = _controller.p_Controller_Type == Controller.ControllerType.k_Freedom ? -1.5 : -1;
-                // The full-back limit is negative, one mm behind zero (1.5 mm for k_Freedom), e.g.
-                // 300 cnts/mm gives -450 counts.
+                double backInc = _controller.p_Controller_Type == Controller.ControllerType.k_Freedom ? -1.5
+                    : _controller.p_Controller_Type == Controller.ControllerType.k_hGate ? 0 : -1;
+                // The full-back limit is negative, one mm behind zero (1.5 mm for k_Freedom, none for
+                // an hGate pin, which opens to zero), e.g. 300 cnts/mm gives -450 counts.
                 _full_back = backInc * resolution;
                 // A tapered pin, and an hGate pin driven closed by pressure, stops at its seat.
                 _hard_closed = (_controller.p_pin_type(_iMotor) == Controller.PinType.k_Tapered
