@@ -101,7 +101,8 @@ Public Class cwDataPlotDisplay
 
         obroRa.PlotInspectHelpers.SaveCursor(cwPlot, Me)
 
-        MyBase.Dispose()
+        ' Under Mono, Dispose destroys the handle again, which lands here once more.
+        If Not Me.Disposing Then MyBase.Dispose()
     End Sub
 
     ''' <summary>
