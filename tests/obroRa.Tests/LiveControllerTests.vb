@@ -15,10 +15,13 @@ Public Class LiveControllerTests
         Dim root = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
         Globals.SetPaths(root)
         Directory.CreateDirectory(Globals.sTracePath)
+        Dim runMode = Globals.TheRunMode
         Globals.TheRunMode = Globals.RunMode.LiveController
         Dim settings = CType(GetType(AppBootstrapper).Assembly.GetType("obroRa.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
         settings("IPAddress") = "127.0.0.1"
-        Splat.Locator.CurrentMutable.RegisterConstant(Of RALBETO.Framework.Core.ILoggingSvc)(New RALBETO.Framework.Core.LoggingSvc(New Splat.WrappingFullLogger(New Splat.DebugLogger()), New RALBETO.Framework.Core.User("test")))
+        If Locator.Current.GetService(Of RALBETO.Framework.Core.ILoggingSvc)() Is Nothing Then
+            Locator.CurrentMutable.RegisterConstant(Of RALBETO.Framework.Core.ILoggingSvc)(New RALBETO.Framework.Core.LoggingSvc(New WrappingFullLogger(New DebugLogger()), New RALBETO.Framework.Core.User("test")))
+        End If
 
         Dim files As New ControllerFiles(Path.Combine(Path.GetTempPath(), "controller-" & Guid.NewGuid().ToString("N")))
         Environment.CurrentDirectory = root
@@ -56,6 +59,10 @@ Public Class LiveControllerTests
         Finally
             server.Close()
             controller.Stop()
+            ' The other tests run the program in simulator mode, where the controller's files stay
+            ' beside the program only while no controller session has been opened.
+            Globals.TheRunMode = runMode
+            GetType(PowerPMacDeviceServer).GetField("_sshConncetionInfo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
             Directory.Delete(files.Root, True)
         End Try
     End Sub
