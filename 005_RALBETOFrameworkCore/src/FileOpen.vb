@@ -159,8 +159,9 @@ Public Class FileOpen
         Dim item As New ListViewItem(If(entry.ItemType = FileExplorerItemType.Directory, $"[{entry.Name}]", entry.Name)) With {.Tag = fullPath}
         item.SubItems(0).Tag = 0
         item.SubItems.Add(New ListViewItem.ListViewSubItem(item, entry.DateLastModified) With {.Tag = 1})
-        _list.Items.Add(item)
+        ' Stored before it joins the list: under Mono a copy of a listed item lays out against the list.
         _list.AddToStore(item)
+        _list.Items.Add(item)
     End Sub
 
     Private Function _IsShown(file As FileInfo) As Boolean
