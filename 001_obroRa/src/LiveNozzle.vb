@@ -267,7 +267,8 @@
     End Sub
 
     Private Sub OnPollCompleted(sender As Object, e As EventArgs)
-      If _moldMap Is Nothing Then Exit Sub
+      ' A map whose window is gone (its wizard closed) takes no updates; BeginInvoke would throw.
+      If _moldMap Is Nothing OrElse Not _moldMap.IsHandleCreated Then Exit Sub
       ' A poll can finish off the UI thread. BeginInvoke hands the update to the map's thread
       ' without blocking the poller.
       If _moldMap.InvokeRequired Then
