@@ -195,7 +195,7 @@ Public Class FileOpen
         SelectedFiles = paths.Where(Function(p) File.Exists(p)).ToList()
         If paths.Any(Function(p) Directory.Exists(p)) Then
             RaiseEvent DirectorySelected()
-        ElseIf SelectedFiles.Any() AndAlso NavigateImages Then
+        ElseIf SelectedFiles.Any(Function(p) _imageExtensions.Contains(Path.GetExtension(p).ToLowerInvariant())) Then
             RaiseEvent ImageSelected()
         End If
     End Sub
