@@ -18,8 +18,32 @@ Public Class SimulatedProgram
     ''' <summary>The texts of the program's message boxes, each answered with its first button.</summary>
     Public Shared ReadOnly Messages As New Concurrent.ConcurrentQueue(Of String)
 
+    Public Shared Sub ClearMessages()
+        Dim text As String = Nothing
+        While Messages.TryDequeue(text)
+        End While
+    End Sub
+
+    ''' <summary>Entries for the program's keypad window, typed one per showing.</summary>
+    Public Shared ReadOnly KeypadEntries As New Concurrent.ConcurrentQueue(Of String)
+    Private Shared _keypadAnsweredAt As Date
+
+    ''' <summary>Types on a keypad and presses its OK key.</summary>
+    Public Shared Sub Enter(keypad As KeyPad, text As String)
+        keypad.txtDisplay.Text = text
+        Part(Of Button)(keypad, "btYes").PerformClick()
+        Application.DoEvents()
+    End Sub
+
     Private Shared Sub _Answer(state As Object)
         Try
+            Dim entry As String = Nothing
+            Dim keypadWindow = Application.OpenForms.OfType(Of KeyPadForm).FirstOrDefault(Function(f) f.Visible)
+            If keypadWindow IsNot Nothing AndAlso Date.Now > _keypadAnsweredAt.AddSeconds(1) AndAlso
+               Not Application.OpenForms.OfType(Of RALBETO.Framework.Core.UI.MessageBox).Any AndAlso KeypadEntries.TryDequeue(entry) Then
+                _keypadAnsweredAt = Date.Now
+                keypadWindow.BeginInvoke(Sub() Enter(ControlsHelpers.GetChildren(keypadWindow).OfType(Of KeyPad).First, entry))
+            End If
             For Each box In Application.OpenForms.OfType(Of RALBETO.Framework.Core.UI.MessageBox).ToList
                 If box.IsHandleCreated AndAlso box.Tag Is Nothing Then
                     box.Tag = "answered"
@@ -102,7 +126,8 @@ Public Class SimulatedProgram
     ''' <summary>Closes the panel the way the workspace does: KillMe, then its form.</summary>
     Public Shared Sub Close(panel As Control)
         Dim host = panel.FindForm
-        CallByName(panel, "KillMe", CallType.Method)
+        Dim killMe = panel.GetType.GetMethod("KillMe")
+        If killMe IsNot Nothing Then killMe.Invoke(panel, Nothing)
         If host IsNot Nothing Then host.Close()
         Application.DoEvents()
     End Sub
@@ -125,19 +150,18 @@ Public Class SimulatedProgram
     End Function
 End Class
 
-<CollectionDefinition("Program", DisableParallelization:=True)>
-Public Class ProgramCollection
-End Class
-
 ''' <summary>
 ''' A24-A35: the system-settings tile, the system setup wizard and the AI calibration wizard, on the
 ''' simulated controller.
 ''' </summary>
-<Collection("Program")>
 Public Class SettingsTests
 
     Public Sub New()
         SimulatedProgram.Start()
+        ' As the program has them (another test class registers others).
+        Globals.TheRunMode = Globals.RunMode.NewSimulator
+        Dim logger = New NLogLogManager().GetLogger(Of NLogLogger)()
+        Locator.CurrentMutable.RegisterConstant(Of ILoggingSvc)(New LoggingSvc(logger, New User(Globals.gActiveUserName)))
     End Sub
 
     <Fact>
@@ -156,6 +180,46 @@ Public Class SettingsTests
         Assert.Equal(40, obroRa.My.MySettings.Default.iMaxActiveFiles)
         Assert.True(SimulatedProgram.Reload())
         Assert.Equal(1.5F, Globals.Controller._ExtendDataCollection.IoValue)
+    End Sub
+
+    <Fact>
+    Public Sub A25_ScrewConfigurationIsKeptInTheSettings()
+        Dim panel = SimulatedProgram.Show(New ucSetupScrewConfiguration)
+        Dim shotSize = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "tboxShotSize")
+        Assert.True(SimulatedProgram.Refuses(shotSize, 150))
+        SimulatedProgram.Type(shotSize, "42")
+        SimulatedProgram.Type(SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "tboxPackTime"), "3.5")
+        SimulatedProgram.Close(panel)
+
+        obroRa.My.MySettings.Default.Reload()
+        Assert.Equal(42.0F, obroRa.My.MySettings.Default.ShotSize)
+        Dim reopened = SimulatedProgram.Show(New ucSetupScrewConfiguration)
+        Assert.Equal("3.5", SimulatedProgram.Part(Of ucSTDNumericInput)(reopened, "tboxPackTime").sValue)
+        SimulatedProgram.Close(reopened)
+    End Sub
+
+    <Fact>
+    Public Sub A26_ExtraInputsShowTheControllerSignals()
+        ' The machine's E-stop released and its gate closed, so the simulated controller updates
+        ' its analog inputs; digital inputs 1 and 3 on.
+        Dim simulator = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator
+        simulator.Imm.EStop = obroRa.Networking.Models.Imm.EStopCondition.NotPressed
+        simulator.Imm.SafetyGate = obroRa.Networking.Models.Imm.SafetyGateCondition.Closed
+        simulator.Controller.ECAT(0).IO(Globals._a_xdi).Data = 5
+
+        Dim analog = SimulatedProgram.Show(New ucInterfaceSignalsExtraAnalogInputs)
+        Dim digital = SimulatedProgram.Show(New ucInterfaceSignalsExtraDigitalInputs)
+        Dim analogRows = ControlsHelpers.GetChildren(analog).OfType(Of CardRow).Where(Function(r) TypeOf r.Parent Is FlowLayoutPanel).Select(Function(r) r.Info).ToList
+        Dim digitalRows = ControlsHelpers.GetChildren(digital).OfType(Of CardRow).Where(Function(r) TypeOf r.Parent Is FlowLayoutPanel).Select(Function(r) r.Info).ToList
+
+        Assert.Equal(Globals._max_xai, analogRows.Count)
+        ' Each analog row shows the controller's count over 1500 counts per volt.
+        Dim counts = ConnectionMgr.Current.DeviceServer.GetExtraAi(Enumerable.Range(1, Globals._max_xai))
+        Assert.True(SimulatedProgram.Until(Function() analogRows.Select(Function(r) r.Counts).SequenceEqual(counts.Select(Function(c) CInt(c))) AndAlso analogRows.All(Function(r) Math.Abs(r.Measurement - r.Counts / 1500) < 0.0001)))
+        ' 5 = inputs 1 and 3 on.
+        Assert.True(SimulatedProgram.Until(Function() digitalRows(0).Measurement = 1 AndAlso digitalRows(1).Measurement = 0 AndAlso digitalRows(2).Measurement = 1))
+        analog.FindForm.Close()
+        digital.FindForm.Close()
     End Sub
 
     <Fact>
@@ -188,6 +252,101 @@ Public Class SettingsTests
         ' Checked at the end of injection (the default choice once enabled).
         Assert.True(Globals.Controller.ss_notdone_on_EOI.IoValue)
         Assert.Equal(3.0F, Globals.Controller._set_SS_delay.IoValue)
+    End Sub
+
+    <Fact>
+    Public Sub A29_PressureUnitsSwitchTheValuesAndRemoteSupportGoesOnWithoutWiFi()
+        Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsObroraOps)
+        SimulatedProgram.Part(Of OptionButton)(panel, "opPsi").PerformClick()
+        Dim span As New AiObject.AiSpanVar
+        span.Initialize(1450.377F)
+        Assert.InRange(span.UserValue, 1449.5F, 1450.5F)
+        SimulatedProgram.Part(Of OptionButton)(panel, "opBar").PerformClick()
+        Assert.Equal(CInt(Globals.PressureUnitsType.BAR), obroRa.My.MySettings.Default.PressureUnits)
+        span.ChangeUnits(Globals.PressureUnitsType.BAR)
+        Assert.InRange(span.UserValue, 99.9F, 100.1F)
+        span.Disengage()
+        SimulatedProgram.Part(Of OptionButton)(panel, "opPsi").PerformClick()
+        ' No Wi-Fi adapter: no remote session to start from here.
+        Assert.False(SimulatedProgram.Part(Of Control)(panel, "RequestRemoteSupportButton").Visible)
+        SimulatedProgram.Close(panel)
+
+        ' The request wizard says to call service instead, and ends there.
+        Dim request As New frmWizRequestRemoteSupport
+        request.Show()
+        Application.DoEvents()
+        SimulatedProgram.Part(Of Button)(request, "btnNext").PerformClick()
+        Application.DoEvents()
+        Dim shown = ControlsHelpers.GetChildren(request).OfType(Of ucWizRequestRemoteSupportStep2a).Single
+        Assert.Contains(LanguageI18N.I18N_CallJaldenex, String.Join(" ", ControlsHelpers.GetChildren(shown).OfType(Of Label).Select(Function(l) l.Text)))
+        SimulatedProgram.Part(Of Button)(request, "btnNext").PerformClick()
+        Assert.True(SimulatedProgram.Until(Function() request.IsDisposed OrElse Not request.Visible))
+        Assert.Equal(DialogResult.OK, request.DialogResult)
+    End Sub
+
+    <Fact>
+    Public Sub A30_ANewPasswordIsRequiredAtLoginAndTheOldOneRefused()
+        Dim settings = obroRa.My.MySettings.Default
+        Dim users = SimulatedProgram.Show(New ucSetupSettingsUsersGlobal)
+        SimulatedProgram.Part(Of OptionButton)(users, "btnPasswordYes").Checked = True
+        users.FindForm.Close()
+        Assert.True(settings.PasswordRequired)
+
+        Dim oldPassword = settings.ProductionPwd
+        Dim newPassword = If(oldPassword = "4321", "4322", "4321")
+        Dim passwords = SimulatedProgram.Show(New ucPwdManager)
+        Dim masterPrompt = ControlsHelpers.GetChildren(passwords).OfType(Of KeyPad).First
+        SimulatedProgram.Enter(masterPrompt, settings.MasterPwd & "9")
+        Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Messages.Contains(LanguageI18N.I18N_WrongPwd)))
+        Assert.False(SimulatedProgram.Part(Of Control)(passwords, "tblSimSettings").Visible)
+        SimulatedProgram.Enter(masterPrompt, settings.MasterPwd)
+        SimulatedProgram.Type(SimulatedProgram.Part(Of ucSTDNumericInput)(passwords, "intProductionPwd"), newPassword)
+        SimulatedProgram.Close(passwords)
+        Assert.Equal(newPassword, settings.ProductionPwd)
+
+        ' Login as production user: the old password is refused, the new one accepted.
+        SimulatedProgram.ClearMessages()
+        SimulatedProgram.KeypadEntries.Enqueue(oldPassword)
+        SimulatedProgram.KeypadEntries.Enqueue(newPassword)
+        Dim anchor = SimulatedProgram.Show(New Panel)
+        Dim passwordInput As New ucSTDNumericInput
+        anchor.Controls.Add(passwordInput)
+        Assert.True(Globals.ValidateUserPassword(CoreEnum.UserTypeEnum.ProductionUser, anchor, passwordInput))
+        Assert.Contains(LanguageI18N.I18N_WrongPwd, SimulatedProgram.Messages)
+        Assert.Equal(CoreEnum.UserTypeEnum.ProductionUser, Globals.gActiveUserGroup)
+        anchor.FindForm.Close()
+        settings.PasswordRequired = False
+    End Sub
+
+    <Fact>
+    Public Sub A31_TheChosenLanguageIsAppliedAndRemembered()
+        Dim panel = SimulatedProgram.Show(New ucSettingsLanguage)
+        Dim choices = ControlsHelpers.GetChildren(panel).OfType(Of OptionButton).ToList
+        Dim german = choices.First(Function(b) b.Text = LanguageObject.GetLanguageObject(LangIndex.German).Name)
+        Try
+            german.Checked = True
+            SimulatedProgram.Part(Of Button)(panel, "ApplyButton").PerformClick()
+            Assert.Equal(LangIndex.German, Language.ActiveLanguage)
+            Assert.Equal(CInt(LangIndex.German), obroRa.My.MySettings.Default.Language)
+            Assert.Equal(german.Text, SimulatedProgram.Part(Of Label)(panel, "CurrentLanguage").Text)
+        Finally
+            Language.ActiveLanguage = LangIndex.English
+            panel.FindForm.Close()
+        End Try
+        Assert.Equal(CInt(LangIndex.English), obroRa.My.MySettings.Default.Language)
+    End Sub
+
+    <Fact>
+    Public Sub A32_TheServiceOptionsStayClosedBehindAWrongCode()
+        Globals.JaldenexLogin = False
+        Dim panel = SimulatedProgram.Show(New ucJaldenexOption)
+        Dim codePrompt = ControlsHelpers.GetChildren(panel).OfType(Of KeyPad).First
+        SimulatedProgram.ClearMessages()
+        SimulatedProgram.Enter(codePrompt, "12345")
+        Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Messages.Contains(LanguageI18N.I18N_WrongPwd)))
+        Assert.False(Globals.JaldenexLogin)
+        Assert.False(SimulatedProgram.Part(Of Control)(panel, "tlpMain").Visible)
+        SimulatedProgram.Close(panel)
     End Sub
 
 End Class
