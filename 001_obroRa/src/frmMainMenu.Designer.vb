@@ -42,8 +42,8 @@ Partial Class frmMainMenu
         Me.flpMenu.MinimumSize = New System.Drawing.Size(20, 20)
         Me.flpMenu.Name = "flpMenu"
         Me.flpMenu.Size = New System.Drawing.Size(20, 20)
-        Me.flpMenu.TabIndex = 0
         Me.flpMenu.WrapContents = False
+        Me.flpMenu.TabIndex = 0
         '
         'CommonHeader
         '

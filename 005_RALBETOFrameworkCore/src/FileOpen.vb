@@ -43,6 +43,17 @@ Public Class FileOpen
     ''' <summary>With one set, a Delete (Rename) button hands the selected files to it.</summary>
     Public Property DeleteAction As Action(Of IEnumerable(Of String))
     Public Property RenameAction As Action(Of IEnumerable(Of String))
+        Get
+            Return _renameAction
+        End Get
+        Set(value As Action(Of IEnumerable(Of String)))
+            ' The explorer form hands its action on in its own Load, which may come after this
+            ' control's Load.
+            _renameAction = value
+            If _buttons.ContainsKey("Rename") Then _buttons("Rename").Visible = value IsNot Nothing
+        End Set
+    End Property
+    Private _renameAction As Action(Of IEnumerable(Of String))
 
     Public Sub New()
         BackColor = Color.FromArgb(247, 247, 247)
@@ -148,8 +159,9 @@ Public Class FileOpen
         Dim item As New ListViewItem(If(entry.ItemType = FileExplorerItemType.Directory, $"[{entry.Name}]", entry.Name)) With {.Tag = fullPath}
         item.SubItems(0).Tag = 0
         item.SubItems.Add(New ListViewItem.ListViewSubItem(item, entry.DateLastModified) With {.Tag = 1})
-        _list.Items.Add(item)
+        ' Stored before it joins the list: under Mono a copy of a listed item lays out against the list.
         _list.AddToStore(item)
+        _list.Items.Add(item)
     End Sub
 
     Private Function _IsShown(file As FileInfo) As Boolean
@@ -183,7 +195,7 @@ Public Class FileOpen
         SelectedFiles = paths.Where(Function(p) File.Exists(p)).ToList()
         If paths.Any(Function(p) Directory.Exists(p)) Then
             RaiseEvent DirectorySelected()
-        ElseIf SelectedFiles.Any() AndAlso NavigateImages Then
+        ElseIf SelectedFiles.Any(Function(p) _imageExtensions.Contains(Path.GetExtension(p).ToLowerInvariant())) Then
             RaiseEvent ImageSelected()
         End If
     End Sub

@@ -43,7 +43,7 @@ Public Module ImageHelpers
     Public Function GetImageNonLocking(path As String) As Image
         Using stream As New MemoryStream(File.ReadAllBytes(path))
             Using loaded = Image.FromStream(stream)
-                ' The copy keeps the file's resolution (Mono gives a new bitmap none).
+                ' The copy keeps the file's resolution (Mono gives a copy none).
                 Dim copy As New Bitmap(loaded)
                 copy.SetResolution(loaded.HorizontalResolution, loaded.VerticalResolution)
                 Return copy

@@ -1,0 +1,352 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports RALBETO.Framework.Core
+Imports RALBETO.Framework.Core.UI
+Imports Splat
+
+''' <summary>
+''' The program as it runs with \SIM: its services, the in-process simulated controller and the
+''' connection that reads the controller's parameters.
+''' </summary>
+Public Class SimulatedProgram
+
+    Private Shared ReadOnly _lock As New Object
+    Private Shared _started As Boolean
+    Private Shared _answerer As Timer
+
+    ''' <summary>The texts of the program's message boxes, each answered with its first button.</summary>
+    Public Shared ReadOnly Messages As New Concurrent.ConcurrentQueue(Of String)
+
+    Public Shared Sub ClearMessages()
+        Dim text As String = Nothing
+        While Messages.TryDequeue(text)
+        End While
+    End Sub
+
+    ''' <summary>Entries for the program's keypad window, typed one per showing.</summary>
+    Public Shared ReadOnly KeypadEntries As New Concurrent.ConcurrentQueue(Of String)
+    Private Shared _keypadAnsweredAt As Date
+
+    ''' <summary>Types on a keypad and presses its OK key.</summary>
+    Public Shared Sub Enter(keypad As KeyPad, text As String)
+        keypad.txtDisplay.Text = text
+        Part(Of Button)(keypad, "btYes").PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub _Answer(state As Object)
+        Try
+            Dim entry As String = Nothing
+            Dim keypadWindow = Application.OpenForms.OfType(Of KeyPadForm).FirstOrDefault(Function(f) f.Visible)
+            If keypadWindow IsNot Nothing AndAlso Date.Now > _keypadAnsweredAt.AddSeconds(1) AndAlso
+               Not Application.OpenForms.OfType(Of RALBETO.Framework.Core.UI.MessageBox).Any AndAlso KeypadEntries.TryDequeue(entry) Then
+                _keypadAnsweredAt = Date.Now
+                keypadWindow.BeginInvoke(Sub() Enter(ControlsHelpers.GetChildren(keypadWindow).OfType(Of KeyPad).First, entry))
+            End If
+            For Each box In Application.OpenForms.OfType(Of RALBETO.Framework.Core.UI.MessageBox).ToList
+                If box.IsHandleCreated AndAlso box.Tag Is Nothing Then
+                    box.Tag = "answered"
+                    box.BeginInvoke(Sub()
+                                        Messages.Enqueue(String.Join(" ", ControlsHelpers.GetChildren(box).OfType(Of Label).Select(Function(l) l.Text)))
+                                        box.AcceptButton.PerformClick()
+                                    End Sub)
+                End If
+            Next
+        Catch ex As InvalidOperationException ' the open forms changed meanwhile
+        End Try
+    End Sub
+
+    Public Shared Sub Start()
+        SyncLock _lock
+            If _started Then Return
+            ' A test host is not the program's folder (the menu file is looked up beside the host):
+            ' the message about it, and those the tests provoke, are answered and kept.
+            _answerer = New Timer(AddressOf _Answer, Nothing, 200, 200)
+            Dim root = AppDomain.CurrentDomain.BaseDirectory
+            Globals.SetPaths(root)
+            For Each folder In {sSoftwareSetupPath, sMoldSetupPath, sConnectionSetup, sTracePath, sSystemActiveReports, sLogPath}
+                Directory.CreateDirectory(folder)
+            Next
+            Globals.TheRunMode = Globals.RunMode.NewSimulator
+            ' The services AppBootstrapper registers that these jobs use (it needs an entry
+            ' assembly, which a test host has not).
+            Dim resolver = Locator.CurrentMutable
+            resolver.RegisterConstant(Of IStandardActuatorDefinitionsSvc)(New StandardActuatorDefinitionsSvc(Path.Combine(sSystem, "StandardActuatorDefinitions")))
+            Dim rm As New Resources.ResourceManager("obroRa.Resources", GetType(AppBootstrapper).Assembly)
+            resolver.RegisterConstant(Of IUpdateManager)(New RALBETO.Updater.UpdateManager(DirectCast(rm.GetObject("ralbeto_package"), Byte()), New LoggingSvc(New WrappingFullLogger(New DebugLogger()), Nothing), sUserPath))
+            Assert.True(Reload(Sub() ConnectionMgr.Current.StartConnection(Nothing, True)))
+            _started = True
+        End SyncLock
+    End Sub
+
+    ''' <summary>Runs a connection or recipe reload and waits until it has read the controller.</summary>
+    Public Shared Function Reload(Optional start As Action = Nothing) As Boolean
+        Dim finished As New ManualResetEvent(False)
+        Dim handler As EventHandler = Sub(s, e) finished.Set()
+        AddHandler ConnectionMgr.Current.ConnectionFinished, handler
+        Try
+            If start Is Nothing Then ConnectionMgr.Current.StartReloadRecipe() Else start()
+            Return Until(Function() finished.WaitOne(0), 60) AndAlso ConnectionMgr.Current.IsConnected
+        Finally
+            RemoveHandler ConnectionMgr.Current.ConnectionFinished, handler
+        End Try
+    End Function
+
+    ''' <summary>Keeps the user interface going until the condition holds, for at most the given seconds.</summary>
+    Public Shared Function Until(condition As Func(Of Boolean), Optional seconds As Integer = 10) As Boolean
+        Dim deadline = Date.Now.AddSeconds(seconds)
+        Do
+            If condition() Then Return True
+            Application.DoEvents()
+            Thread.Sleep(50)
+        Loop While Date.Now < deadline
+        Return condition()
+    End Function
+
+    ''' <summary>The controller's value of a variable, asked over the connection.</summary>
+    Public Shared Function Read(name As String) As Double
+        Return ConnectionMgr.Current.DeviceServer.GetValue({name})(0)
+    End Function
+
+    ''' <summary>Waits for the controller to hold the value.</summary>
+    Public Shared Function Holds(name As String, value As Double) As Boolean
+        Return Until(Function() Math.Abs(Read(name) - value) < 0.0001)
+    End Function
+
+    ''' <summary>Shows a panel the way the workspace does, on a form of its own.</summary>
+    Public Shared Function Show(Of T As Control)(panel As T) As T
+        Dim host As New Form With {.Width = 1920, .Height = 1000}
+        host.Controls.Add(panel)
+        host.Show()
+        Application.DoEvents()
+        Return panel
+    End Function
+
+    ''' <summary>Closes the panel the way the workspace does: KillMe, then its form.</summary>
+    Public Shared Sub Close(panel As Control)
+        Dim host = panel.FindForm
+        Dim killMe = panel.GetType.GetMethod("KillMe")
+        If killMe IsNot Nothing Then killMe.Invoke(panel, Nothing)
+        If host IsNot Nothing Then host.Close()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A control of the panel by its designer name.</summary>
+    Public Shared Function Part(Of T)(panel As Control, name As String) As T
+        Return CType(panel.GetType.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(panel), T)
+    End Function
+
+    ''' <summary>Types a value on the program's keypad for the input, as a user would.</summary>
+    Public Shared Sub Type(input As ucSTDNumericInput, value As String)
+        KeyPadForm.Simulate(input, value, 10, 10)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>True when the input's limits refuse the value (the keypad then says so).</summary>
+    Public Shared Function Refuses(input As ucSTDNumericInput, value As Double) As Boolean
+        Dim message As String = Nothing
+        Return Not NumericValidator.Validate(input, value, message) AndAlso Not String.IsNullOrEmpty(message)
+    End Function
+End Class
+
+''' <summary>
+''' A24-A35: the system-settings tile, the system setup wizard and the AI calibration wizard, on the
+''' simulated controller.
+''' </summary>
+Public Class SettingsTests
+
+    Public Sub New()
+        SimulatedProgram.Start()
+        ' As the program has them (another test class registers others).
+        Globals.TheRunMode = Globals.RunMode.NewSimulator
+        Dim logger = New NLogLogManager().GetLogger(Of NLogLogger)()
+        Locator.CurrentMutable.RegisterConstant(Of ILoggingSvc)(New LoggingSvc(logger, New User(Globals.gActiveUserName)))
+    End Sub
+
+    <Fact>
+    Public Sub A24_CycleDataReachesTheControllerAndTheFileCountsAreKept()
+        Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsCycleData)
+        Dim extend = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "sngExtendDataCollection")
+        Dim activeFiles = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "iMaxActiveFiles")
+        Assert.True(SimulatedProgram.Refuses(activeFiles, 5))
+        SimulatedProgram.Type(extend, "1.5")
+        SimulatedProgram.Type(activeFiles, "40")
+        SimulatedProgram.Close(panel)
+
+        Assert.True(SimulatedProgram.Holds("p663", 1.5))
+        ' The simulated machine cools one second longer than the extended collection.
+        Assert.Equal(2500UI, CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm.CoolingDuration)
+        Assert.Equal(40, obroRa.My.MySettings.Default.iMaxActiveFiles)
+        Assert.True(SimulatedProgram.Reload())
+        Assert.Equal(1.5F, Globals.Controller._ExtendDataCollection.IoValue)
+    End Sub
+
+    <Fact>
+    Public Sub A25_ScrewConfigurationIsKeptInTheSettings()
+        Dim panel = SimulatedProgram.Show(New ucSetupScrewConfiguration)
+        Dim shotSize = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "tboxShotSize")
+        Assert.True(SimulatedProgram.Refuses(shotSize, 150))
+        SimulatedProgram.Type(shotSize, "42")
+        SimulatedProgram.Type(SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "tboxPackTime"), "3.5")
+        SimulatedProgram.Close(panel)
+
+        obroRa.My.MySettings.Default.Reload()
+        Assert.Equal(42.0F, obroRa.My.MySettings.Default.ShotSize)
+        Dim reopened = SimulatedProgram.Show(New ucSetupScrewConfiguration)
+        Assert.Equal("3.5", SimulatedProgram.Part(Of ucSTDNumericInput)(reopened, "tboxPackTime").sValue)
+        SimulatedProgram.Close(reopened)
+    End Sub
+
+    <Fact>
+    Public Sub A26_ExtraInputsShowTheControllerSignals()
+        ' The machine's E-stop released and its gate closed, so the simulated controller updates
+        ' its analog inputs; digital inputs 1 and 3 on.
+        Dim simulator = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator
+        simulator.Imm.EStop = obroRa.Networking.Models.Imm.EStopCondition.NotPressed
+        simulator.Imm.SafetyGate = obroRa.Networking.Models.Imm.SafetyGateCondition.Closed
+        simulator.Controller.ECAT(0).IO(Globals._a_xdi).Data = 5
+
+        Dim analog = SimulatedProgram.Show(New ucInterfaceSignalsExtraAnalogInputs)
+        Dim digital = SimulatedProgram.Show(New ucInterfaceSignalsExtraDigitalInputs)
+        Dim analogRows = ControlsHelpers.GetChildren(analog).OfType(Of CardRow).Where(Function(r) TypeOf r.Parent Is FlowLayoutPanel).Select(Function(r) r.Info).ToList
+        Dim digitalRows = ControlsHelpers.GetChildren(digital).OfType(Of CardRow).Where(Function(r) TypeOf r.Parent Is FlowLayoutPanel).Select(Function(r) r.Info).ToList
+
+        Assert.Equal(Globals._max_xai, analogRows.Count)
+        ' Each analog row shows the controller's count over 1500 counts per volt.
+        Dim counts = ConnectionMgr.Current.DeviceServer.GetExtraAi(Enumerable.Range(1, Globals._max_xai))
+        Assert.True(SimulatedProgram.Until(Function() analogRows.Select(Function(r) r.Counts).SequenceEqual(counts.Select(Function(c) CInt(c))) AndAlso analogRows.All(Function(r) Math.Abs(r.Measurement - r.Counts / 1500) < 0.0001)))
+        ' 5 = inputs 1 and 3 on.
+        Assert.True(SimulatedProgram.Until(Function() digitalRows(0).Measurement = 1 AndAlso digitalRows(1).Measurement = 0 AndAlso digitalRows(2).Measurement = 1))
+        analog.FindForm.Close()
+        digital.FindForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub A27_ControllerSettingsReachTheControllerAndSurviveAReload()
+        Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsController)
+        Dim velocity = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "sngOpenCloseVel")
+        Assert.True(SimulatedProgram.Refuses(velocity, 99))
+        SimulatedProgram.Type(velocity, "25")
+        SimulatedProgram.Part(Of OptionButton)(panel, "obYes").Checked = True
+        SimulatedProgram.Close(panel)
+
+        Assert.True(SimulatedProgram.Holds("p1127", 25))
+        Assert.True(SimulatedProgram.Reload())
+        Assert.Equal(25.0F, Globals.Controller._open_close_speed.IoValue)
+        Assert.True(Globals.Controller.closePinsWhenGateOpen.IoValue)
+    End Sub
+
+    <Fact>
+    Public Sub A28_ErrorDetectionReachesTheControllerAndSurvivesAReload()
+        Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsErrDetection)
+        Dim sequenceCheck = SimulatedProgram.Part(Of RALBETO.Framework.Core.UI.CheckBox)(panel, "chkSsNotDoneEnabled")
+        If Not sequenceCheck.IsSelected Then sequenceCheck.PerformClick()
+        Dim delay = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "sngCheckSSErrorDelay")
+        Assert.True(SimulatedProgram.Refuses(delay, 150))
+        SimulatedProgram.Type(delay, "3")
+        SimulatedProgram.Close(panel)
+
+        Assert.True(SimulatedProgram.Holds("p645", 3))
+        Assert.True(SimulatedProgram.Reload())
+        ' Checked at the end of injection (the default choice once enabled).
+        Assert.True(Globals.Controller.ss_notdone_on_EOI.IoValue)
+        Assert.Equal(3.0F, Globals.Controller._set_SS_delay.IoValue)
+    End Sub
+
+    <Fact>
+    Public Sub A29_PressureUnitsSwitchTheValuesAndRemoteSupportGoesOnWithoutWiFi()
+        Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsObroraOps)
+        SimulatedProgram.Part(Of OptionButton)(panel, "opPsi").PerformClick()
+        Dim span As New AiObject.AiSpanVar
+        span.Initialize(1450.377F)
+        Assert.InRange(span.UserValue, 1449.5F, 1450.5F)
+        SimulatedProgram.Part(Of OptionButton)(panel, "opBar").PerformClick()
+        Assert.Equal(CInt(Globals.PressureUnitsType.BAR), obroRa.My.MySettings.Default.PressureUnits)
+        span.ChangeUnits(Globals.PressureUnitsType.BAR)
+        Assert.InRange(span.UserValue, 99.9F, 100.1F)
+        span.Disengage()
+        SimulatedProgram.Part(Of OptionButton)(panel, "opPsi").PerformClick()
+        ' No Wi-Fi adapter: no remote session to start from here.
+        Assert.False(SimulatedProgram.Part(Of Control)(panel, "RequestRemoteSupportButton").Visible)
+        SimulatedProgram.Close(panel)
+
+        ' The request wizard says to call service instead, and ends there.
+        Dim request As New frmWizRequestRemoteSupport
+        request.Show()
+        Application.DoEvents()
+        SimulatedProgram.Part(Of Button)(request, "btnNext").PerformClick()
+        Application.DoEvents()
+        Dim shown = ControlsHelpers.GetChildren(request).OfType(Of ucWizRequestRemoteSupportStep2a).Single
+        Assert.Contains(LanguageI18N.I18N_CallJaldenex, String.Join(" ", ControlsHelpers.GetChildren(shown).OfType(Of Label).Select(Function(l) l.Text)))
+        SimulatedProgram.Part(Of Button)(request, "btnNext").PerformClick()
+        Assert.True(SimulatedProgram.Until(Function() request.IsDisposed OrElse Not request.Visible))
+        Assert.Equal(DialogResult.OK, request.DialogResult)
+    End Sub
+
+    <Fact>
+    Public Sub A30_ANewPasswordIsRequiredAtLoginAndTheOldOneRefused()
+        Dim settings = obroRa.My.MySettings.Default
+        Dim users = SimulatedProgram.Show(New ucSetupSettingsUsersGlobal)
+        SimulatedProgram.Part(Of OptionButton)(users, "btnPasswordYes").Checked = True
+        users.FindForm.Close()
+        Assert.True(settings.PasswordRequired)
+
+        Dim oldPassword = settings.ProductionPwd
+        Dim newPassword = If(oldPassword = "4321", "4322", "4321")
+        Dim passwords = SimulatedProgram.Show(New ucPwdManager)
+        Dim masterPrompt = ControlsHelpers.GetChildren(passwords).OfType(Of KeyPad).First
+        SimulatedProgram.Enter(masterPrompt, settings.MasterPwd & "9")
+        Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Messages.Contains(LanguageI18N.I18N_WrongPwd)))
+        Assert.False(SimulatedProgram.Part(Of Control)(passwords, "tblSimSettings").Visible)
+        SimulatedProgram.Enter(masterPrompt, settings.MasterPwd)
+        SimulatedProgram.Type(SimulatedProgram.Part(Of ucSTDNumericInput)(passwords, "intProductionPwd"), newPassword)
+        SimulatedProgram.Close(passwords)
+        Assert.Equal(newPassword, settings.ProductionPwd)
+
+        ' Login as production user: the old password is refused, the new one accepted.
+        SimulatedProgram.ClearMessages()
+        SimulatedProgram.KeypadEntries.Enqueue(oldPassword)
+        SimulatedProgram.KeypadEntries.Enqueue(newPassword)
+        Dim anchor = SimulatedProgram.Show(New Panel)
+        Dim passwordInput As New ucSTDNumericInput
+        anchor.Controls.Add(passwordInput)
+        Assert.True(Globals.ValidateUserPassword(CoreEnum.UserTypeEnum.ProductionUser, anchor, passwordInput))
+        Assert.Contains(LanguageI18N.I18N_WrongPwd, SimulatedProgram.Messages)
+        Assert.Equal(CoreEnum.UserTypeEnum.ProductionUser, Globals.gActiveUserGroup)
+        anchor.FindForm.Close()
+        settings.PasswordRequired = False
+    End Sub
+
+    <Fact>
+    Public Sub A31_TheChosenLanguageIsAppliedAndRemembered()
+        Dim panel = SimulatedProgram.Show(New ucSettingsLanguage)
+        Dim choices = ControlsHelpers.GetChildren(panel).OfType(Of OptionButton).ToList
+        Dim german = choices.First(Function(b) b.Text = LanguageObject.GetLanguageObject(LangIndex.German).Name)
+        Try
+            german.Checked = True
+            SimulatedProgram.Part(Of Button)(panel, "ApplyButton").PerformClick()
+            Assert.Equal(LangIndex.German, Language.ActiveLanguage)
+            Assert.Equal(CInt(LangIndex.German), obroRa.My.MySettings.Default.Language)
+            Assert.Equal(german.Text, SimulatedProgram.Part(Of Label)(panel, "CurrentLanguage").Text)
+        Finally
+            Language.ActiveLanguage = LangIndex.English
+            panel.FindForm.Close()
+        End Try
+        Assert.Equal(CInt(LangIndex.English), obroRa.My.MySettings.Default.Language)
+    End Sub
+
+    <Fact>
+    Public Sub A32_TheServiceOptionsStayClosedBehindAWrongCode()
+        Globals.JaldenexLogin = False
+        Dim panel = SimulatedProgram.Show(New ucJaldenexOption)
+        Dim codePrompt = ControlsHelpers.GetChildren(panel).OfType(Of KeyPad).First
+        SimulatedProgram.ClearMessages()
+        SimulatedProgram.Enter(codePrompt, "12345")
+        Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Messages.Contains(LanguageI18N.I18N_WrongPwd)))
+        Assert.False(Globals.JaldenexLogin)
+        Assert.False(SimulatedProgram.Part(Of Control)(panel, "tlpMain").Visible)
+        SimulatedProgram.Close(panel)
+    End Sub
+
+End Class
