@@ -53,7 +53,7 @@ Partial Public Class frmConnectionWizard
 
     Private Function _GetProductionWizardSteps() As WizardStep
         Dim pStep As WizardStep = New WizardStep(Of ucConnectionWizardPower)
-        Dim pSummaryStep As New WizardStep(Of ucConnectionWizardSummary())
+        Dim pSummaryStep As New WizardStep(Of ucConnectionWizardSummary)
         pStep.NextStep = pSummaryStep
         ' Nothing ends the chain, so the summary is the last step.
         pSummaryStep.NextStep = Nothing

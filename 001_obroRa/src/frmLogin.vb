@@ -208,7 +208,7 @@ Public Class frmLogin : Inherits Form
     Private Sub _helper_SubFormClosed(ByVal sender As Object, ByVal e As StandardFormHelper.SubFormClosedEventArgs) Handles _helper.SubFormClosed
         ' Only an OK from the wizard goes on to the main menu. Any other result closes the login
         ' with Abort.
-        If e.SubFormType Is frmConnectionWizard Then
+        If e.SubFormType Is GetType(frmConnectionWizard) Then
             If e.DialogResult = Windows.Forms.DialogResult.OK Then
                 _helper.ShowSubForm(LaunchMainMenu())
             Else
