@@ -6,8 +6,9 @@ Imports Xunit
 ''' screens call, against the in-process simulated controller on 127.0.0.1. The simulated machine
 ''' is kept from injecting, as the purge wizards do, so no cycle refuses a pin move.
 ''' </summary>
+<Collection("Program")>
 Public Class ManualModeTests
-    Implements IClassFixture(Of SimulatorStart)
+    Implements IDisposable
 
     Private ReadOnly _server As NetworkDeviceServer
 
@@ -15,6 +16,10 @@ Public Class ManualModeTests
         If Not ConnectionMgr.Current.IsConnected Then Assert.True(start.Connect())
         _server = DirectCast(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer)
         _server.Simulator.Imm.InjectionInhibit = True
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _server.Simulator.Imm.InjectionInhibit = False
     End Sub
 
     ''' <summary>A variable of the simulated controller, read back over gpascii.</summary>

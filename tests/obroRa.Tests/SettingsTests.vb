@@ -11,8 +11,6 @@ Imports Splat
 ''' </summary>
 Public Class SimulatedProgram
 
-    Private Shared ReadOnly _lock As New Object
-    Private Shared _started As Boolean
     Private Shared _answerer As Timer
 
     ''' <summary>The texts of the program's message boxes, each answered with its first button.</summary>
@@ -57,27 +55,14 @@ Public Class SimulatedProgram
         End Try
     End Sub
 
+    ''' <summary>Starts answering the program's message boxes and keypads (SimulatorStart runs the program).</summary>
     Public Shared Sub Start()
-        SyncLock _lock
-            If _started Then Return
-            ' A test host is not the program's folder (the menu file is looked up beside the host):
-            ' the message about it, and those the tests provoke, are answered and kept.
-            _answerer = New Timer(AddressOf _Answer, Nothing, 200, 200)
-            Dim root = AppDomain.CurrentDomain.BaseDirectory
-            Globals.SetPaths(root)
-            For Each folder In {sSoftwareSetupPath, sMoldSetupPath, sConnectionSetup, sTracePath, sSystemActiveReports, sLogPath}
-                Directory.CreateDirectory(folder)
-            Next
-            Globals.TheRunMode = Globals.RunMode.NewSimulator
-            ' The services AppBootstrapper registers that these jobs use (it needs an entry
-            ' assembly, which a test host has not).
-            Dim resolver = Locator.CurrentMutable
-            resolver.RegisterConstant(Of IStandardActuatorDefinitionsSvc)(New StandardActuatorDefinitionsSvc(Path.Combine(sSystem, "StandardActuatorDefinitions")))
-            Dim rm As New Resources.ResourceManager("obroRa.Resources", GetType(AppBootstrapper).Assembly)
-            resolver.RegisterConstant(Of IUpdateManager)(New RALBETO.Updater.UpdateManager(DirectCast(rm.GetObject("ralbeto_package"), Byte()), New LoggingSvc(New WrappingFullLogger(New DebugLogger()), Nothing), sUserPath))
-            Assert.True(Reload(Sub() ConnectionMgr.Current.StartConnection(Nothing, True)))
-            _started = True
-        End SyncLock
+        _answerer = New Timer(AddressOf _Answer, Nothing, 200, 200)
+    End Sub
+
+    Public Shared Sub [Stop]()
+        _answerer.Dispose()
+        ClearMessages()
     End Sub
 
     ''' <summary>Runs a connection or recipe reload and waits until it has read the controller.</summary>
@@ -154,14 +139,16 @@ End Class
 ''' A24-A35: the system-settings tile, the system setup wizard and the AI calibration wizard, on the
 ''' simulated controller.
 ''' </summary>
+<Collection("Program")>
 Public Class SettingsTests
+    Implements IDisposable
 
     Public Sub New()
         SimulatedProgram.Start()
-        ' As the program has them (another test class registers others).
-        Globals.TheRunMode = Globals.RunMode.NewSimulator
-        Dim logger = New NLogLogManager().GetLogger(Of NLogLogger)()
-        Locator.CurrentMutable.RegisterConstant(Of ILoggingSvc)(New LoggingSvc(logger, New User(Globals.gActiveUserName)))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SimulatedProgram.Stop()
     End Sub
 
     <Fact>

@@ -9,7 +9,8 @@ Imports Xunit
 ''' AppBootstrapper registers, the \SIM run mode and a committed connection setup, then the splash
 ''' screen's connection to the simulated controller on 127.0.0.1 (App.config HostAddress).
 ''' AppBootstrapper itself logs the entry assembly, which a test host's domain has not, so its
-''' registrations that the connection uses are made here.
+''' registrations are made here. One start serves every test class of the "Program" collection;
+''' it begins from the program as built: no User files or settings of an earlier run.
 ''' </summary>
 Public Class SimulatorStart
     Implements IDisposable
@@ -20,32 +21,48 @@ Public Class SimulatorStart
 
     Public Sub New()
         Dim root = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(IO.Path.DirectorySeparatorChar)
+        Environment.CurrentDirectory = root
         Globals.SetPaths(root)
-        IO.Directory.CreateDirectory(Globals.sSoftwareSetupPath)
-        IO.Directory.CreateDirectory(Globals.sMoldSetupPath)
-        Dim mySettings = GetType(AppBootstrapper).Assembly.GetType("obroRa.My.MySettings").GetProperty("Default").GetValue(Nothing)
-        Locator.CurrentMutable.RegisterConstant(Of ILogManager)(New NLogLogManager())
-        Settings = New SettingsSvc(True, CType(mySettings, Configuration.ApplicationSettingsBase), Nothing)
+        ' Recipes, traces and the simulated controller's files of earlier runs go; the shipped menu file stays.
+        For Each folder In IO.Directory.GetDirectories(Globals.sUserPath).Where(Function(f) f <> Globals.sUserFunction).
+                           Concat({IO.Path.Combine(root, "Simulator", "Controller", "var", "ftp", "User")}).Where(AddressOf IO.Directory.Exists).ToList()
+            IO.Directory.Delete(folder, True)
+        Next
+        For Each folder In {sSoftwareSetupPath, sMoldSetupPath, sConnectionSetup, sTracePath, sSystemActiveReports, sLogPath}
+            IO.Directory.CreateDirectory(folder)
+        Next
+        Dim mySettings = CType(GetType(AppBootstrapper).Assembly.GetType("obroRa.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        mySettings.Reset()
+        mySettings("IPAddress") = "127.0.0.1"
+        Dim logManager As New NLogLogManager()
+        Locator.CurrentMutable.RegisterConstant(Of ILogManager)(logManager)
+        Dim logger As IFullLogger = logManager.GetLogger(Of NLogLogger)()
+        Locator.CurrentMutable.RegisterConstant(logger)
+        Locator.CurrentMutable.RegisterConstant(Of ILoggingSvc)(New LoggingSvc(logger, New User(Globals.gActiveUserName)))
+        Settings = New SettingsSvc(True, mySettings, Nothing)
         Locator.CurrentMutable.RegisterConstant(Settings)
         Locator.CurrentMutable.RegisterConstant(Of IStandardActuatorDefinitionsSvc)(New StandardActuatorDefinitionsSvc(IO.Path.Combine(Globals.sSystem, "StandardActuatorDefinitions")))
         Locator.CurrentMutable.RegisterConstant(New UsbDetect())
         Dim recipeSvc As New RecipeSvc()
         Locator.CurrentMutable.RegisterConstant(Of IRecipeSvc2)(recipeSvc)
         Locator.CurrentMutable.RegisterConstant(Of IRecipeFileSchema)(recipeSvc)
-        Locator.CurrentMutable.RegisterConstant(Of IAppEnv)(New AppEnv())
+        Locator.CurrentMutable.RegisterConstant(Of IAppEnv)(New AppEnv() With {.ReportsPath = Globals.sSystemActiveReports, .TracesPath = Globals.sTracePath})
         Locator.CurrentMutable.RegisterConstant(New ErrorLoggingSvc())
-        Settings("ConnectionSelectionMode") = CInt(ConnectionSelectionMode.UseDefault)
+        Dim rm As New Resources.ResourceManager("obroRa.Resources", GetType(AppBootstrapper).Assembly)
+        Locator.CurrentMutable.RegisterConstant(Of IUpdateManager)(New RALBETO.Updater.UpdateManager(DirectCast(rm.GetObject("ralbeto_package"), Byte()), Locator.Current.GetService(Of ILoggingSvc)(), sUserPath) With {.LogDirectory = sLogPath})
         Globals.TheRunMode = Globals.RunMode.NewSimulator
         ' The menu file is read beside the running exe, here the test host's: its error box is answered.
         Using New StartTests.DialogAnswers(StartTests.ClickButton(DialogResult.OK))
             UserFunction.UseNewRecipeManager = False
         End Using
+        ConnectionMgr.Current.CommitSetup()
         AddHandler ConnectionMgr.Current.ConnectionFinished, Sub() Finished.Set()
         AddHandler ConnectionMgr.Current.Disconnected, Sub() Lost.Set()
         Connect()
     End Sub
 
     Public Function Connect() As Boolean
+        Finished.Reset()
         Return ConnectionMgr.Current.StartConnection(Nothing, False) AndAlso WaitPumping(Finished) AndAlso ConnectionMgr.Current.IsConnected
     End Function
 
@@ -64,9 +81,24 @@ Public Class SimulatorStart
     End Sub
 End Class
 
+''' <summary>The test classes that run the program share its one start.</summary>
+<CollectionDefinition("Program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of SimulatorStart)
+End Class
+
 ''' <summary>Jobs A1–A5 of the main program, one test each.</summary>
+<Collection("Program")>
 Public Class StartTests
-    Implements IClassFixture(Of SimulatorStart)
+    Implements IClassFixture(Of StartTests.JustStarted)
+
+    ''' <summary>The start jobs look at a program just started: the connection is made again for them.</summary>
+    Public Class JustStarted
+        Public Sub New(start As SimulatorStart)
+            ConnectionMgr.Current.Disconnect()
+            start.Connect()
+        End Sub
+    End Class
 
     Private ReadOnly _start As SimulatorStart
 
