@@ -451,6 +451,11 @@ Public Class ScrollableTableV2
     End Sub
 
     Private Sub _UpdateLanguage()
+        ' A table closed with its form keeps its parent, so it lets go of the event here.
+        If IsDisposed Then
+            RemoveHandler Language.LanguageChanged, AddressOf _UpdateLanguage
+            Return
+        End If
         For columnIndex As Integer = 0 To Me.ColumnDefinitions.Length - 1
             CType(_headerRow.Controls(columnIndex), HeaderCell).Text = ColumnDefinitions(columnIndex).HeaderValue
         Next
