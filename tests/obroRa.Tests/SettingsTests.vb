@@ -392,4 +392,31 @@ Public Class SettingsTests
         panel.FindForm.Close()
     End Sub
 
+    <Fact>
+    Public Sub A34_SystemSetupWizardLinksItsStepsAndWantsARecipeName()
+        SimulatedProgram.ClearMessages()
+        Dim wizard As New frmMainWizard
+        wizard.Show()
+        Application.DoEvents()
+        Dim nextButton = SimulatedProgram.Part(Of Button)(wizard, "btnNext")
+        Dim shows = Function(stepType As Type) ControlsHelpers.GetChildren(wizard).Any(Function(c) c.GetType Is stepType)
+        Try
+            ' The step network (steps this controller lacks included) links without a complaint.
+            Assert.Empty(SimulatedProgram.Messages)
+            Assert.True(shows(GetType(ucWizSettingsLanguage)))
+            For Each stepType In {GetType(ucWizSystemConfigurationUsePassword), GetType(ucWizSystemConfigurationStartupScreen), GetType(ucWizSystemConfigurationProductionAllowEdit), GetType(ucWizNewRecipeName)}
+                nextButton.PerformClick()
+                Application.DoEvents()
+                Assert.True(shows(stepType), stepType.Name)
+            Next
+
+            ' Without a recipe name the wizard says so and stays.
+            nextButton.PerformClick()
+            Assert.True(SimulatedProgram.Until(Function() Not SimulatedProgram.Messages.IsEmpty))
+            Assert.True(shows(GetType(ucWizNewRecipeName)))
+        Finally
+            wizard.Close()
+        End Try
+    End Sub
+
 End Class
