@@ -80,7 +80,7 @@ Public Class ManualModeTests
         Dim c = Globals.Controller
         c.SelectAllNozzles(True)
         c.CloseGate()
-        Assert.True(WaitFor(Function() Math.Abs(PinMm(3) - 10) < 0.5))
+        Assert.True(WaitFor(Function() Enumerable.Range(1, 4).All(Function(m) Math.Abs(PinMm(m) - 10) < 0.5)))
         c.SelectAllNozzles(False)
         c(2) = True
         Assert.True(WaitFor(Function() Read("p24") = 4))
