@@ -111,6 +111,8 @@ Public Class ucWizardhGateCalibrationSummary
                     .Columns(0).Width = 40
                     .ColumnHeadersDefaultCellStyle.Font = New Font("Source Sans Pro", 20, FontStyle.Regular, GraphicsUnit.Pixel, CType(1, Byte))
                     .AutoResizeColumnHeadersHeight()
+                    ' Mono fits the header to the bare font height, which leaves no room to draw its text.
+                    .ColumnHeadersHeight = Math.Max(.ColumnHeadersHeight, .ColumnHeadersDefaultCellStyle.Font.Height + 10)
                     .AutoResizeRows()
                     .AutoSize = True
 
