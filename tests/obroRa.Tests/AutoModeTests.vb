@@ -1,0 +1,146 @@
+Imports System.Threading
+Imports System.Xml.Linq
+Imports RALBETO.Framework.Core
+Imports Splat
+Imports Xunit
+
+''' <summary>
+''' Jobs A12–A16 of the main program (automatic mode), one test each, on the simulated controller
+''' the start connects to. The machine cycles once the system is homed, which the first test that
+''' needs it does.
+''' </summary>
+<Collection("Program")>
+Public Class AutoModeTests
+
+    Private ReadOnly _start As SimulatorStart
+
+    Public Sub New(start As SimulatorStart)
+        _start = start
+    End Sub
+
+    Private Shared Function WaitFor(condition As Func(Of Boolean), seconds As Integer) As Boolean
+        Dim until = Date.Now.AddSeconds(seconds)
+        While Not condition()
+            If Date.Now > until Then Return False
+            Thread.Sleep(200)
+        End While
+        Return True
+    End Function
+
+    Private Shared Function ControllerValue(variable As String) As Double
+        Return ConnectionMgr.Current.DeviceServer.GetValue(variable)(0)
+    End Function
+
+    ''' <summary>Homes as the calibration wizard does, then waits for the machine's next cycle.</summary>
+    Private Shared Sub HomeAndWaitForCycle()
+        If Globals._pmac.SystemInitialized <> PMAC_Commands.SystemInitialization.system_initialized Then
+            Globals.Controller.HmiChanged.PendingIoValue = 10
+            CommittableVarBase.Commit()
+            Assert.True(WaitFor(Function() ControllerValue("p504") = PMAC_Commands.SystemInitialization.system_initialized, 90))
+        End If
+    End Sub
+
+    ' A12: a recipe loaded from the list is committed to the controller, which then holds its values.
+    <Fact>
+    Public Sub A12_LoadedRecipeReachesTheController()
+        Dim recipe = XDocument.Load(IO.Path.Combine(Globals.sSoftwareSetupPath, "_DefaultSimulation.xml"))
+        recipe.Root.Element("SetupOption").Element("_open_close_speed").Value = "7.5"
+        Dim file = IO.Path.Combine(Globals.sSoftwareSetupPath, "A12 recipe.xml")
+        recipe.Save(file)
+        Try
+            Assert.True(Setup.RecallAndCommit("A12 recipe", True))
+
+            Dim speed = Globals.Controller._open_close_speed
+            Assert.Equal("A12 recipe", Globals.gActiveSetup.Name)
+            Assert.Equal(7.5F, speed.UserValue)
+            Assert.True(WaitFor(Function() ControllerValue(speed.ProcessName) = speed.IoValue, 5))
+        Finally
+            Assert.True(Setup.RecallAndCommit("_DefaultSimulation", True))
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    ' A13: once homed the simulated machine cycles and the poll that feeds the I/O view sees each
+    ' start of injection.
+    <Fact>
+    Public Sub A13_HomedMachineCyclesAndThePollSeesItsInjections()
+        HomeAndWaitForCycle()
+        Dim injections As New List(Of Globals.InjectionState)
+        Dim handler As PMAC.StartOfInjectionOccurredEventHandler = Sub(inj) injections.Add(inj)
+        AddHandler PMAC.StartOfInjectionOccurred, handler
+        Try
+            Assert.True(WaitFor(Function() injections.Count >= 2, 40))
+        Finally
+            RemoveHandler PMAC.StartOfInjectionOccurred, handler
+        End Try
+
+        Assert.All(injections, Sub(inj) Assert.True(inj.HasFlag(Globals.InjectionState.Inj1)))
+        Assert.Equal(PMAC_Commands.ActiveState.automatic, Globals._pmac.SystemState)
+    End Sub
+
+    ' A14: each gathered cycle is written as a run-data file that the run-data model reads back,
+    ' one zone per pin with its position trace.
+    <Fact>
+    Public Sub A14_EachGatheredCycleIsWrittenAsARunDataFile()
+        HomeAndWaitForCycle()
+        Dim gathered As New AutoResetEvent(False)
+        Dim handler As PMAC.DataGatheringFinishedEventHandler = Sub() gathered.Set()
+        AddHandler PMAC.DataGatheringFinished, handler
+        Try
+            Assert.True(gathered.WaitOne(40000))
+        Finally
+            RemoveHandler PMAC.DataGatheringFinished, handler
+        End Try
+        Dim data = Globals._pmac.LastGatheredData
+        Dim pattern = $"*.{Globals.gCurrentRecipe}.{data.CycleNumber}.json"
+        Assert.True(WaitFor(Function() IO.Directory.GetFiles(Globals.sTracePath, pattern).Length = 1, 5))
+
+        Dim capture = PlottingCaptureExt.ReadPlottingCaptureFromFile(IO.Directory.GetFiles(Globals.sTracePath, pattern)(0))
+
+        Assert.Equal(data.CycleNumber.ToString(), capture.Cycle)
+        Assert.Equal(data.iNumSamples, capture.NumberOfSamples)
+        For zone = 1 To CInt(Globals.giNumMotors)
+            Assert.Equal(data.iNumSamples, capture(zone)($"Position ({zone})").Values.Count)
+        Next
+    End Sub
+
+    ' A15: the plot configuration keeps at least one zone and one signal on and saves the choices.
+    <Fact>
+    Public Sub A15_PlotConfigurationKeepsAZoneAndASignal()
+        Dim settings = obroRa.My.MySettings.Default
+        Using form As New Form(), config As New ucProductionRunModePlotConfig()
+            form.Controls.Add(config)
+            form.Show()
+            Dim zones = config.Controls.Find("zonePanel", True).Single().Controls
+            For Each name In {"chkPosition", "chkVelocity", "chkFollowingError", "chkSP", "chkPressure"}
+                Dim signal As Object = config.Controls.Find(name, True).Single()
+                signal.Checked = False
+            Next
+            For Each zone As Object In zones
+                zone.Checked = False
+            Next
+
+            config.KillMe()
+        End Using
+
+        Assert.Equal(New String("1"c, CInt(Globals.giNumMotors)), settings.sSelectedMotors.Substring(0, CInt(Globals.giNumMotors)))
+        Assert.True(settings.bPltActualPosition)
+        Assert.False(settings.bPltActualVelocity)
+    End Sub
+
+    ' A16: an alarm the controller raises shows among the active alarms and in the error log, and
+    ' goes when the controller clears it.
+    <Fact>
+    Public Sub A16_ControllerAlarmIsShownLoggedAndCleared()
+        Dim alarms = HardwareAlarmManager.Current
+        Dim log = Locator.Current.GetService(Of ErrorLoggingSvc)()
+        Dim logged = log.GetErrorLog().Count()
+
+        ConnectionMgr.Current.DeviceServer.SendCommand("p18=2", 1000)
+        Assert.True(WaitFor(Function() alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
+        Assert.Equal(logged + 1, log.GetErrorLog().Count())
+
+        ConnectionMgr.Current.DeviceServer.SendCommand("p18=0", 1000)
+        Assert.True(WaitFor(Function() Not alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
+    End Sub
+End Class
