@@ -143,12 +143,24 @@ End Class
 Public Class SettingsTests
     Implements IDisposable
 
+    ' The simulated machine's E-stop and gate, put back after each test for the classes that follow.
+    Private ReadOnly _machine As obroRa.Networking.Models.Imm = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm
+    Private ReadOnly _eStop As obroRa.Networking.Models.Imm.EStopCondition = _machine.EStop
+    Private ReadOnly _gate As obroRa.Networking.Models.Imm.SafetyGateCondition = _machine.SafetyGate
+    ' Panels a failed test left open are closed, so they don't take part in the next test.
+    Private ReadOnly _forms As Form() = Application.OpenForms.Cast(Of Form).ToArray()
+
     Public Sub New()
         SimulatedProgram.Start()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         SimulatedProgram.Stop()
+        For Each leftOpen In Application.OpenForms.Cast(Of Form).Except(_forms).ToList()
+            leftOpen.Close()
+        Next
+        _machine.EStop = _eStop
+        _machine.SafetyGate = _gate
     End Sub
 
     <Fact>

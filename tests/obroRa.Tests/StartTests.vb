@@ -31,7 +31,7 @@ Public Class SimulatorStart
         For Each folder In {sSoftwareSetupPath, sMoldSetupPath, sConnectionSetup, sTracePath, sSystemActiveReports, sLogPath}
             IO.Directory.CreateDirectory(folder)
         Next
-        Dim mySettings = CType(GetType(AppBootstrapper).Assembly.GetType("obroRa.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        Dim mySettings = obroRa.My.MySettings.Default
         mySettings.Reset()
         mySettings("IPAddress") = "127.0.0.1"
         Dim logManager As New NLogLogManager()
