@@ -373,12 +373,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A35_AppliedAnalogInputsAreCalibratedByTheWizard()
-        ' No pressure on the input: the machine stopped, the raw input steady at 1234 counts.
-        Dim simulator = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator
-        simulator.Imm.EStop = obroRa.Networking.Models.Imm.EStopCondition.Pressed
-        simulator.Controller.ECAT(0).IO(Globals._a_xai).Data = 1234
-
+    Public Sub A35_AppliedAnalogInputsGoOnToTheCalibrationWizard()
         Dim panel = SimulatedProgram.Show(New ucAISetup)
         panel.UpdateLanguage()
         Dim inputs = SimulatedProgram.Part(Of DataGridView)(panel, "dgvInputs")
@@ -388,24 +383,52 @@ Public Class SettingsTests
         inputs.Rows(0).Cells(3).Value = 43500.0F
         Assert.Null(panel.ValidateValues(False))
 
-        ' The calibration wizard's first step asks to go on.
-        Dim goOn As New Timer(Sub()
-                                  Dim wizard = Application.OpenForms.OfType(Of frmWizAICalibration).FirstOrDefault
-                                  If wizard IsNot Nothing AndAlso wizard.IsHandleCreated AndAlso wizard.Tag Is Nothing Then
-                                      wizard.Tag = "on"
-                                      wizard.BeginInvoke(Sub() SimulatedProgram.Part(Of Button)(wizard, "btnNext").PerformClick())
-                                  End If
-                              End Sub, Nothing, 500, 500)
+        ' The calibration wizard opens on its message step; a test host cannot sample (its steps
+        ' take a host without an entry assembly for the designer), so it is left there.
+        Dim wizardShown = False
+        Dim leave As New Timer(Sub()
+                                   Dim wizard = Application.OpenForms.OfType(Of frmWizAICalibration).FirstOrDefault
+                                   If wizard IsNot Nothing AndAlso wizard.IsHandleCreated AndAlso Not wizardShown Then
+                                       wizardShown = True
+                                       wizard.BeginInvoke(Sub() SimulatedProgram.Part(Of Button)(wizard, "btnCancel").PerformClick())
+                                   End If
+                               End Sub, Nothing, 500, 500)
         Dim calibrated = False
         AddHandler panel.CalibrationDone, Sub() calibrated = True
         SimulatedProgram.Part(Of Button)(panel, "btnApply").PerformClick()
-        goOn.Dispose()
+        leave.Dispose()
 
+        Assert.True(wizardShown)
         Assert.True(calibrated)
-        Assert.Equal(1234.0F, Globals.GlobalAiObj._offset(0).PendingUserValue)
-        Assert.True(SimulatedProgram.Holds(Globals.GlobalAiObj._offset(0).ProcessName, 1234))
-        Assert.Equal(CInt(AiObject.AiType.Pressure), Globals.GlobalAiObj._type(0).IoValue)
+        Assert.True(SimulatedProgram.Holds(Globals.GlobalAiObj._type(0).ProcessName, AiObject.AiType.Pressure))
         panel.FindForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub A34_SystemSetupWizardLinksItsStepsAndWantsARecipeName()
+        SimulatedProgram.ClearMessages()
+        Dim wizard As New frmMainWizard
+        wizard.Show()
+        Application.DoEvents()
+        Dim nextButton = SimulatedProgram.Part(Of Button)(wizard, "btnNext")
+        Dim shows = Function(stepType As Type) ControlsHelpers.GetChildren(wizard).Any(Function(c) c.GetType Is stepType)
+        Try
+            ' The step network (steps this controller lacks included) links without a complaint.
+            Assert.Empty(SimulatedProgram.Messages)
+            Assert.True(shows(GetType(ucWizSettingsLanguage)))
+            For Each stepType In {GetType(ucWizSystemConfigurationUsePassword), GetType(ucWizSystemConfigurationStartupScreen), GetType(ucWizSystemConfigurationProductionAllowEdit), GetType(ucWizNewRecipeName)}
+                nextButton.PerformClick()
+                Application.DoEvents()
+                Assert.True(shows(stepType), stepType.Name)
+            Next
+
+            ' Without a recipe name the wizard says so and stays.
+            nextButton.PerformClick()
+            Assert.True(SimulatedProgram.Until(Function() Not SimulatedProgram.Messages.IsEmpty))
+            Assert.True(shows(GetType(ucWizNewRecipeName)))
+        Finally
+            wizard.Close()
+        End Try
     End Sub
 
 End Class
