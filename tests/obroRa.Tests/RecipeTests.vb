@@ -1,0 +1,134 @@
+Imports System.IO
+Imports RALBETO.Framework.Core
+Imports Splat
+Imports Xunit
+
+''' <summary>The program's start, with a recipe of these tests made active as the connection makes one.</summary>
+Public Class RecipeStart
+    Public Const Recipe As String = "RecipeTests"
+
+    Public Sub New(start As SimulatorStart)
+        Setup.SaveDefault(Recipe)
+        Dim active As New Setup(Recipe)
+        active.Recall(True)
+        Globals.gActiveSetup = active
+    End Sub
+
+    ''' <summary>Answers each of the program's message boxes with OK and keeps their texts.</summary>
+    Public Shared Function AnswerMessages(action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Using timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       For Each box In Application.OpenForms.OfType(Of UI.MessageBox)().ToList()
+                                           texts.Add(String.Join(" ", box.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                           box.DialogResult = DialogResult.OK
+                                       Next
+                                   End Sub
+            timer.Start()
+            action()
+        End Using
+        Return texts
+    End Function
+End Class
+
+''' <summary>Jobs A17–A23 of the main program (the setup user's recipes tile), one test each.</summary>
+<Collection("Program")>
+Public Class RecipeTests
+    Implements IClassFixture(Of RecipeStart)
+
+    Public Sub New(start As RecipeStart)
+    End Sub
+
+    Private Shared Function RecipeXml(name As String) As String
+        Return File.ReadAllText(Path.Combine(Globals.sSoftwareSetupPath, name & ".xml"))
+    End Function
+
+    ''' <summary>The recipe file once the save that a commit sets off has written it.</summary>
+    Private Shared Function SavedRecipeXml(pattern As String) As String
+        Dim xml = String.Empty
+        For i = 1 To 50
+            xml = RecipeXml(Globals.gActiveSetup.Name)
+            If Text.RegularExpressions.Regex.IsMatch(xml, pattern) Then Exit For
+            Threading.Thread.Sleep(100)
+            Application.DoEvents()
+        Next
+        Return xml
+    End Function
+
+    ' A17: the new-recipe step refuses an empty name and saves a recipe under a new one.
+    <Fact>
+    Public Sub A17_NewRecipeRefusesAnEmptyNameAndSavesANamedOne()
+        Dim page As New ucSetupRecipesNew With {.isWizard = True}
+        Dim messages = RecipeStart.AnswerMessages(Sub() page.OnCreate(""))
+        Assert.False(page.success)
+        Assert.Single(messages)
+
+        File.Delete(Path.Combine(Globals.sSoftwareSetupPath, "A17.xml"))
+        RecipeStart.AnswerMessages(Sub() page.OnCreate("A17"))
+        Assert.Contains("<Setup ", RecipeXml("A17"))
+    End Sub
+
+    ' A18: a recipe copied to the stick's folder, renamed and deleted there, and copied back.
+    <Fact>
+    Public Sub A18_RecipeGoesToTheStickAndBack()
+        ' The stick is put in: its stand-in folder (App.config RemovableMediaFolder) now exists.
+        Directory.CreateDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UsbStick"))
+        Locator.CurrentMutable.RegisterConstant(New UsbDetect())
+        Dim tablet As New obroRaRecipeFileSystem()
+        Dim usb As New UsbRecipeFileSystem()
+        Assert.True(usb.IsAvailable)
+        usb.Save("A18", tablet.GetDocument(RecipeStart.Recipe))
+        usb.Rename(usb.GetItems().Single(Function(i) i.Name = "A18"), "A18b")
+        Assert.True(File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UsbStick", "A18b.xml")))
+
+        tablet.Save("A18b", usb.GetDocument("A18b"))
+        usb.Delete(usb.GetItems().Single(Function(i) i.Name = "A18b"))
+        Assert.DoesNotContain(usb.GetItems(), Function(i) i.Name = "A18b")
+        Assert.Contains("<Setup ", RecipeXml("A18b"))
+    End Sub
+
+    ' A19: a PID gain changed on a step of the sequence reaches the controller and the recipe.
+    <Fact>
+    Public Sub A19_StepPidChangeReachesControllerAndRecipe()
+        Dim steps = ucSetupRecipesDDSequenceStep.CreateSequenceSteps(Of ucSetupRecipesDDSequenceStep)(0, Nothing)
+        Assert.NotEmpty(steps)
+        Dim pid As New SensitivityData(steps(0).PidData)
+        pid(0) = 4.5F
+        steps(0).PidData = pid
+        CommittableVarBase.Commit()
+
+        Assert.Equal(4.5F, Globals.Controller._ss_P_Start(0, 0).UserValue)
+        Assert.Matches(">4.5</_ss_P_Start>", SavedRecipeXml(">4.5</_ss_P_Start>"))
+    End Sub
+
+    ' A20: a nozzle placed on the mold map is saved with the recipe.
+    <Fact>
+    Public Sub A20_NozzlePlacedOnTheMapIsSaved()
+        Globals.gActiveSetup.MoldSetup(1).NozzleLocation = New Point(321, 654)
+        Globals.MustSaveActiveRecipe()
+        CommittableVarBase.Commit()
+
+        Assert.Matches("321[\s\S]*654", SavedRecipeXml("321[\s\S]*654"))
+    End Sub
+
+    ' A22: in simulator mode the mold manager's files lie on the simulator's stand-in.
+    <Fact>
+    Public Sub A22_MoldManagerReadsItsSettingsAndRecipesOnTheSimulator()
+        Assert.Equal("1", CK3FileSystem.ReadIniFile("synmoldmgr/synmoldmgr.ini").GetValue("General", "Mode"))
+        Dim mold As New CK3RecipeFileSystem()
+        mold.Save("A22", New obroRaRecipeFileSystem().GetDocument(RecipeStart.Recipe))
+        Assert.Contains(mold.GetItems(), Function(i) i.Name = "A22")
+    End Sub
+
+    ' A23: the mold report names the recipe's nozzles and the viewer writes it as HTML.
+    <Fact>
+    Public Sub A23_MoldReportIsWrittenAsHtml()
+        Dim report = MoldReport.GenerateReport(RecipeStart.Recipe)
+        Assert.Contains("<td>1</td>", report.Content)
+
+        Dim viewer As New ReportViewer()
+        viewer.LoadReport(MoldReport.ReportFileName, report.Content, "A23")
+        Dim html = Path.Combine(Locator.Current.GetService(Of IAppEnv)().ReportsPath, MoldReport.ReportFileName & ".html")
+        Assert.Contains(RecipeStart.Recipe, File.ReadAllText(html))
+    End Sub
+End Class
