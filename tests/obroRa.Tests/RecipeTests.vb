@@ -5,13 +5,22 @@ Imports Xunit
 
 ''' <summary>The program's start, with a recipe of these tests made active as the connection makes one.</summary>
 Public Class RecipeStart
+    Implements IDisposable
+
     Public Const Recipe As String = "RecipeTests"
+    Private ReadOnly _previous As Setup = Globals.gActiveSetup
 
     Public Sub New(start As SimulatorStart)
         Setup.SaveDefault(Recipe)
         Dim active As New Setup(Recipe)
         active.Recall(True)
         Globals.gActiveSetup = active
+    End Sub
+
+    ''' <summary>The recipe active before these tests is committed and active again for the classes after them.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Setup.RecallAndCommit(If(_previous?.Name, ConnectionMgr.Current.SetupName), True)
+        Globals.gActiveSetup = _previous
     End Sub
 
     ''' <summary>Answers each of the program's message boxes with OK and keeps their texts.</summary>
