@@ -97,6 +97,12 @@ Public Class StartTests
         Public Sub New(start As SimulatorStart)
             ConnectionMgr.Current.Disconnect()
             start.Connect()
+            ' The program's poll takes in the restarted controller's state (it held the one before).
+            Dim watch = Stopwatch.StartNew()
+            Do Until CInt(Globals._pmac.SystemInitialized) = CInt(ConnectionMgr.Current.DeviceServer.GetValue("p504")(0)) OrElse watch.ElapsedMilliseconds > 10000
+                Thread.Sleep(50)
+                Application.DoEvents()
+            Loop
         End Sub
     End Class
 
