@@ -115,7 +115,8 @@ Public Class StartTests
         Assert.Equal(1.0, mgr.DeviceServer.GetValue("p8161")(0)) ' controller ready, as CheckControllerReady asks
         Assert.Equal(4, CInt(Globals.giNumMotors))
         Assert.True(CheckControllerReady.CheckMotors(Nothing, Nothing)) ' motors found: no reboot prompt
-        Assert.Equal(PMAC_Commands.SystemInitialization.waiting_to_home, Globals._pmac.SystemInitialized)
+        ' Waiting to home after the start; homed already where another class calibrated first.
+        Assert.Contains(Globals._pmac.SystemInitialized, {PMAC_Commands.SystemInitialization.waiting_to_home, PMAC_Commands.SystemInitialization.system_initialized})
     End Sub
 
     <Fact>
