@@ -64,8 +64,11 @@ Public Class RecipeTests
         Assert.Single(messages)
 
         File.Delete(Path.Combine(Globals.sSoftwareSetupPath, "A17.xml"))
+        Dim loaded = ConnectionMgr.Current.DeviceServer.ReadRecipeName()
         RecipeStart.AnswerMessages(Sub() page.OnCreate("A17"))
         Assert.Contains("<Setup ", RecipeXml("A17"))
+        ' The other jobs' tests find the controller's recipe as they left it.
+        ConnectionMgr.Current.DeviceServer.WriteRecipeName(loaded)
     End Sub
 
     ' A18: a recipe copied to the stick's folder, renamed and deleted there, and copied back.
