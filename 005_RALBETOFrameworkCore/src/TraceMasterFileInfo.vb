@@ -6,8 +6,8 @@ Public Class TraceMasterFileInfo
     Private _CurrentRecipieName As String
 
     ''' <summary>
-    ''' This is relative and is combined under TraceMasterFolderRootPath, with a backslash separator
-    ''' inside the constant.
+    ''' This is relative and is combined under TraceMasterFolderRootPath, with a forward slash
+    ''' separator inside the constant (it works on Windows and under Mono).
     ''' </summary>
     Public Const TraceMasterFolderName As String = "User/TraceMaster"
     Private _TraceMasterFolderRootPath As String

@@ -2,7 +2,7 @@ Public Module TraceMasterFileInfoExt
 
     <Runtime.CompilerServices.Extension()>
     Public Function FullFilePath(traceMasterFileInfo As TraceMasterFileInfo) As String
-        ' The folder part is the shared constant "User\TraceMaster", so every file lands in that
+        ' The folder part is the shared constant "User/TraceMaster", so every file lands in that
         ' subfolder under the root path.
         Return IO.Path.Combine(traceMasterFileInfo.TraceMasterFolderRootPath, TraceMasterFileInfo.TraceMasterFolderName, traceMasterFileInfo.FileName)
     End Function
