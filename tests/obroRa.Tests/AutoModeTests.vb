@@ -32,9 +32,11 @@ Public Class AutoModeTests
         Return ConnectionMgr.Current.DeviceServer.GetValue(variable)(0)
     End Function
 
-    ''' <summary>Homes as the calibration wizard does, then waits for the machine's next cycle.</summary>
+    ''' <summary>Homes as the start does (every nozzle selected, then the calibration wizard's request).</summary>
     Private Shared Sub HomeAndWaitForCycle()
         If Globals._pmac.SystemInitialized <> PMAC_Commands.SystemInitialization.system_initialized Then
+            Globals.Controller.SelectAllNozzles(True)
+            Assert.True(WaitFor(Function() ControllerValue("p24") = (1 << CInt(Globals.giNumMotors)) - 1, 5))
             Globals.Controller.HmiChanged.PendingIoValue = 10
             CommittableVarBase.Commit()
             Assert.True(WaitFor(Function() ControllerValue("p504") = PMAC_Commands.SystemInitialization.system_initialized, 90))
@@ -63,7 +65,7 @@ Public Class AutoModeTests
 
     ' A13: once homed the simulated machine cycles and the poll that feeds the I/O view sees each
     ' start of injection.
-    <Fact(Skip:="In the test host the system does not finish homing, so the machine does not cycle (it does in the program)")>
+    <Fact>
     Public Sub A13_HomedMachineCyclesAndThePollSeesItsInjections()
         HomeAndWaitForCycle()
         Dim injections As New List(Of Globals.InjectionState)

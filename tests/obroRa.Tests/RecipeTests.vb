@@ -17,9 +17,12 @@ Public Class RecipeStart
         Globals.gActiveSetup = active
     End Sub
 
-    ''' <summary>The recipe active before these tests is committed and active again for the classes after them.</summary>
+    ''' <summary>
+    ''' The recipe active before these tests is committed and active again for the classes after them
+    ''' (once homed the machine cycles: the commit's "molding in progress" box is answered until it is out of cycle).
+    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Setup.RecallAndCommit(If(_previous?.Name, ConnectionMgr.Current.SetupName), True)
+        AnswerMessages(Sub() Setup.RecallAndCommit(If(_previous?.Name, ConnectionMgr.Current.SetupName), True))
         Globals.gActiveSetup = _previous
     End Sub
 
