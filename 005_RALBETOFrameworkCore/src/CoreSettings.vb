@@ -85,13 +85,19 @@ Public Class CoreSettings
 
     Public Overrides Sub Save()
         SyncLock _lock
-            ' Mono's settings provider saves a setting still at its default as an empty value,
-            ' which then comes back instead of the default: each is set to its value first.
-            For Each setting As SettingsProperty In Properties
-                Me(setting.Name) = Me(setting.Name)
-            Next
+            KeepDefaults(Me)
             MyBase.Save()
         End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' Mono's settings provider saves a setting still at its default as an empty value, which then
+    ''' comes back instead of the default: each setting is set to its value before a save.
+    ''' </summary>
+    Public Shared Sub KeepDefaults(ByVal settings As ApplicationSettingsBase)
+        For Each setting As SettingsProperty In settings.Properties
+            settings(setting.Name) = settings(setting.Name)
+        Next
     End Sub
 
     ''' <summary>
