@@ -630,7 +630,7 @@ Partial Public Class MotorParameters
     End Function
     Public Function ZoneAssignmentToMold(iMotor As Integer, iStep As Integer) As Boolean
         If _enabled(iMotor).PendingUserValue = True Then ' start of cycle force close or end of mold open (or aux cycle)
-            If _ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_OFF Or _ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_OFF Then
+            If _ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_OFF Then
                 Return True
             End If
         End If
@@ -2323,7 +2323,7 @@ Partial Public Class MotorParameters
                         foundError = True
                         Exit For
                     ElseIf Not foundStartTrigger Then
-                        If Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_OFF Or Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_OFF Then
+                        If Me._ss_start_event(iStep, iMotor).PendingUserValue = StepSequencer.MoveTriggerType.MC_OFF Then
                             foundStartTrigger = True
                         End If
                     End If
