@@ -1,7 +1,7 @@
 Imports RALBETO.Framework.Core.UI
 
 ''' <summary>
-''' Path of the remote support request without Wi-Fi: shows whom to call.
+''' Path of the remote support request without Wi-Fi: shows whom to call (Step3 shows its message).
 ''' </summary>
 Public Class ucWizRequestRemoteSupportStep2a
     Inherits WizardForm.WizardStepControl
@@ -22,13 +22,17 @@ Public Class ucWizRequestRemoteSupportStep2a
         End Get
     End Property
 
-    Private Sub ucWizRequestRemoteSupportStep2a_ParentChanged(sender As Object, e As EventArgs) Handles Me.ParentChanged
-        If Parent Is Nothing Then Return
-        lblMessage.Text = String.Join(Environment.NewLine, {
+    Protected Overridable Function Message() As String
+        Return String.Join(Environment.NewLine, {
             LanguageI18N.I18N_CallJaldenex,
             $"{LanguageI18N.I18N_SupportRegion1} {LanguageI18N.I18N_SupportPhone1}",
             $"{LanguageI18N.I18N_SupportRegion2} {LanguageI18N.I18N_SupportPhone2}",
             $"{LanguageI18N.I18N_SupportRegion3} {LanguageI18N.I18N_SupportPhone3}"})
+    End Function
+
+    Private Sub ucWizRequestRemoteSupportStep2a_ParentChanged(sender As Object, e As EventArgs) Handles Me.ParentChanged
+        If Parent Is Nothing Then Return
+        lblMessage.Text = Message()
         Helper.CenterInParent(lblMessage)
     End Sub
 End Class
