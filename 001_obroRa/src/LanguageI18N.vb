@@ -438,12 +438,6 @@ Public Module LanguageI18N
         End Get
     End Property
 
-    Public ReadOnly Property I18N_Configure As String
-        Get
-            Return Language.sTxt("Configure")
-        End Get
-    End Property
-
     Public ReadOnly Property I18N_ConfirmPreloadProcess As String
         Get
             Return Language.sTxt("ConfirmPreloadProcess")
@@ -741,12 +735,6 @@ Public Module LanguageI18N
     Public ReadOnly Property I18N_disabled As String
         Get
             Return Language.sTxt("disabled")
-        End Get
-    End Property
-
-    Public ReadOnly Property I18N_Display As String
-        Get
-            Return Language.sTxt("Display")
         End Get
     End Property
 
@@ -1665,12 +1653,6 @@ Public Module LanguageI18N
     Public ReadOnly Property I18N_MenuSettings As String
         Get
             Return Language.sTxt("MenuSettings")
-        End Get
-    End Property
-
-    Public ReadOnly Property I18N_Minimum As String
-        Get
-            Return Language.sTxt("Minimum")
         End Get
     End Property
 
