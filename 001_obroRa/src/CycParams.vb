@@ -1,5 +1,5 @@
 ''' <summary>
-''' The cycle parameter sets, by index; SetParam makes one the selected set.
+''' The cycle parameter sets, by index; a set is made when it is first asked for.
 ''' </summary>
 Public Class CycleParams
     Public Class ParamSet
@@ -8,8 +8,6 @@ Public Class CycleParams
 
     Private ReadOnly _sets As New Dictionary(Of Integer, ParamSet)
 
-    Public ReadOnly Property SelectedIndex As Integer
-
     Public Function GetParam(index As Integer) As ParamSet
         If Not _sets.ContainsKey(index) Then _sets.Add(index, New ParamSet)
         Return _sets(index)
@@ -17,7 +15,6 @@ Public Class CycleParams
 
     Public Sub SetParam(index As Integer)
         GetParam(index)
-        _SelectedIndex = index
     End Sub
 End Class
 
