@@ -292,8 +292,11 @@ Namespace UI
         End Sub
 
         Private Function CreateBitmap() As System.Drawing.Bitmap
-            Dim bitmap As New System.Drawing.Bitmap(_moldMap.Width, _moldMap.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
-            bitmap.SetResolution(_sourceImage.HorizontalResolution, _sourceImage.VerticalResolution)
+            ' 32 bits without alpha: Mono draws a 24-bit bitmap onto a double-buffered control as
+            ' nothing, and the control's nozzles painted over it are lost with it.
+            Dim bitmap As New System.Drawing.Bitmap(_moldMap.Width, _moldMap.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
+            ' Mono gives a bitmap made in memory no resolution (0 dpi), which SetResolution refuses.
+            If _sourceImage.HorizontalResolution > 0 Then bitmap.SetResolution(_sourceImage.HorizontalResolution, _sourceImage.VerticalResolution)
 
             Return bitmap
         End Function
