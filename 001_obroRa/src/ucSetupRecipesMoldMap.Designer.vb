@@ -40,6 +40,8 @@ Partial Class ucSetupRecipesMoldMap
         '
         'ucMoldMap
         '
+        Me.ucMoldMap.AllowDrop = True
+        Me.ucMoldMap.Draggable = True
         Me.ucMoldMap.Location = New System.Drawing.Point(0, 0)
         Me.ucMoldMap.Size = New System.Drawing.Size(1100, 800)
         Me.ucMoldMap.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)

@@ -8,7 +8,7 @@ Imports System.IO
 ''' </summary>
 Public Class FileOpen
     Inherits UserControl
-    Implements IOutOfWorkspace
+    Implements IOutOfWorkspace, UI.BaseWorkspaceForm.IAmSpecial
 
     Public Event CloseDialog(result As DialogResult)
     Public Event Close As IOutOfWorkspace.CloseEventHandler Implements IOutOfWorkspace.Close
@@ -92,6 +92,11 @@ Public Class FileOpen
         AddHandler Language.LanguageChanged, AddressOf _UpdateTexts
         _Navigate(If(Directory.Exists(InitialDirectory), InitialDirectory, If(Directory.Exists(DefaultDirectory), DefaultDirectory, Application.StartupPath)))
     End Sub
+
+    ''' <summary>As a workspace popup (import of a mold picture, a report's folder) it fills the workspace.</summary>
+    Public Function WantFill() As Boolean Implements UI.BaseWorkspaceForm.IAmSpecial.WantFill
+        Return True
+    End Function
 
     Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
         RemoveHandler Language.LanguageChanged, AddressOf _UpdateTexts
