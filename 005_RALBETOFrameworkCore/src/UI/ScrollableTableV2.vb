@@ -217,6 +217,9 @@ Public Class ScrollableTableV2
         Me._contentFlowPanel.AutoSize = True
         Me._contentFlowPanel.AutoSizeMode = AutoSizeMode.GrowAndShrink
         Me._contentFlowPanel.FlowDirection = FlowDirection.TopDown
+        ' One column of rows: a wrapping panel (Mono sizes it by its current height) puts each row
+        ' beside the one before, out of view.
+        Me._contentFlowPanel.WrapContents = False
         Me._contentFlowPanel.Location = New Point(0, 0)
         Me._contentFlowPanel.Size = Me._contentFlowPanel.MinimumSize
         Me._ResizePanels()
