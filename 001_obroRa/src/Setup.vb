@@ -845,6 +845,8 @@ Public Class Setup
             ' Source priority: an in-memory recipe stream first, then the external directory if
             ' one is selected, else the software setup folder.
             If gSelectedRecipeContent IsNot Nothing Then
+                ' Every report of the report screen recalls the recipe again from the stream's start.
+                gSelectedRecipeContent.Position = 0
                 reader = XML.Reader.Helper.CreateFromStream(gSelectedRecipeContent)
             Else
                 Dim dirPath As String = If(gSelectedRecipeIsExternal, gSelectedRecipeExternalDirectory, sSoftwareSetupPath)

@@ -132,10 +132,18 @@ Public Class RecipeTests
         Assert.Contains(mold.GetItems(), Function(i) i.Name = "A22")
     End Sub
 
-    ' A23: the mold report names the recipe's nozzles and the viewer writes it as HTML.
+    ' A23: the report screen's second report (the mold report, after the process report it opens
+    ' with) names the recipe's nozzles, and the viewer writes it as HTML.
     <Fact>
     Public Sub A23_MoldReportIsWrittenAsHtml()
-        Dim report = MoldReport.GenerateReport(RecipeStart.Recipe)
+        Globals.gSelectedRecipeContent = New MemoryStream(New obroRaRecipeFileSystem().GetDocument(RecipeStart.Recipe).Document.GetBytes())
+        Dim report As ReportWriter
+        Try
+            MotorParameters.GenerateProcessReport(RecipeStart.Recipe)
+            report = MoldReport.GenerateReport(RecipeStart.Recipe)
+        Finally
+            Globals.gSelectedRecipeContent = Nothing
+        End Try
         Assert.Contains("<td>1</td>", report.Content)
 
         Dim viewer As New ReportViewer()
