@@ -97,6 +97,12 @@ Public Class RecipeTests
         usb.Delete(usb.GetItems().Single(Function(i) i.Name = "A18b"))
         Assert.DoesNotContain(usb.GetItems(), Function(i) i.Name = "A18b")
         Assert.Contains("<Setup ", RecipeXml("A18b"))
+
+        ' The screen's list of the tablet's recipes shows each in a row of its own.
+        Dim table As New UI.ScrollableTableV2 With {.Size = New Size(700, 600), .ColumnDefinitions = tablet.ColumnDefinitions}
+        table.LoadTable(tablet.GetItems())
+        Dim tops = table.Rows.Cast(Of Control)().Select(Function(row) row.Top).ToList()
+        Assert.True(tops.Count > 1 AndAlso tops.Distinct().Count() = tops.Count)
     End Sub
 
     ' A19: a PID gain changed on a step of the sequence reaches the controller and the recipe.
