@@ -8,7 +8,7 @@ Imports System.IO
 ''' </summary>
 Public Class FileOpen
     Inherits UserControl
-    Implements IOutOfWorkspace
+    Implements IOutOfWorkspace, UI.BaseWorkspaceForm.IAmSpecial
 
     Public Event CloseDialog(result As DialogResult)
     Public Event Close As IOutOfWorkspace.CloseEventHandler Implements IOutOfWorkspace.Close
@@ -97,6 +97,11 @@ Public Class FileOpen
         RemoveHandler Language.LanguageChanged, AddressOf _UpdateTexts
         MyBase.OnHandleDestroyed(e)
     End Sub
+
+    ''' <summary>As a workspace popup the picker takes the whole workspace.</summary>
+    Public Function WantFill() As Boolean Implements UI.BaseWorkspaceForm.IAmSpecial.WantFill
+        Return True
+    End Function
 
     Public Sub Sort(column As Integer, order As SortOrder)
         _sortColumn = column
