@@ -97,6 +97,12 @@ Public Class RecipeTests
         usb.Delete(usb.GetItems().Single(Function(i) i.Name = "A18b"))
         Assert.DoesNotContain(usb.GetItems(), Function(i) i.Name = "A18b")
         Assert.Contains("<Setup ", RecipeXml("A18b"))
+
+        ' The screen's list of the tablet's recipes shows each in a row of its own.
+        Dim table As New UI.ScrollableTableV2 With {.Size = New Size(700, 600), .ColumnDefinitions = tablet.ColumnDefinitions}
+        table.LoadTable(tablet.GetItems())
+        Dim tops = table.Rows.Cast(Of Control)().Select(Function(row) row.Top).ToList()
+        Assert.True(tops.Count > 1 AndAlso tops.Distinct().Count() = tops.Count)
     End Sub
 
     ' A19: a PID gain changed on a step of the sequence reaches the controller and the recipe.
@@ -132,10 +138,18 @@ Public Class RecipeTests
         Assert.Contains(mold.GetItems(), Function(i) i.Name = "A22")
     End Sub
 
-    ' A23: the mold report names the recipe's nozzles and the viewer writes it as HTML.
+    ' A23: the report screen's second report (the mold report, after the process report it opens
+    ' with) names the recipe's nozzles, and the viewer writes it as HTML.
     <Fact>
     Public Sub A23_MoldReportIsWrittenAsHtml()
-        Dim report = MoldReport.GenerateReport(RecipeStart.Recipe)
+        Globals.gSelectedRecipeContent = New MemoryStream(New obroRaRecipeFileSystem().GetDocument(RecipeStart.Recipe).Document.GetBytes())
+        Dim report As ReportWriter
+        Try
+            MotorParameters.GenerateProcessReport(RecipeStart.Recipe)
+            report = MoldReport.GenerateReport(RecipeStart.Recipe)
+        Finally
+            Globals.gSelectedRecipeContent = Nothing
+        End Try
         Assert.Contains("<td>1</td>", report.Content)
 
         Dim viewer As New ReportViewer()
