@@ -13,6 +13,8 @@ Public Class ucAISetup
     Private WithEvents dgvInputs As New DataGridView
     Private WithEvents btnApply As New ActionButton With {.Dock = DockStyle.Bottom, .Height = 60, .Enabled = False}
     Private _loading As Boolean
+    ' The type texts in AiType order; the type column holds the text (Mono's combo cell maps no value member back).
+    Private _typeTexts As List(Of String)
 
     Private Const ColId = 0
     Private Const ColDescription = 1
@@ -29,8 +31,7 @@ Public Class ucAISetup
         dgvInputs.Font = New Font("Source Sans Pro", 14)
         dgvInputs.Columns.Add(New DataGridViewTextBoxColumn With {.ReadOnly = True})
         dgvInputs.Columns.Add(New DataGridViewTextBoxColumn)
-        Dim typeColumn As New DataGridViewComboBoxColumn With {.ValueType = GetType(Integer), .ValueMember = "Key", .DisplayMember = "Value"}
-        dgvInputs.Columns.Add(typeColumn)
+        dgvInputs.Columns.Add(New DataGridViewComboBoxColumn)
         dgvInputs.Columns.Add(New DataGridViewTextBoxColumn With {.ValueType = GetType(Single)})
         dgvInputs.Columns.Add(New DataGridViewTextBoxColumn With {.ValueType = GetType(Single)})
         Controls.Add(dgvInputs)
@@ -51,8 +52,8 @@ Public Class ucAISetup
         dgvInputs.Columns(ColSpan).HeaderText = LanguageI18N.I18N_Maximum
         dgvInputs.Columns(ColOffset).HeaderText = LanguageI18N.I18N_zoffset
         Dim typeColumn = DirectCast(dgvInputs.Columns(ColType), DataGridViewComboBoxColumn)
-        typeColumn.DataSource = [Enum].GetValues(GetType(AiObject.AiType)).Cast(Of AiObject.AiType) _
-            .Select(Function(t) New KeyValuePair(Of Integer, String)(CInt(t), AiObject.GetTypeText(t))).ToList()
+        _typeTexts = [Enum].GetValues(GetType(AiObject.AiType)).Cast(Of AiObject.AiType).Select(Function(t) AiObject.GetTypeText(t)).ToList()
+        typeColumn.DataSource = _typeTexts
         _LoadRows()
     End Sub
 
@@ -60,7 +61,7 @@ Public Class ucAISetup
         _loading = True
         dgvInputs.Rows.Clear()
         For iAi = 0 To Controller.Capabilities.aiCount(ValueSelector.PendingValue) - 1
-            dgvInputs.Rows.Add(Ai.AiID(iAi), Ai.Description(iAi), CInt(Ai._type(iAi).PendingUserValue),
+            dgvInputs.Rows.Add(Ai.AiID(iAi), Ai.Description(iAi), _typeTexts(CInt(Ai._type(iAi).PendingUserValue)),
                                Ai._span(iAi).PendingUserValue, Ai._offset(iAi).PendingUserValue)
         Next
         _loading = False
@@ -71,7 +72,7 @@ Public Class ucAISetup
         Dim value = dgvInputs.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
         Select Case e.ColumnIndex
             Case ColDescription : Ai.Description(e.RowIndex) = CStr(value)
-            Case ColType : Ai._type(e.RowIndex).PendingUserValue = CInt(value)
+            Case ColType : Ai._type(e.RowIndex).PendingUserValue = _typeTexts.IndexOf(CStr(value))
             Case ColSpan : Ai._span(e.RowIndex).PendingUserValue = CSng(value)
             Case ColOffset : Ai._offset(e.RowIndex).PendingUserValue = CSng(value)
         End Select

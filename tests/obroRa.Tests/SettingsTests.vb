@@ -377,7 +377,9 @@ Public Class SettingsTests
         Dim panel = SimulatedProgram.Show(New ucAISetup)
         panel.UpdateLanguage()
         Dim inputs = SimulatedProgram.Part(Of DataGridView)(panel, "dgvInputs")
-        inputs.Rows(0).Cells(2).Value = CInt(AiObject.AiType.Pressure)
+        ' The type comes back from the cell's combo as its text.
+        Dim typeCell = inputs.Rows(0).Cells(2)
+        typeCell.Value = typeCell.ParseFormattedValue(AiObject.GetTypeText(AiObject.AiType.Pressure), typeCell.InheritedStyle, Nothing, Nothing)
         inputs.Rows(0).Cells(3).Value = 0.0F
         Assert.NotNull(panel.ValidateValues(False))
         inputs.Rows(0).Cells(3).Value = 43500.0F
