@@ -151,8 +151,9 @@ Partial Public Class ucProductionRunModeIo
             For row As Integer = 0 To tlpContent.RowCount - 1
                 Dim ctrl As Control = tlpContent.GetControlFromPosition(0, row)
                 ' Only labels tagged by a signal object are updated. The tag also keeps each
-                ' signal object reachable after OnLoad returns.
-                If ctrl.Tag IsNot Nothing Then
+                ' signal object reachable after OnLoad returns. The handler is attached before OnLoad
+                ' rebuilds the rows, so a poll can find a row that has no label yet (seen under Mono).
+                If ctrl?.Tag IsNot Nothing Then
                     DirectCast(ctrl.Tag, IUpdate).Update()
                 End If
 
