@@ -377,15 +377,12 @@ Public Class cwDataPlotDisplay
     End Sub
 
     ''' <summary>
-    ''' Entry 0 is set to zero and the stopwatch restarted, so elapsed times of the new cycle count
-    ''' from zero.
+    ''' The list restarts at zero and the stopwatch is restarted, so elapsed times of the new cycle
+    ''' count from zero (a time left from the previous cycle made the first step negative).
     ''' </summary>
     Private Sub _InitializeNextRange()
-        If _sampleDurations.Count > 0 Then
-            _sampleDurations(0) = 0
-        Else
-            _sampleDurations.Add(0)
-        End If
+        _sampleDurations.Clear()
+        _sampleDurations.Add(0)
         _sampleDuration.Restart()
     End Sub
 

@@ -49,6 +49,7 @@ Partial Class ucProductionRunModeGridPlots
         Me.PlotLayoutPanel.Name = "PlotLayoutPanel"
         Me.PlotLayoutPanel.Size = New System.Drawing.Size(0, 0)
         Me.PlotLayoutPanel.TabIndex = 0
+        Me.PlotLayoutPanel.WrapContents = False
         '
         'ucProductionRunModeGridPlots
         '

@@ -191,6 +191,8 @@ Public Class ucProductionRunModeGridPlots
         rowFlowPanel.Padding = Padding.Empty
         rowFlowPanel.AutoSize = True
         rowFlowPanel.AutoSizeMode = AutoSizeMode.GrowAndShrink
+        ' One row each: Mono wraps an auto-sized flow panel at its size before it grows.
+        rowFlowPanel.WrapContents = False
         Return rowFlowPanel
     End Function
 
