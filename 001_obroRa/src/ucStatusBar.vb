@@ -4,7 +4,8 @@ Imports RALBETO.Framework.Core.UI
 ''' <summary>
 ''' Bottom bar that shows the newest status message. Messages are shared by every bar:
 ''' PostMessage shows a passing message, PostPersistentMessage one that stays until
-''' RemovePersistentMessage takes it away by its ID. Clicking the bar opens the active errors.
+''' RemovePersistentMessage takes it away by its ID. The newest active controller alarm shows as an
+''' error like a persistent message. Clicking the bar opens the active errors.
 ''' </summary>
 Public Class ucStatusBar
     Inherits UserControl
@@ -33,11 +34,13 @@ Public Class ucStatusBar
         lblMessage.Font = New Font("Source Sans Pro", 14)
         Controls.Add(lblMessage)
         AddHandler MessagesChanged, AddressOf _OnMessagesChanged
+        AddHandler HardwareAlarmManager.Current.AlarmsChanged, AddressOf _OnMessagesChanged
         _ShowMessage()
     End Sub
 
     Protected Overrides Sub Dispose(disposing As Boolean)
         RemoveHandler MessagesChanged, AddressOf _OnMessagesChanged
+        RemoveHandler HardwareAlarmManager.Current.AlarmsChanged, AddressOf _OnMessagesChanged
         MyBase.Dispose(disposing)
     End Sub
 
@@ -79,12 +82,13 @@ Public Class ucStatusBar
     End Sub
 
     ''' <summary>
-    ''' The newest persistent message wins over a passing one.
+    ''' The newest persistent message wins over an alarm, an alarm over a passing message.
     ''' </summary>
     Private Sub _ShowMessage()
+        Dim alarm = HardwareAlarmManager.Current.GetAlarms().LastOrDefault()
         SyncLock _lock
-            lblMessage.Text = If(_persistent.Count > 0, _persistent(_persistent.Count - 1).Value, _message)
-            lblMessage.BackColor = If(_persistent.Count > 0, Color.Firebrick, Color.Transparent)
+            lblMessage.Text = If(_persistent.Count > 0, _persistent(_persistent.Count - 1).Value, If(alarm?.Text, _message))
+            lblMessage.BackColor = If(_persistent.Count > 0 OrElse alarm IsNot Nothing, Color.Firebrick, Color.Transparent)
         End SyncLock
     End Sub
 

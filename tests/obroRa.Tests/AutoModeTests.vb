@@ -137,19 +137,21 @@ Public Class AutoModeTests
         Assert.False(settings.bPltActualVelocity)
     End Sub
 
-    ' A16: an alarm the controller raises shows among the active alarms and in the error log, and
-    ' goes when the controller clears it.
+    ' A16: an alarm the controller raises shows among the active alarms, in the status bar's error
+    ' bar and in the error log, and goes when the controller clears it.
     <Fact>
     Public Sub A16_ControllerAlarmIsShownLoggedAndCleared()
         Dim alarms = HardwareAlarmManager.Current
         Dim log = Locator.Current.GetService(Of ErrorLoggingSvc)()
         Dim logged = log.GetErrorLog().Count()
+        Using bar As New ucStatusBar()
+            ConnectionMgr.Current.DeviceServer.SendCommand("p18=2", 1000)
+            Assert.True(WaitFor(Function() alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
+            Assert.Equal(logged + 1, log.GetErrorLog().Count())
+            Assert.True(WaitFor(Function() bar.Controls(0).Text = alarms.GetAlarms().Last().Text, 5)) ' the error bar shows it
 
-        ConnectionMgr.Current.DeviceServer.SendCommand("p18=2", 1000)
-        Assert.True(WaitFor(Function() alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
-        Assert.Equal(logged + 1, log.GetErrorLog().Count())
-
-        ConnectionMgr.Current.DeviceServer.SendCommand("p18=0", 1000)
-        Assert.True(WaitFor(Function() Not alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
+            ConnectionMgr.Current.DeviceServer.SendCommand("p18=0", 1000)
+            Assert.True(WaitFor(Function() Not alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
+        End Using
     End Sub
 End Class
