@@ -42,6 +42,9 @@ namespace ControllerSsh
 
         public DateTime Now => DateTime.Now + _clockOffset;
 
+        /// <summary>Raised by a restart: the controller goes down, so its connections end.</summary>
+        public event Action Rebooted;
+
         public void SetClock(DateTime time)
         {
             _clockOffset = time - DateTime.Now;
@@ -107,6 +110,7 @@ namespace ControllerSsh
             Kill(MachineSimulation);
             _clockOffset = TimeSpan.Zero;
             LoadProject(plcFolder);
+            Rebooted?.Invoke();
         }
 
         /// <summary>

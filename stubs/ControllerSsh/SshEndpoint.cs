@@ -2,6 +2,7 @@
 // 127.0.0.1. It admits one user with one password, runs commands and the interactive shell through
 // ControllerShell, and the sftp subsystem through SftpSubsystem.
 using System;
+using System.Collections.Generic;
 using System.IO;
 using System.Net;
 using System.Security.Claims;
@@ -65,6 +66,8 @@ namespace ControllerSsh
                 };
             };
             _server.ExceptionRaised += (sender, ex) => Console.Error.WriteLine(ex.Message);
+            // A reboot answers its command, then the controller goes down and every session ends.
+            controller.Rebooted += () => Task.Delay(500).ContinueWith(_ => { foreach (var session in new List<SshServerSession>(_server.Sessions)) session.Dispose(); });
         }
 
         public Task Listen(int port)
