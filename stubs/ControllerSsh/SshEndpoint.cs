@@ -67,7 +67,11 @@ namespace ControllerSsh
             };
             _server.ExceptionRaised += (sender, ex) => Console.Error.WriteLine(ex.Message);
             // A reboot answers its command, then the controller goes down and every session ends.
-            controller.Rebooted += () => Task.Delay(500).ContinueWith(_ => { foreach (var session in new List<SshServerSession>(_server.Sessions)) session.Dispose(); });
+            controller.Rebooted += () =>
+            {
+                var sessions = new List<SshServerSession>(_server.Sessions);
+                Task.Delay(500).ContinueWith(_ => sessions.ForEach(session => session.Dispose()));
+            };
         }
 
         public Task Listen(int port)
