@@ -103,11 +103,6 @@ Public Class FileOpen
         MyBase.OnHandleDestroyed(e)
     End Sub
 
-    ''' <summary>As a workspace popup the picker takes the whole workspace.</summary>
-    Public Function WantFill() As Boolean Implements UI.BaseWorkspaceForm.IAmSpecial.WantFill
-        Return True
-    End Function
-
     Public Sub Sort(column As Integer, order As SortOrder)
         _sortColumn = column
         _list.HeaderClicked = column
