@@ -325,12 +325,12 @@ Public Class TraceDataStorage
   ' Called after the program is initialized
   Public Sub StartWorker()
 
-    ' A second call does nothing. A background thread, so it does not keep the program alive
-    ' when it ends without StopWorker (the firmware updater's hand-over).
+    ' A second call does nothing. The thread is a foreground thread, so the process keeps running
+    ' until StopWorker is called.
     If _FileManagementWorkerThread Is Nothing Then
       LogHost.Log(Me).Debug("Starting trace data storage file management worker thread")
       _FileManagementWorker.Reset()
-      _FileManagementWorkerThread = New Threading.Thread(AddressOf FileManagementWorkerThread) With {.IsBackground = True}
+      _FileManagementWorkerThread = New Threading.Thread(AddressOf FileManagementWorkerThread)
       _FileManagementWorkerThread.Start()
     End If
 
