@@ -113,11 +113,16 @@ namespace obroRa.Networking.Tests
         public void FiniteGatherCollectsAndTheSimulationGoesOn()
         {
             Assert.StartsWith("GATHER.ADDR[0]=$", _sim.Ask("Gather.Addr[0]=Sys.ServoCount.a"));
-            Assert.Equal("GATHER.ITEMS=1", _sim.Ask("Gather.Items=1"));
+            _sim.Ask("Gather.Addr[1]=Sys.P[900].a");
+            Assert.Equal("GATHER.ITEMS=2", _sim.Ask("Gather.Items=2"));
             _sim.Ask("Gather.MaxSamples=5");
             _sim.Ask("Gather.Period=1");
+            _sim.Ask("p900=7");
             Assert.Equal("GATHER.ENABLE=2", _sim.Ask("Gather.Enable=2"));
             Assert.Equal("GATHER.SAMPLECOUNT[0]=5", _sim.AskUntil("Gather.SampleCount[0]", r => r.EndsWith("=5")));
+            // A P-variable is sampled as it is when gathered, not as it was when its address was set.
+            var sample = (GatherPacket)_sim.Server.ProcessClientPacket(new Client(_sim.Server), new GatherPacket(0, GatherPacket.Command.Generate));
+            Assert.EndsWith(" 7", sample.Line);
             var servoCount = Value(_sim.Ask("Sys.ServoCount"));
             Assert.True(Value(_sim.AskUntil("Sys.ServoCount", r => Value(r) > servoCount)) > servoCount);
             _sim.Ask("Gather.Enable=0");

@@ -695,12 +695,22 @@ namespace obroRa.Networking.Models
       private readonly PropertyInfo _propInfo;
       private readonly object _target;
 
-      public object Value { get { return _propInfo == null ? _target : _propInfo.GetValue( _target ); } }
+      private readonly Array _array;
+      private readonly int _index;
+
+      public object Value { get { return _array != null ? _array.GetValue( _index ) : _propInfo == null ? _target : _propInfo.GetValue( _target ); } }
 
       Variable( object target, PropertyInfo propInfo )
       {
         _propInfo = propInfo;
         _target = target;
+      }
+
+      // An element of an array of values (e.g. Sys.P[17]) is read from the array each time, not copied once.
+      Variable( Array array, int index )
+      {
+        _array = array;
+        _index = index;
       }
 
       public static Variable GetVariable( Controller controller, string address )
@@ -732,6 +742,7 @@ namespace obroRa.Networking.Models
           if ( type.IsArray )
           {
             if ( gpAscii.GetBracketedIndex( ref address, out var index ) == false ) { return null; }
+            if ( address.Length == 0 && propInfo == null ) { return new Variable( target as Array, index ); }
             target = ( target as Array ).GetValue( index );
           }
         }
