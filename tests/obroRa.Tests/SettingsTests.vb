@@ -322,10 +322,13 @@ Public Class SettingsTests
         Dim panel = SimulatedProgram.Show(New ucSettingsLanguage)
         Dim choices = ControlsHelpers.GetChildren(panel).OfType(Of OptionButton).ToList
         Dim german = choices.First(Function(b) b.Text = LanguageObject.GetLanguageObject(LangIndex.German).Name)
+        Dim apply = SimulatedProgram.Part(Of Button)(panel, "ApplyButton")
+        Dim englishText = apply.Text
         Try
             german.Checked = True
-            SimulatedProgram.Part(Of Button)(panel, "ApplyButton").PerformClick()
+            apply.PerformClick()
             Assert.Equal(LangIndex.German, Language.ActiveLanguage)
+            Assert.NotEqual(englishText, apply.Text) ' the texts are German now
             Assert.Equal(CInt(LangIndex.German), obroRa.My.MySettings.Default.Language)
             Assert.Equal(german.Text, SimulatedProgram.Part(Of Label)(panel, "CurrentLanguage").Text)
         Finally
