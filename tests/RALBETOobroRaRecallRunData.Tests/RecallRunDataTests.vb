@@ -23,6 +23,7 @@ Public Class RecallRunDataTests
     Private ReadOnly _form As New MainForm
 
     Public Sub New()
+        Language.LanguagePath = AppDomain.CurrentDomain.BaseDirectory ' the language files beside the tests
         Directory.CreateDirectory(_folder)
         Environment.CurrentDirectory = _folder
         _files = {_WriteCapture(1, 1.0), _WriteCapture(2, 3.0)}
@@ -205,17 +206,24 @@ Public Class RecallRunDataTests
     Public Sub TheLanguageButtonOpensTheLanguageChoice()
         Dim options As New PlotOptionsForm(Nothing, Nothing) With {.DisplayLanguageOption = True}
         options.Show()
-        Dim chosen = False
+        Dim texts As New List(Of String) ' Apply's text before and after
         _OnDialog(Of LanguageOptionsForm)(Sub(languageForm)
-                                               chosen = True
-                                               _Find(Of Button)("ApplyButton", languageForm).PerformClick()
+                                               _All(Of UI.OptionButton)(languageForm).First(Function(b) b.Text = LanguageObject.GetLanguageObject(LangIndex.German).Name).Checked = True
+                                               Dim apply = _Find(Of Button)("ApplyButton", languageForm)
+                                               texts.Add(apply.Text)
+                                               apply.PerformClick()
+                                               texts.Add(apply.Text)
                                            End Sub)
+        Try
+            _Find(Of Button)("LanguageButton", options).PerformClick()
 
-        _Find(Of Button)("LanguageButton", options).PerformClick()
-
-        Assert.True(chosen)
-        Assert.Empty(Application.OpenForms.OfType(Of LanguageOptionsForm)())
-        Assert.Equal(CInt(Language.ActiveLanguage), Locator.Current.GetService(Of ISettingsSvc)()("Language"))
+            Assert.Equal(2, texts.Count)
+            Assert.NotEqual(texts(0), texts(1)) ' the texts are German now
+            Assert.Empty(Application.OpenForms.OfType(Of LanguageOptionsForm)())
+            Assert.Equal(CInt(LangIndex.German), Locator.Current.GetService(Of ISettingsSvc)()("Language"))
+        Finally
+            Language.ActiveLanguage = LangIndex.English
+        End Try
     End Sub
 
     <Fact>
