@@ -207,6 +207,7 @@ Public Class RecallRunDataTests
         Dim options As New PlotOptionsForm(Nothing, Nothing) With {.DisplayLanguageOption = True}
         options.Show()
         Dim texts As New List(Of String) ' Apply's text before and after
+        Language.ActiveLanguage = LangIndex.English
         _OnDialog(Of LanguageOptionsForm)(Sub(languageForm)
                                                _All(Of UI.OptionButton)(languageForm).First(Function(b) b.Text = LanguageObject.GetLanguageObject(LangIndex.German).Name).Checked = True
                                                Dim apply = _Find(Of Button)("ApplyButton", languageForm)
@@ -223,6 +224,7 @@ Public Class RecallRunDataTests
             Assert.Equal(CInt(LangIndex.German), Locator.Current.GetService(Of ISettingsSvc)()("Language"))
         Finally
             Language.ActiveLanguage = LangIndex.English
+            Locator.Current.GetService(Of ISettingsSvc)()("Language") = CInt(LangIndex.English)
         End Try
     End Sub
 
