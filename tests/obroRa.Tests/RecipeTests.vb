@@ -123,6 +123,29 @@ Public Class RecipeTests
         Assert.Matches("321[\s\S]*654", SavedRecipeXml("321[\s\S]*654"))
     End Sub
 
+    ' A20: a picture picked from a file shows on the recipe's mold map, whose nozzles can be dragged,
+    ' and resetting the pins puts every nozzle on the picture.
+    <Fact>
+    Public Sub A20_PictureFromAFileShowsOnTheMapAndResetPinsLieOnIt()
+        Dim file = Path.Combine(Globals.sMoldSetupPath, "A20.png")
+        Using picture As New Bitmap(1200, 800), g = Graphics.FromImage(picture)
+            g.Clear(Color.Red)
+            picture.Save(file, Imaging.ImageFormat.Png)
+        End Using
+        ' The tab's screen, made by its name as the workspace makes it.
+        Dim screen = SimulatedProgram.Show(DirectCast(Activator.CreateInstance(GetType(Setup).Assembly.GetType("obroRa.ucSetupRecipesMoldMap")), Control))
+        Dim map = SimulatedProgram.Part(Of UI.MoldMap)(screen, "ucMoldMap")
+        Assert.True(map.Draggable AndAlso map.AllowDrop)
+        ' As the picture import does: the recipe's picture, then the map's.
+        Globals.gActiveSetup.MoldImage.PendingUserValue = file
+        map.ImageFile = file
+        Assert.Equal(Color.Red.ToArgb, DirectCast(map.Image, Bitmap).GetPixel(map.Width \ 2, map.Height \ 2).ToArgb)
+        map.ResetNozzleLocations(True)
+        Assert.All(map.Nozzles, Sub(n) Assert.True(map.ClientRectangle.Contains(n.Bounds)))
+        CommittableVarBase.ResetPendingUserValues()
+        SimulatedProgram.Close(screen)
+    End Sub
+
     ' A22: in simulator mode the mold manager's files lie on the simulator's stand-in.
     <Fact>
     Public Sub A22_MoldManagerReadsItsSettingsAndRecipesOnTheSimulator()
