@@ -32,9 +32,11 @@ Public Class AutoModeTests
         Return ConnectionMgr.Current.DeviceServer.GetValue(variable)(0)
     End Function
 
-    ''' <summary>Homes as the calibration wizard does, then waits for the machine's next cycle.</summary>
+    ''' <summary>Homes as the start does (every nozzle selected, then the calibration wizard's request).</summary>
     Private Shared Sub HomeAndWaitForCycle()
         If Globals._pmac.SystemInitialized <> PMAC_Commands.SystemInitialization.system_initialized Then
+            Globals.Controller.SelectAllNozzles(True)
+            Assert.True(WaitFor(Function() ControllerValue("p24") = (1 << CInt(Globals.giNumMotors)) - 1, 5))
             Globals.Controller.HmiChanged.PendingIoValue = 10
             CommittableVarBase.Commit()
             Assert.True(WaitFor(Function() ControllerValue("p504") = PMAC_Commands.SystemInitialization.system_initialized, 90))
@@ -63,7 +65,7 @@ Public Class AutoModeTests
 
     ' A13: once homed the simulated machine cycles and the poll that feeds the I/O view sees each
     ' start of injection.
-    <Fact(Skip:="In the test host the system does not finish homing, so the machine does not cycle (it does in the program)")>
+    <Fact>
     Public Sub A13_HomedMachineCyclesAndThePollSeesItsInjections()
         HomeAndWaitForCycle()
         Dim injections As New List(Of Globals.InjectionState)
@@ -137,19 +139,21 @@ Public Class AutoModeTests
         Assert.False(settings.bPltActualVelocity)
     End Sub
 
-    ' A16: an alarm the controller raises shows among the active alarms and in the error log, and
-    ' goes when the controller clears it.
+    ' A16: an alarm the controller raises shows among the active alarms, in the status bar's error
+    ' bar and in the error log, and goes when the controller clears it.
     <Fact>
     Public Sub A16_ControllerAlarmIsShownLoggedAndCleared()
         Dim alarms = HardwareAlarmManager.Current
         Dim log = Locator.Current.GetService(Of ErrorLoggingSvc)()
         Dim logged = log.GetErrorLog().Count()
+        Using bar As New ucStatusBar()
+            ConnectionMgr.Current.DeviceServer.SendCommand("p18=2", 1000)
+            Assert.True(WaitFor(Function() alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
+            Assert.Equal(logged + 1, log.GetErrorLog().Count())
+            Assert.True(WaitFor(Function() bar.Controls(0).Text = alarms.GetAlarms().Last().Text, 5)) ' the error bar shows it
 
-        ConnectionMgr.Current.DeviceServer.SendCommand("p18=2", 1000)
-        Assert.True(WaitFor(Function() alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
-        Assert.Equal(logged + 1, log.GetErrorLog().Count())
-
-        ConnectionMgr.Current.DeviceServer.SendCommand("p18=0", 1000)
-        Assert.True(WaitFor(Function() Not alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
+            ConnectionMgr.Current.DeviceServer.SendCommand("p18=0", 1000)
+            Assert.True(WaitFor(Function() Not alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
+        End Using
     End Sub
 End Class
