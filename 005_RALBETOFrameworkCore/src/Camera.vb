@@ -310,6 +310,9 @@ Public Class Camera
 #Region "Form and Control Event Handlers"
 
     Protected Overrides Sub OnLoad(e As EventArgs)
+        ' Mono creates and loads a camera again once it has disposed itself in its first load (no
+        ' camera), which would say so a second time.
+        If IsDisposed Then Return
         MyBase.OnLoad(e)
 
         tlpMain.BackColor = UiStyles.PaleBackgroundColor
