@@ -125,6 +125,30 @@ Public Class StartTests
         Assert.Contains(Globals._pmac.SystemInitialized, {PMAC_Commands.SystemInitialization.waiting_to_home, PMAC_Commands.SystemInitialization.system_initialized})
     End Sub
 
+    ' The main menu's tiles take their texts from the language files shipped beside the program.
+    <Fact>
+    Public Sub A1_MainMenuTilesShowTextsOfTheLanguageFiles()
+        Dim folder = Language.LanguagePath
+        Language.LanguagePath = AppDomain.CurrentDomain.BaseDirectory
+        Globals.gActiveUserGroup = CoreEnum.UserTypeEnum.Production
+        Try
+            Dim texts = IO.Directory.GetFiles(Language.LanguagePath, "*.Language.txt").SelectMany(AddressOf IO.File.ReadAllLines).
+                        Select(Function(l) l.Split(ControlChars.Tab).Last()).ToList()
+            ' The menu is hidden, not disposed: its header keeps listening to the connection.
+            Dim menu As New frmMainMenu()
+            menu.Show()
+            Dim tiles = Descendants(menu).OfType(Of WorkStartUserControl)().ToList()
+            menu.Hide()
+            Assert.Equal(2, tiles.Count)
+            For Each tile In tiles
+                Assert.Contains(tile.Title, texts)
+                Assert.All(tile.Description.Split({Environment.NewLine}, StringSplitOptions.None), Sub(line) Assert.Contains(line.Substring(2), texts))
+            Next
+        Finally
+            Language.LanguagePath = folder
+        End Try
+    End Sub
+
     <Fact>
     Public Sub A2_AddressCheckAcceptsLoopbackAndRefusesAnOctetOver255()
         Dim octets = Enumerable.Range(0, 4).Select(Function(i) New ucSTDNumericInput()).ToArray()
