@@ -133,7 +133,7 @@ Public Class StartTests
         Globals.gActiveUserGroup = CoreEnum.UserTypeEnum.Production
         Try
             Dim texts = IO.Directory.GetFiles(Language.LanguagePath, "*.Language.txt").SelectMany(AddressOf IO.File.ReadAllLines).
-                        Select(Function(l) l.Split(ControlChars.Tab).Last()).ToList()
+                        Select(Function(l) l.Split(ControlChars.Tab).ElementAtOrDefault(4)).ToList() ' the English column
             ' The menu is hidden, not disposed: its header keeps listening to the connection.
             Dim menu As New frmMainMenu()
             menu.Show()
