@@ -80,5 +80,13 @@ Partial Public Class ucSetupRecipesDDEditor
     ''' Where a dragged item would be dropped.
     ''' </summary>
     Private Class _DropZone
+        ''' <summary>The step dropped on, or the place of the new step.</summary>
+        Public ReadOnly StepIndex As Integer
+        Public ReadOnly OnStep As Boolean
+
+        Public Sub New(stepIndex As Integer, onStep As Boolean)
+            Me.StepIndex = stepIndex
+            Me.OnStep = onStep
+        End Sub
     End Class
 End Class

@@ -210,6 +210,8 @@ Public Class ucSetupRecipesDDOverview
 
     Private Sub zone_Click(sender As Object, e As EventArgs) Handles lblZoneDescription.Click, pnlPlot.Click
         Me.IsSelected = True
+        ' A click on the zone's title opens the step editor on the zone.
+        If sender Is lblZoneDescription Then BaseWorkspaceForm.ShowPopup(New ucSetupRecipesDDEditor, Nothing)
     End Sub
 
     'Control Tracking
