@@ -119,6 +119,36 @@ Public Class RecipeTests
         Assert.Matches(">4.5</_ss_P_Start>", SavedRecipeXml(">4.5</_ss_P_Start>"))
     End Sub
 
+    ' A19: an item dragged between two steps of the step editor's list is a new step there, and
+    ' Apply takes the steps to the controller and the recipe.
+    <Fact>
+    Public Sub A19_StepsDroppedInTheEditorReachControllerAndRecipe()
+        Dim c = Globals.Controller
+        ucSetupRecipesDDEditor.CurrentZone = 0
+        Dim count = c._ss_num_steps(0).UserValue
+        Using form As New Form With {.ClientSize = New Size(1920, 1000)}
+            form.Controls.Add(New ucSetupRecipesDDEditor With {.Dock = DockStyle.Fill})
+            form.Show()
+            Dim zone = form.Controls.Find("Zone_1", True)(0)
+            ' Before the closing last step: a close, then an open (a sequence that the editor validates).
+            For Each item In {SSE.Item.FullyClosed, SSE.Item.FullyOpened}
+                Dim lastStep = zone.Controls(zone.Controls.Count - 1)
+                Dim at = zone.PointToScreen(New Point(lastStep.Left - 1, lastStep.Top + 5))
+                GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+                    .Invoke(zone, {New DragEventArgs(New DataObject(item), 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+            Next
+            Assert.Equal(count + 2, zone.Controls.Count)
+            Dim apply = DirectCast(form.Controls.Find("btApply", True)(0), Button)
+            Assert.True(apply.Enabled)
+            apply.PerformClick()
+        End Using
+
+        Assert.Equal(StepSequencer.MoveToType.MOVE_CLOSED, CType(c._ss_move_type(count - 1, 0).UserValue, StepSequencer.MoveToType))
+        Assert.True(SimulatedProgram.Holds(c._ss_num_steps(0).PAddress, count + 2))
+        Dim steps = $"PAddress=""{c._ss_num_steps(0).PAddress}"" Steps=""{count + 2}"""
+        Assert.Contains(steps, SavedRecipeXml(steps))
+    End Sub
+
     ' A20: a nozzle placed on the mold map is saved with the recipe.
     <Fact>
     Public Sub A20_NozzlePlacedOnTheMapIsSaved()
