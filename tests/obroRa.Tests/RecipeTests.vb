@@ -122,6 +122,36 @@ Public Class RecipeTests
         Assert.Matches(">4.5</_ss_P_Start>", SavedRecipeXml(">4.5</_ss_P_Start>"))
     End Sub
 
+    ' A19: an item dragged between two steps of the step editor's list is a new step there, and
+    ' Apply takes the steps to the controller and the recipe.
+    <Fact>
+    Public Sub A19_StepsDroppedInTheEditorReachControllerAndRecipe()
+        Dim c = Globals.Controller
+        ucSetupRecipesDDEditor.CurrentZone = 0
+        Dim count = c._ss_num_steps(0).UserValue
+        Using form As New Form With {.ClientSize = New Size(1920, 1000)}
+            form.Controls.Add(New ucSetupRecipesDDEditor With {.Dock = DockStyle.Fill})
+            form.Show()
+            Dim zone = form.Controls.Find("Zone_1", True)(0)
+            ' Before the closing last step: a close, then an open (a sequence that the editor validates).
+            For Each item In {SSE.Item.FullyClosed, SSE.Item.FullyOpened}
+                Dim lastStep = zone.Controls(zone.Controls.Count - 1)
+                Dim at = zone.PointToScreen(New Point(lastStep.Left - 1, lastStep.Top + 5))
+                GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+                    .Invoke(zone, {New DragEventArgs(New DataObject(item), 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy)})
+            Next
+            Assert.Equal(count + 2, zone.Controls.Count)
+            Dim apply = DirectCast(form.Controls.Find("btApply", True)(0), Button)
+            Assert.True(apply.Enabled)
+            apply.PerformClick()
+        End Using
+
+        Assert.Equal(StepSequencer.MoveToType.MOVE_CLOSED, CType(c._ss_move_type(count - 1, 0).UserValue, StepSequencer.MoveToType))
+        Assert.True(SimulatedProgram.Holds(c._ss_num_steps(0).PAddress, count + 2))
+        Dim steps = $"PAddress=""{c._ss_num_steps(0).PAddress}"" Steps=""{count + 2}"""
+        Assert.Contains(steps, SavedRecipeXml(steps))
+    End Sub
+
     ' A20: a nozzle placed on the mold map is saved with the recipe.
     <Fact>
     Public Sub A20_NozzlePlacedOnTheMapIsSaved()
@@ -130,6 +160,29 @@ Public Class RecipeTests
         CommittableVarBase.Commit()
 
         Assert.Matches("321[\s\S]*654", SavedRecipeXml("321[\s\S]*654"))
+    End Sub
+
+    ' A20: a picture picked from a file shows on the recipe's mold map, whose nozzles can be dragged,
+    ' and resetting the pins puts every nozzle on the picture.
+    <Fact>
+    Public Sub A20_PictureFromAFileShowsOnTheMapAndResetPinsLieOnIt()
+        Dim file = Path.Combine(Globals.sMoldSetupPath, "A20.png")
+        Using picture As New Bitmap(1200, 800), g = Graphics.FromImage(picture)
+            g.Clear(Color.Red)
+            picture.Save(file, Imaging.ImageFormat.Png)
+        End Using
+        ' The tab's screen, made by its name as the workspace makes it.
+        Dim screen = SimulatedProgram.Show(DirectCast(Activator.CreateInstance(GetType(Setup).Assembly.GetType("obroRa.ucSetupRecipesMoldMap")), Control))
+        Dim map = SimulatedProgram.Part(Of UI.MoldMap)(screen, "ucMoldMap")
+        Assert.True(map.Draggable AndAlso map.AllowDrop)
+        ' As the picture import does: the recipe's picture, then the map's.
+        Globals.gActiveSetup.MoldImage.PendingUserValue = file
+        map.ImageFile = file
+        Assert.Equal(Color.Red.ToArgb, DirectCast(map.Image, Bitmap).GetPixel(map.Width \ 2, map.Height \ 2).ToArgb)
+        map.ResetNozzleLocations(True)
+        Assert.All(map.Nozzles, Sub(n) Assert.True(map.ClientRectangle.Contains(n.Bounds)))
+        CommittableVarBase.ResetPendingUserValues()
+        SimulatedProgram.Close(screen)
     End Sub
 
     ' A22: in simulator mode the mold manager's files lie on the simulator's stand-in.
