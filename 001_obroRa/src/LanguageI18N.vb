@@ -42,6 +42,12 @@ Public Module LanguageI18N
         End Get
     End Property
 
+    Public ReadOnly Property I18N_ActiveErrors As String
+        Get
+            Return Language.sTxt("ActiveErrors")
+        End Get
+    End Property
+
     Public ReadOnly Property I18N_ActiveRecipeOption As String
         Get
             Return Language.sTxt("ActiveRecipeOption")
@@ -618,6 +624,12 @@ Public Module LanguageI18N
         End Get
     End Property
 
+    Public ReadOnly Property I18N_CycleCounters As String
+        Get
+            Return Language.sTxt("CycleCounters")
+        End Get
+    End Property
+
     Public ReadOnly Property I18N_cycle As String
         Get
             Return Language.sTxt("cycle")
@@ -996,9 +1008,21 @@ Public Module LanguageI18N
         End Get
     End Property
 
+    Public ReadOnly Property I18N_ErrorLog As String
+        Get
+            Return Language.sTxt("ErrorLog")
+        End Get
+    End Property
+
     Public ReadOnly Property I18N_ErrorMessage As String
         Get
             Return Language.sTxt("ErrorMessage")
+        End Get
+    End Property
+
+    Public ReadOnly Property I18N_Errors As String
+        Get
+            Return Language.sTxt("Errors")
         End Get
     End Property
 
