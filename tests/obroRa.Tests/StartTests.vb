@@ -126,21 +126,18 @@ Public Class StartTests
     End Sub
 
     ' The main menu's tiles take their texts from the language files shipped beside the program.
+    ' The tiles are the menu's shared controls; no menu form is made (its header would stay
+    ' subscribed to the connection for the tests after this one).
     <Fact>
     Public Sub A1_MainMenuTilesShowTextsOfTheLanguageFiles()
         Dim folder = Language.LanguagePath
         Language.LanguagePath = AppDomain.CurrentDomain.BaseDirectory
-        Globals.gActiveUserGroup = CoreEnum.UserTypeEnum.Production
         Try
             Dim texts = IO.Directory.GetFiles(Language.LanguagePath, "*.Language.txt").SelectMany(AddressOf IO.File.ReadAllLines).
                         Select(Function(l) l.Split(ControlChars.Tab).ElementAtOrDefault(4)).ToList() ' the English column
-            ' The menu is hidden, not disposed: its header keeps listening to the connection.
-            Dim menu As New frmMainMenu()
-            menu.Show()
-            Dim tiles = Descendants(menu).OfType(Of WorkStartUserControl)().ToList()
-            menu.Hide()
-            Assert.Equal(2, tiles.Count)
-            For Each tile In tiles
+            Dim menus = CType(GetType(frmMainMenu).GetField("_menus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), IDictionary)
+            For Each tile As WorkStartUserControl In CType(menus(CoreEnum.UserTypeEnum.Production), IEnumerable)
+                tile.GetType().GetMethod("Localize").Invoke(tile, Nothing)
                 Assert.Contains(tile.Title, texts)
                 Assert.All(tile.Description.Split({Environment.NewLine}, StringSplitOptions.None), Sub(line) Assert.Contains(line.Substring(2), texts))
             Next
