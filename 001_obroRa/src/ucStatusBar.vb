@@ -34,13 +34,13 @@ Public Class ucStatusBar
         lblMessage.Font = New Font("Source Sans Pro", 14)
         Controls.Add(lblMessage)
         AddHandler MessagesChanged, AddressOf _OnMessagesChanged
-        AddHandler HardwareAlarmManager.Current.AlarmsChanged, AddressOf _OnMessagesChanged
+        AddHandler HardwareAlarmManager.Current.AlarmsChanged, AddressOf _OnAlarmsChanged
         _ShowMessage()
     End Sub
 
     Protected Overrides Sub Dispose(disposing As Boolean)
         RemoveHandler MessagesChanged, AddressOf _OnMessagesChanged
-        RemoveHandler HardwareAlarmManager.Current.AlarmsChanged, AddressOf _OnMessagesChanged
+        RemoveHandler HardwareAlarmManager.Current.AlarmsChanged, AddressOf _OnAlarmsChanged
         MyBase.Dispose(disposing)
     End Sub
 
@@ -70,6 +70,10 @@ Public Class ucStatusBar
             _persistent.RemoveAll(Function(m) m.Key = id)
         End SyncLock
         RaiseEvent MessagesChanged()
+    End Sub
+
+    Private Sub _OnAlarmsChanged(sender As Object, e As EventArgs)
+        _OnMessagesChanged()
     End Sub
 
     Private Sub _OnMessagesChanged()
