@@ -290,6 +290,9 @@ namespace ControllerSsh
                         else if (text.Trim() == "gpascii -2")
                         {
                             gpascii = true;
+                            // gpascii is a program of its own: its first line follows the echo once
+                            // it has started (the program reads the two lines as two replies).
+                            System.Threading.Thread.Sleep(200);
                             output.Write("gpascii: controller ready\r\n");
                         }
                         else
