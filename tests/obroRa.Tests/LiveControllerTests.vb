@@ -48,6 +48,8 @@ Public Class LiveControllerTests
                     server.SendCommand(gpascii, 1000)
                 Next
                 Thread.Sleep(500)
+                ' Collected once stopped, as the controller's own gather is (a running one grows while it is read).
+                server.SendCommand("Gather.Enable=0", 1000)
                 Dim sample = CType(server.CollectGatherData(), PowerPMacGatherDataSample)
                 Assert.True(sample.Success)
                 Assert.True(sample.Samples > 0)
