@@ -414,8 +414,11 @@ Public Class PMAC : Implements Splat.IEnableLogger
 	''' </summary>
 	''' <remarks></remarks>
 	Public Sub RefreshSetup()
-		If MoldMgrState = Globals.FeatureState.Enabled Then
-			ConnectionMgr.Current.DeviceServer.RefreshSetup()
+		' A save can come after the device server has gone: the flag StopServer clears last triggers
+		' one. Its error box would hold the commit lock on a foreground thread (no exit, no commits).
+		Dim server = ConnectionMgr.Current.DeviceServer
+		If MoldMgrState = Globals.FeatureState.Enabled AndAlso server IsNot Nothing Then
+			server.RefreshSetup()
 		End If
 	End Sub
 	Private Shared _eventReportThreadCount As Integer = 0
