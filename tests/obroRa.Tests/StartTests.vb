@@ -77,8 +77,6 @@ Public Class SimulatorStart
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        ' Edits a test left pending are dropped: committed after the disconnect, their save found no controller.
-        CommittableVarBase.ResetPendingUserValues()
         ConnectionMgr.Current.Disconnect()
     End Sub
 End Class
