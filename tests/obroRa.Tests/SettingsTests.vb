@@ -247,6 +247,8 @@ Public Class SettingsTests
         SimulatedProgram.Close(panel)
 
         Assert.True(SimulatedProgram.Holds("p645", 3))
+        ' The recipe save the commit asked for (4 s later) has been taken, so the reload reads it.
+        Assert.True(SimulatedProgram.Until(Function() Not SetupUpdater.TheUpdater.HasPendingOutputs))
         Assert.True(SimulatedProgram.Reload())
         ' Checked at the end of injection (the default choice once enabled).
         Assert.True(Globals.Controller.ss_notdone_on_EOI.IoValue)
