@@ -232,7 +232,7 @@ Partial Public Class ucSetupRecipesDDEditor
         For Each c In Zone_1.Controls.Cast(Of Control)().ToList()
             c.Dispose()
         Next
-        For Each s In ucSetupRecipesDDSequenceStep.CreateSequenceSteps(Of EditorStep)(CurrentZone, _defaultPID)
+        For Each s In ucSetupRecipesDDSequenceStep.CreateSequenceSteps(Of ucSetupRecipesDDSequenceStep)(CurrentZone, _defaultPID)
             AddHandler s.Controls(0).MouseDown, Sub(o, ev) s.DoDragDrop(s, DragDropEffects.Move)
             For Each item In s.Items
                 AddHandler item.ValueChanged, AddressOf Item_ValueChanged
@@ -270,7 +270,7 @@ Partial Public Class ucSetupRecipesDDEditor
     Private Sub Zone_DragOver(sender As Object, e As DragEventArgs)
         If e.Data.GetDataPresent(GetType(SSE.Item)) Then
             e.Effect = DragDropEffects.Copy
-        ElseIf e.Data.GetDataPresent(GetType(EditorStep)) Then
+        ElseIf e.Data.GetDataPresent(GetType(ucSetupRecipesDDSequenceStep)) Then
             e.Effect = DragDropEffects.Move
         Else
             e.Effect = DragDropEffects.None
@@ -283,7 +283,7 @@ Partial Public Class ucSetupRecipesDDEditor
     ''' before it; any other point comes after the last step.
     ''' </summary>
     Private Function GetDropZone(p As Point) As _DropZone
-        Dim steps = Zone_1.Controls.OfType(Of EditorStep)().ToList()
+        Dim steps = Zone_1.Controls.OfType(Of ucSetupRecipesDDSequenceStep)().ToList()
         For i = 0 To steps.Count - 1
             If steps(i).Bounds.Contains(p) Then Return New _DropZone(i, True)
             If p.Y < steps(i).Top OrElse (p.Y < steps(i).Bottom AndAlso p.X < steps(i).Left) Then Return New _DropZone(i, False)
@@ -299,8 +299,8 @@ Partial Public Class ucSetupRecipesDDEditor
         _currentDropZone = GetDropZone(Zone_1.PointToClient(New Point(e.X, e.Y)))
         If e.Data.GetDataPresent(GetType(SSE.Item)) Then
             DropItem(CType(e.Data.GetData(GetType(SSE.Item)), SSE.Item), _currentDropZone)
-        ElseIf e.Data.GetDataPresent(GetType(EditorStep)) Then
-            Dim stepFrom = DirectCast(e.Data.GetData(GetType(EditorStep)), EditorStep).StepNumber
+        ElseIf e.Data.GetDataPresent(GetType(ucSetupRecipesDDSequenceStep)) Then
+            Dim stepFrom = DirectCast(e.Data.GetData(GetType(ucSetupRecipesDDSequenceStep)), ucSetupRecipesDDSequenceStep).StepNumber
             Dim stepTo = If(_currentDropZone.OnStep OrElse _currentDropZone.StepIndex <= stepFrom, _currentDropZone.StepIndex, _currentDropZone.StepIndex - 1)
             Globals.Controller.MoveStep(stepFrom, stepTo, CurrentZone)
             ShowZone()
@@ -345,7 +345,7 @@ Partial Public Class ucSetupRecipesDDEditor
         End Select
         ShowZone()
 
-        Dim theStep = DirectCast(Zone_1.Controls(iStep), EditorStep)
+        Dim theStep = DirectCast(Zone_1.Controls(iStep), ucSetupRecipesDDSequenceStep)
         Select Case item
             Case SSE.Item.LowSensitivity : theStep.PidData = SensitivityData.Low
             Case SSE.Item.MediumSensitivity : theStep.PidData = SensitivityData.Medium
@@ -355,7 +355,7 @@ Partial Public Class ucSetupRecipesDDEditor
         If SequenceStepItemData.Lookup(item).ValuePrompts IsNot Nothing OrElse item = SSE.Item.CustomSensitivity OrElse item = SSE.Item.PreProfile Then
             Dim itemControl = theStep.Items.FirstOrDefault(Function(i) i.Icon.Item = item)
             If itemControl Is Nothing Then
-                itemControl = theStep.Add(item, ItemParameters(item, iStep, iMotor))
+                itemControl = theStep.AddItemFor(item, iStep, iMotor)
                 AddHandler itemControl.ValueChanged, AddressOf Item_ValueChanged
             End If
             InvokeOnClick(itemControl, EventArgs.Empty)
@@ -363,22 +363,6 @@ Partial Public Class ucSetupRecipesDDEditor
             ShowZone()
         End If
     End Sub
-
-    ''' <summary>The controller values an item's fields stand for, as the steps show them.</summary>
-    Private Shared Function ItemParameters(item As SSE.Item, iStep As Integer, iMotor As Integer) As CommittableVarBase()
-        Dim c = Globals.Controller
-        Select Case item
-            Case SSE.Item.SP : Return New CommittableVarBase() {c._ss_start_sp(iStep, iMotor)}
-            Case SSE.Item.Pressure, SSE.Item.Temperature : Return New CommittableVarBase() {c._ss_cavityPressureValue(iStep, iMotor), c._ss_cavityPressureID(iStep, iMotor)}
-            Case SSE.Item.DigitalIn : Return New CommittableVarBase() {c._ss_cavityPressureID(iStep, iMotor), c._ss_cavityPressureValue(iStep, iMotor)}
-            Case SSE.Item.Timer : Return New CommittableVarBase() {c._ss_start_delay(iStep, iMotor)}
-            Case SSE.Item.MoveTo : Return New CommittableVarBase() {c._ss_move_to(iStep, iMotor)}
-            Case SSE.Item.SlowVelocity1 : Return New CommittableVarBase() {c._ss_stage1_vel(iStep, iMotor)}
-            Case SSE.Item.SlowVelocity2 : Return New CommittableVarBase() {c._ss_stage1_vel(iStep, iMotor), c._ss_stage1_sop(iStep, iMotor)}
-            Case SSE.Item.Boost : Return New CommittableVarBase() {c._ss_boost(iStep, iMotor), c._ss_boost_delay(iStep, iMotor)}
-            Case Else : Return Nothing
-        End Select
-    End Function
 
     ''' <summary>Values entered on an item go to its controller values.</summary>
     Private Sub Item_ValueChanged(sender As Object, e As EventArgs)
@@ -392,11 +376,11 @@ Partial Public Class ucSetupRecipesDDEditor
     End Sub
 
     Private Sub picTrash_DragOver(sender As Object, e As DragEventArgs) Handles picTrash.DragEnter, picTrash.DragOver
-        e.Effect = If(e.Data.GetDataPresent(GetType(EditorStep)), DragDropEffects.Move, DragDropEffects.None)
+        e.Effect = If(e.Data.GetDataPresent(GetType(ucSetupRecipesDDSequenceStep)), DragDropEffects.Move, DragDropEffects.None)
     End Sub
 
     Private Sub picTrash_DragDrop(sender As Object, e As DragEventArgs) Handles picTrash.DragDrop
-        Globals.Controller.RemoveStep(DirectCast(e.Data.GetData(GetType(EditorStep)), EditorStep).StepNumber, CurrentZone)
+        Globals.Controller.RemoveStep(DirectCast(e.Data.GetData(GetType(ucSetupRecipesDDSequenceStep)), ucSetupRecipesDDSequenceStep).StepNumber, CurrentZone)
         ShowZone()
     End Sub
 
@@ -428,15 +412,6 @@ Partial Public Class ucSetupRecipesDDEditor
         CommittableVarBase.Commit()
         ShowZone()
     End Sub
-
-    ''' <summary>A step of the editor, which takes the items dropped on it.</summary>
-    Private Class EditorStep
-        Inherits ucSetupRecipesDDSequenceStep
-
-        Public Function Add(item As SSE.Item, parameters() As CommittableVarBase) As SequenceStepItem
-            Return AddItem(item, parameters, parameters)
-        End Function
-    End Class
 
 #End Region
 

@@ -124,38 +124,24 @@
 			s._pidData = New SensitivityData(iStep, iMotor)
 
 			Dim trigger = SSE.FromStartEvent(CType(c._ss_start_event(iStep, iMotor).PendingUserValue, StepSequencer.MoveTriggerType), Globals.GlobalAiObj, c._ss_cavityPressureID(iStep, iMotor).PendingUserValue)
-			Select Case trigger
-				Case SSE.Item.None
-				Case SSE.Item.SP
-					s.AddItem(trigger, {c._ss_start_sp(iStep, iMotor)}, {c._ss_start_sp(iStep, iMotor)})
-				Case SSE.Item.Pressure, SSE.Item.Temperature
-					s.AddItem(trigger, {c._ss_cavityPressureValue(iStep, iMotor), c._ss_cavityPressureID(iStep, iMotor)}, {c._ss_cavityPressureValue(iStep, iMotor), c._ss_cavityPressureID(iStep, iMotor)})
-				Case SSE.Item.DigitalIn
-					s.AddItem(trigger, {c._ss_cavityPressureID(iStep, iMotor), c._ss_cavityPressureValue(iStep, iMotor)}, {c._ss_cavityPressureID(iStep, iMotor), c._ss_cavityPressureValue(iStep, iMotor)})
-				Case Else
-					s.AddItem(trigger)
-			End Select
+			If trigger <> SSE.Item.None Then s.AddItemFor(trigger, iStep, iMotor)
 
 			If c._ss_start_delay(iStep, iMotor).PendingUserValue <> 0 Then
-				s.AddItem(SSE.Item.Timer, {c._ss_start_delay(iStep, iMotor)}, {c._ss_start_delay(iStep, iMotor)})
+				s.AddItemFor(SSE.Item.Timer, iStep, iMotor)
 			End If
 
 			Dim move = SSE.FromMovement(CType(c._ss_move_type(iStep, iMotor).PendingUserValue, StepSequencer.MoveToType))
-			If move = SSE.Item.MoveTo Then
-				s.AddItem(move, {c._ss_move_to(iStep, iMotor)}, {c._ss_move_to(iStep, iMotor)})
-			ElseIf move <> SSE.Item.None Then
-				s.AddItem(move)
-			End If
+			If move <> SSE.Item.None Then s.AddItemFor(move, iStep, iMotor)
 
 			' Full speed with no switch-over is the default velocity (SetVelocityToDefault).
 			If c._ss_stage1_sop(iStep, iMotor).PendingUserValue <> 0 Then
-				s.AddItem(SSE.Item.SlowVelocity2, {c._ss_stage1_vel(iStep, iMotor), c._ss_stage1_sop(iStep, iMotor)}, {c._ss_stage1_vel(iStep, iMotor), c._ss_stage1_sop(iStep, iMotor)})
+				s.AddItemFor(SSE.Item.SlowVelocity2, iStep, iMotor)
 			ElseIf c._ss_stage1_vel(iStep, iMotor).PendingUserValue < c._max_pgm_vel_Ix16.PendingUserValue Then
-				s.AddItem(SSE.Item.SlowVelocity1, {c._ss_stage1_vel(iStep, iMotor)}, {c._ss_stage1_vel(iStep, iMotor)})
+				s.AddItemFor(SSE.Item.SlowVelocity1, iStep, iMotor)
 			End If
 
 			If c._ss_boost(iStep, iMotor).PendingUserValue <> 0 Then
-				s.AddItem(SSE.Item.Boost, {c._ss_boost(iStep, iMotor), c._ss_boost_delay(iStep, iMotor)}, {c._ss_boost(iStep, iMotor), c._ss_boost_delay(iStep, iMotor)})
+				s.AddItemFor(SSE.Item.Boost, iStep, iMotor)
 			End If
 
 			If defaultPid Is Nothing Then
@@ -309,6 +295,27 @@
 		End If
 
 	End Sub
+
+	''' <summary>Adds the item with the controller values its fields stand for (none for an item without fields).</summary>
+	Friend Function AddItemFor(ByVal item As SSE.Item, ByVal iStep As Integer, ByVal iMotor As Integer) As SequenceStepItem
+		Dim parameters = ItemParameters(item, iStep, iMotor)
+		Return AddItem(item, parameters, parameters)
+	End Function
+
+	Private Shared Function ItemParameters(ByVal item As SSE.Item, ByVal iStep As Integer, ByVal iMotor As Integer) As CommittableVarBase()
+		Dim c = Globals.Controller
+		Select Case item
+			Case SSE.Item.SP : Return New CommittableVarBase() {c._ss_start_sp(iStep, iMotor)}
+			Case SSE.Item.Pressure, SSE.Item.Temperature : Return New CommittableVarBase() {c._ss_cavityPressureValue(iStep, iMotor), c._ss_cavityPressureID(iStep, iMotor)}
+			Case SSE.Item.DigitalIn : Return New CommittableVarBase() {c._ss_cavityPressureID(iStep, iMotor), c._ss_cavityPressureValue(iStep, iMotor)}
+			Case SSE.Item.Timer : Return New CommittableVarBase() {c._ss_start_delay(iStep, iMotor)}
+			Case SSE.Item.MoveTo : Return New CommittableVarBase() {c._ss_move_to(iStep, iMotor)}
+			Case SSE.Item.SlowVelocity1 : Return New CommittableVarBase() {c._ss_stage1_vel(iStep, iMotor)}
+			Case SSE.Item.SlowVelocity2 : Return New CommittableVarBase() {c._ss_stage1_vel(iStep, iMotor), c._ss_stage1_sop(iStep, iMotor)}
+			Case SSE.Item.Boost : Return New CommittableVarBase() {c._ss_boost(iStep, iMotor), c._ss_boost_delay(iStep, iMotor)}
+			Case Else : Return Nothing
+		End Select
+	End Function
 
 	Protected Overridable Function AddItem(ByVal item As SSE.Item, Optional ByVal values() As Object = Nothing, Optional ByVal parameters() As CommittableVarBase = Nothing) As SequenceStepItem
 		Return AddItem(New SequenceStepItem(item, values, parameters))
