@@ -61,9 +61,15 @@ Public Class CoreSettings
         Dim defaultSetting As SettingsProperty = Properties(_DEFAULT_SETTING_NAME)
         ' A new setting is a clone of DefaultSetting, so it is user scoped, String typed and uses
         ' the same provider. Without DefaultSetting below, this clone fails.
+        ' Mono's settings base reloads every stored value when a setting has none yet, which drops
+        ' the values set and not yet saved: the others are loaded first, the new one loads its own
+        ' (in place of the one Mono loads for a stored name it does not know, which it never saves).
+        Dim loaded As Object = Me(_DEFAULT_SETTING_NAME)
         Properties.Add(New SettingsProperty(defaultSetting) With {
                       .Name = settingName
                       })
+        PropertyValues.Remove(settingName)
+        PropertyValues.Add(defaultSetting.Provider.GetPropertyValues(Context, New SettingsPropertyCollection() From {Properties(settingName)})(settingName))
     End Sub
 
     Public Sub [Set](ByVal settingName As String, ByVal value As Object)

@@ -51,4 +51,14 @@ Public Class SettingsTests
         client.SettingsSet("Path", "stored")
         Assert.Equal("stored", client.SettingsGet("Path", "given"))
     End Sub
+
+    <Fact>
+    Public Sub TwoNewSettingsSetOneAfterTheOtherBothKeepTheirValues()
+        Dim client As New SettingsClient()
+        client.SettingsSet(client.ClientId & "Reports", "Reports")
+        client.SettingsSet(client.ClientId & "Traces", "Traces")
+        client.SettingsSave()
+        Assert.Equal("Reports", client.SettingsGet(client.ClientId & "Reports"))
+        Assert.Equal("Traces", client.SettingsGet(client.ClientId & "Traces"))
+    End Sub
 End Class
