@@ -38,6 +38,8 @@ Public Class CameraPopup
     End Property
 
     Public Sub New()
+        ' The camera's designed 800 x 800 above the button row.
+        Size = New Size(800, 870)
         Dim buttons As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 70, .FlowDirection = FlowDirection.RightToLeft}
         For Each btn In {btnCancel, btnOk, btnRetry}
             btn.Size = New Size(200, 60)
