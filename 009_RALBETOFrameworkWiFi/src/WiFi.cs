@@ -384,11 +384,11 @@ namespace RALBETO.Framework.WiFi
 
         public void EndProcess()
         {
+            ProcessExited?.Invoke("WiFi");
             if (_remoteProcesses == null || _remoteProcesses.Count() == 0)
                 return;
             try
             {
-                ProcessExited?.Invoke("WiFi");
                 foreach (var p in _remoteProcesses)
                 {
                     try

@@ -7,17 +7,20 @@ namespace Windows.Networking.Connectivity
 {
     public enum NetworkAuthenticationType
     {
-        Open80211
+        Open80211,
+        RsnaPsk
     }
 
     public enum NetworkEncryptionType
     {
-        None
+        None,
+        Ccmp
     }
 
     public enum NetworkConnectivityLevel
     {
-        None
+        None,
+        LocalAccess
     }
 
     public class NetworkSecuritySettings
@@ -35,10 +38,18 @@ namespace Windows.Networking.Connectivity
 
         public Guid NetworkAdapterId { get; }
 
-        /// <summary>The profile the adapter is connected through: none without a radio.</summary>
+        /// <summary>The network the adapter has joined, else null.</summary>
+        internal string ConnectedSsid { get; set; }
+
+        /// <summary>The profile of the joined network, else null.</summary>
         public Task<ConnectionProfile> GetConnectedProfileAsync()
         {
-            return Task.FromResult<ConnectionProfile>(null);
+            var ssid = ConnectedSsid;
+            return Task.FromResult(ssid == null ? null : new ConnectionProfile
+            {
+                IsWlanConnectionProfile = true,
+                WlanConnectionProfileDetails = new WlanConnectionProfileDetails { Ssid = ssid }
+            });
         }
     }
 
@@ -47,9 +58,10 @@ namespace Windows.Networking.Connectivity
         public bool IsWlanConnectionProfile { get; internal set; }
         public WlanConnectionProfileDetails WlanConnectionProfileDetails { get; internal set; }
 
+        /// <summary>A joined network of the stand-in reaches its own hosts only.</summary>
         public NetworkConnectivityLevel GetNetworkConnectivityLevel()
         {
-            return NetworkConnectivityLevel.None;
+            return NetworkConnectivityLevel.LocalAccess;
         }
     }
 

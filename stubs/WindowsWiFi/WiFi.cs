@@ -1,7 +1,9 @@
-// Stand-in for Windows.Devices.WiFi (UWP, not on Mono or any package registry): Wi-Fi adapters are
-// only those the device list holds, and on this machine it holds none.
+// Stand-in for Windows.Devices.WiFi (UWP, not on Mono or any package registry): a Wi-Fi adapter whose
+// radio sees the networks of WiFiNetworks.txt beside this library (one a line: name=password, no
+// password for an open network). Without that file the machine has no Wi-Fi adapter.
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Linq;
 using System.Threading.Tasks;
 using Windows.Devices.Enumeration;
@@ -41,6 +43,9 @@ namespace Windows.Devices.WiFi
     {
         public string Ssid { get; internal set; }
         public NetworkSecuritySettings SecuritySettings { get; internal set; }
+
+        /// <summary>The key the network's access point takes.</summary>
+        internal string Password { get; set; }
     }
 
     public class WiFiNetworkReport
@@ -48,9 +53,35 @@ namespace Windows.Devices.WiFi
         public IReadOnlyList<WiFiAvailableNetwork> AvailableNetworks { get; internal set; } = new WiFiAvailableNetwork[0];
     }
 
+    /// <summary>The networks in reach of the radio, read from WiFiNetworks.txt beside this library.</summary>
+    internal static class Radio
+    {
+        internal static string NetworksFile => Path.Combine(Path.GetDirectoryName(typeof(Radio).Assembly.Location), "WiFiNetworks.txt");
+
+        internal static bool IsPresent => File.Exists(NetworksFile);
+
+        internal static WiFiAvailableNetwork[] Scan()
+        {
+            if (!IsPresent)
+                return new WiFiAvailableNetwork[0];
+            return (from line in File.ReadAllLines(NetworksFile)
+                    where line.Trim().Length > 0
+                    let split = line.IndexOf('=')
+                    let password = split < 0 ? "" : line.Substring(split + 1).Trim()
+                    select new WiFiAvailableNetwork
+                    {
+                        Ssid = (split < 0 ? line : line.Substring(0, split)).Trim(),
+                        Password = password,
+                        SecuritySettings = password.Length == 0
+                            ? new NetworkSecuritySettings { NetworkAuthenticationType = NetworkAuthenticationType.Open80211, NetworkEncryptionType = NetworkEncryptionType.None }
+                            : new NetworkSecuritySettings { NetworkAuthenticationType = NetworkAuthenticationType.RsnaPsk, NetworkEncryptionType = NetworkEncryptionType.Ccmp }
+                    }).ToArray();
+        }
+    }
+
     public class WiFiAdapter
     {
-        private const string Selector = "WiFiAdapter";
+        internal const string Selector = "WiFiAdapter";
 
         private WiFiAdapter()
         {
@@ -79,10 +110,10 @@ namespace Windows.Devices.WiFi
             return devices.Any(d => d.Id == deviceId) ? new WiFiAdapter() : null;
         }
 
-        /// <summary>No radio is behind the stand-in, so a scan finds no networks.</summary>
+        /// <summary>The report then holds the networks in reach.</summary>
         public Task ScanAsync()
         {
-            NetworkReport = new WiFiNetworkReport();
+            NetworkReport = new WiFiNetworkReport { AvailableNetworks = Radio.Scan() };
             return Task.CompletedTask;
         }
 
@@ -91,15 +122,19 @@ namespace Windows.Devices.WiFi
             return ConnectAsync(availableNetwork, reconnectionKind, null);
         }
 
-        /// <summary>Only networks of the last scan can be joined; with no radio there are none.</summary>
+        /// <summary>Only networks of the last scan can be joined, an open one as it is, any other with its password.</summary>
         public Task<WiFiConnectionResult> ConnectAsync(WiFiAvailableNetwork availableNetwork, WiFiReconnectionKind reconnectionKind, PasswordCredential passwordCredential)
         {
-            var found = NetworkReport.AvailableNetworks.Contains(availableNetwork);
-            return Task.FromResult(new WiFiConnectionResult(found ? WiFiConnectionStatus.Success : WiFiConnectionStatus.UnspecifiedFailure));
+            var joined = NetworkReport.AvailableNetworks.Contains(availableNetwork) &&
+                         (availableNetwork.Password.Length == 0 || availableNetwork.Password == passwordCredential?.Password);
+            if (joined)
+                NetworkAdapter.ConnectedSsid = availableNetwork.Ssid;
+            return Task.FromResult(new WiFiConnectionResult(joined ? WiFiConnectionStatus.Success : WiFiConnectionStatus.UnspecifiedFailure));
         }
 
         public void Disconnect()
         {
+            NetworkAdapter.ConnectedSsid = null;
         }
     }
 }
