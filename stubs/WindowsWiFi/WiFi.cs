@@ -56,7 +56,8 @@ namespace Windows.Devices.WiFi
     /// <summary>The networks in reach of the radio, read from WiFiNetworks.txt beside this library.</summary>
     internal static class Radio
     {
-        internal static string NetworksFile => Path.Combine(Path.GetDirectoryName(typeof(Radio).Assembly.Location), "WiFiNetworks.txt");
+        // Beside the library where it was loaded from (a test host runs shadow copies).
+        internal static string NetworksFile => Path.Combine(Path.GetDirectoryName(new Uri(typeof(Radio).Assembly.CodeBase).LocalPath), "WiFiNetworks.txt");
 
         internal static bool IsPresent => File.Exists(NetworksFile);
 
