@@ -43,7 +43,7 @@ Public Class RecipeStart
     End Function
 End Class
 
-''' <summary>Jobs A17–A23 of the main program (the setup user's recipes tile), one test each.</summary>
+''' <summary>Jobs A17–A23 and A36 of the main program (the setup user's recipes tile), one test each.</summary>
 <Collection("Program")>
 Public Class RecipeTests
     Implements IClassFixture(Of RecipeStart)
@@ -212,5 +212,43 @@ Public Class RecipeTests
         viewer.LoadReport(MoldReport.ReportFileName, report.Content, "A23")
         Dim html = Path.Combine(Locator.Current.GetService(Of IAppEnv)().ReportsPath, MoldReport.ReportFileName & ".html")
         Assert.Contains(RecipeStart.Recipe, File.ReadAllText(html))
+    End Sub
+
+    ' A36: with the camera setting on, the mold map's Take picture shows the camera's live frames;
+    ' the picture taken (its crop the whole frame) becomes the recipe's mold picture on the map.
+    <Fact>
+    Public Sub A36_CameraPictureBecomesTheMoldPicture()
+        obroRa.My.MySettings.Default.CameraAvailable = True
+        Dim screen = SimulatedProgram.Show(DirectCast(Activator.CreateInstance(GetType(Setup).Assembly.GetType("obroRa.ucSetupRecipesMoldMap")), Control))
+        Dim take = SimulatedProgram.Part(Of Button)(screen, "btTakePicture")
+        Assert.True(take.Visible)
+        Dim firstFrame As Image = Nothing
+        Dim frame As Bitmap = Nothing
+        Using camera As New Timer With {.Interval = 100}
+            AddHandler camera.Tick, Sub()
+                                        Dim popup = Application.OpenForms.OfType(Of frmCamera).FirstOrDefault(Function(f) f.Visible)
+                                        If popup Is Nothing OrElse frame IsNot Nothing Then Return
+                                        Dim view = ControlsHelpers.GetChildren(popup).OfType(Of Camera).Single
+                                        Dim live = SimulatedProgram.Part(Of PictureBox)(view, "pboxImage").Image
+                                        If firstFrame Is Nothing Then firstFrame = live
+                                        If live Is Nothing OrElse live Is firstFrame Then Return
+                                        ' A second frame has come: take the picture, then OK.
+                                        frame = New Bitmap(live)
+                                        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(SimulatedProgram.Part(Of Control)(view, "btnSnapLeft"), {EventArgs.Empty})
+                                        SimulatedProgram.Part(Of Button)(ControlsHelpers.GetChildren(popup).OfType(Of CameraPopup).Single, "btnOk").PerformClick()
+                                    End Sub
+            camera.Start()
+            RecipeStart.AnswerMessages(Sub() take.PerformClick())
+        End Using
+        obroRa.My.MySettings.Default.CameraAvailable = False
+
+        Dim saved = SimulatedProgram.Part(Of UI.MoldMap)(screen, "ucMoldMap").ImageFile
+        Assert.Equal(Globals.sMoldSetupPath, Path.GetDirectoryName(saved))
+        Assert.Equal(Path.GetFileName(saved), Globals.gActiveSetup.MoldImage.PendingUserValue)
+        Using picture As New Bitmap(saved)
+            Assert.Equal(New Size(1000, 1000), picture.Size)
+            Assert.Equal(frame.GetPixel(frame.Width \ 2, frame.Height \ 2).ToArgb, picture.GetPixel(500, 500).ToArgb)
+        End Using
+        SimulatedProgram.Close(screen)
     End Sub
 End Class

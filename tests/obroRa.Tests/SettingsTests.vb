@@ -256,7 +256,10 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A29_PressureUnitsSwitchTheValuesAndRemoteSupportGoesOnWithoutWiFi()
+    Public Sub A29_PressureUnitsSwitchTheValuesAndRemoteSupportJoinsAListedWiFi()
+        ' The Wi-Fi plug-in, loaded as the program loads it; its adapter is there while the networks file is.
+        Dim wiFi = TryCast(Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RALBETO.Framework.WiFi.dll")).CreateInstance("RALBETO.Framework.WiFi.WiFi"), IwiFi)
+        Locator.CurrentMutable.RegisterConstant(wiFi)
         Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsObroraOps)
         SimulatedProgram.Part(Of OptionButton)(panel, "opPsi").PerformClick()
         Dim span As New AiObject.AiSpanVar
@@ -272,17 +275,38 @@ Public Class SettingsTests
         Assert.False(SimulatedProgram.Part(Of Control)(panel, "RequestRemoteSupportButton").Visible)
         SimulatedProgram.Close(panel)
 
-        ' The request wizard says to call service instead, and ends there.
-        Dim request As New frmWizRequestRemoteSupport
-        request.Show()
-        Application.DoEvents()
-        SimulatedProgram.Part(Of Button)(request, "btnNext").PerformClick()
-        Application.DoEvents()
-        Dim shown = ControlsHelpers.GetChildren(request).OfType(Of ucWizRequestRemoteSupportStep2a).Single
-        Assert.Contains(LanguageI18N.I18N_CallJaldenex, String.Join(" ", ControlsHelpers.GetChildren(shown).OfType(Of Label).Select(Function(l) l.Text)))
-        SimulatedProgram.Part(Of Button)(request, "btnNext").PerformClick()
-        Assert.True(SimulatedProgram.Until(Function() request.IsDisposed OrElse Not request.Visible))
-        Assert.Equal(DialogResult.OK, request.DialogResult)
+        Dim networks = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "WiFiNetworks.txt")
+        File.WriteAllLines(networks, {"Plant floor=floor-2026", "Service bench=bench-pass"})
+        Try
+            panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsObroraOps)
+            Dim remote = SimulatedProgram.Part(Of Button)(panel, "RequestRemoteSupportButton")
+            Assert.True(SimulatedProgram.Until(Function() remote.Visible))
+            ' The request wizard lists the networks; a wrong password is refused, the listed one joins.
+            Dim request As New frmWizRequestRemoteSupport
+            request.Show()
+            Application.DoEvents()
+            Dim nextButton = SimulatedProgram.Part(Of Button)(request, "btnNext")
+            nextButton.PerformClick()
+            Dim shown = Function() ControlsHelpers.GetChildren(request)
+            Assert.True(SimulatedProgram.Until(Function() shown().OfType(Of ListBox).Any(Function(l) l.Items.Count = 2)))
+            shown().OfType(Of ListBox).Single.SelectedItem = "Service bench"
+            shown().OfType(Of TextBox).Single.Text = "wrong"
+            nextButton.PerformClick()
+            Assert.True(SimulatedProgram.Until(Function() shown().OfType(Of Label).Any(Function(l) l.Text = LanguageI18N.I18N_ConnectionFailed)))
+            shown().OfType(Of TextBox).Single.Text = "bench-pass"
+            nextButton.PerformClick()
+            Assert.True(SimulatedProgram.Until(Function() shown().OfType(Of ucWizRequestRemoteSupportStep3).Any))
+            Assert.Contains("Service bench", String.Join(" ", shown().OfType(Of Label).Select(Function(l) l.Text)))
+            request.Close()
+
+            ' Ending the remote session from the settings leaves the network.
+            Assert.True(SimulatedProgram.Until(Function() remote.Text = LanguageI18N.I18N_EndRemoteSession))
+            remote.PerformClick()
+            Assert.True(SimulatedProgram.Until(Function() Not wiFi.IsConnected() AndAlso remote.Text = LanguageI18N.I18N_RequestRemoteSupport))
+            SimulatedProgram.Close(panel)
+        Finally
+            File.Delete(networks)
+        End Try
     End Sub
 
     <Fact>
