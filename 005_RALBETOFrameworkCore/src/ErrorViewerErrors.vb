@@ -64,7 +64,7 @@ Public Class ErrorViewerErrors
     End Sub
 
     Public Sub Clear()
-        Me.ErrorViewer.Clear()
+        Me.ErrorViewer.Items.Clear()
         Me.ErrorViewer.ClearStore()
         ' Loading an empty list runs first-time setup if no alarms were ever loaded.
         Me.LoadAlarms(Enumerable.Empty(Of HardwareAlarmBase))
