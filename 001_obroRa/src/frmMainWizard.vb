@@ -20,7 +20,7 @@ Public Class frmMainWizard
     ''' rollback began deleted.
     ''' </summary>
     Public Shared Sub RollbackChanges(uc As UserControl)
-        UI.MessageBox.Show(LanguageI18N.I18N_RollbackChanges, MessageBoxButtons.OK, frmMainWizard)
+        UI.MessageBox.Show(LanguageI18N.I18N_RollbackChanges, MessageBoxButtons.OK, uc.ParentForm)
         ' Read before the recall so the name is that of the setup active when rollback started.
         Dim setupName = Globals.gActiveSetup.Name
         If Setup.RecallAndCommit(backupSetupname) Then
