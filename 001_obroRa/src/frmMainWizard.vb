@@ -340,8 +340,7 @@ Public Class frmMainWizard
         ' With a junction box, its calibration is inserted between the save and the screw steps.
         If (Globals.Controller.Capabilities.HasJunctionBox(ValueSelector.PendingValue)) Then
             Dim jbCalibration = CalibrationHelper.CreateJBCalibrationSteps()
-            savePreCalRecipe.NextSteps = Nothing
-            savePreCalRecipe.NextStep = jbCalibration.FirstStep
+            savePreCalRecipe.NextSteps = {jbCalibration.FirstStep}
             jbCalibration.LinkNextStep(skipScrewMove)
         End If
 
