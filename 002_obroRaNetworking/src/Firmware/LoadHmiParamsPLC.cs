@@ -146,6 +146,7 @@ namespace obroRa.Networking.Firmware
                                 // example, 50 mm/s at 1000 counts/mm gives 50.
                                 controller.Motor[MotorNum].MaxSpeed = controller.p_max_pgm_vel_Ix16
                                         * controller.p_cnts_per_mm(iMotor) / 1000;
+                                controller.Motor[MotorNum].SetPinLimitsIfNoTravel();
                                 // On hGate the in-position band and following-error limits are set
                                 // to zero. Other types scale the operator's millimetre values to
                                 // counts.

@@ -124,8 +124,17 @@ namespace obroRa.Networking.Models {
                 return;
             }
             SetResolution();
-            SetPinLimits();
+            SetPinLimits(_controller.is_hGate);
             SetPinPosition();
+        }
+
+        /// <summary>
+        /// A motor the loaded setup did not hold was given no travel; once the HMI has set it up,
+        /// it gets the travel a loaded motor gets from its closed position.
+        /// </summary>
+        internal void SetPinLimitsIfNoTravel() {
+            if (_hard_closed == _full_back)
+                SetPinLimits(false);
         }
 
         private void SetResolution() {
@@ -137,8 +146,8 @@ namespace obroRa.Networking.Models {
             }
         }
 
-        private void SetPinLimits() {
-            if (_controller.is_hGate) {
+        private void SetPinLimits(bool fromCounts) {
+            if (fromCounts) {
                 _hard_closed = _controller.p_nuGate_Closed_Cnts(_iMotor);
                 _full_back = _controller.p_nuGate_Opened_Cnts(_iMotor);
             }
