@@ -152,6 +152,15 @@ Public Class AutoModeTests
             Assert.Equal(logged + 1, log.GetErrorLog().Count())
             Assert.True(WaitFor(Function() bar.Controls(0).Text = alarms.GetAlarms().Last().Text, 5)) ' the error bar shows it
 
+            ' Clear errors with the fault still active: the list is emptied and reloaded with it, and keeps its columns.
+            Dim list = SimulatedProgram.Show(New ErrorViewerErrors)
+            list.LoadAlarms(alarms.GetActiveAlarms())
+            list.Clear()
+            list.LoadAlarms(alarms.GetActiveAlarms())
+            Assert.Equal(3, SimulatedProgram.Part(Of ListView)(list, "ErrorViewer").Columns.Count)
+            Assert.Contains(list.Items, Function(a) a.Text = alarms.GetAlarms().Last().Text)
+            list.FindForm.Close()
+
             ConnectionMgr.Current.DeviceServer.SendCommand("p18=0", 1000)
             Assert.True(WaitFor(Function() Not alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
         End Using

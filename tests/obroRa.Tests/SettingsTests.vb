@@ -433,7 +433,27 @@ Public Class SettingsTests
             nextButton.PerformClick()
             Assert.True(SimulatedProgram.Until(Function() Not SimulatedProgram.Messages.IsEmpty))
             Assert.True(shows(GetType(ucWizNewRecipeName)))
+
+            ' A new recipe, then Cancel (its recall answered Yes): the recipe active before the wizard
+            ' comes back, the new one is gone.
+            Dim before = Globals.gActiveSetup.Name
+            File.Delete(Path.Combine(Globals.sSoftwareSetupPath, "A34.xml"))
+            _machine.InjectionInhibit = True
+            Assert.True(SimulatedProgram.Until(Function() Not Globals._pmac.InCycle, 30))
+            SimulatedProgram.Part(Of TextBox)(ControlsHelpers.GetChildren(wizard).OfType(Of ucSetupRecipesNew).First, "tboxRecipeName").Text = "A34"
+            nextButton.PerformClick()
+            Assert.True(SimulatedProgram.Until(Function() shows(GetType(ucWizSystemConfigurationSelectUnit))))
+            SimulatedProgram.Stop()
+            Using yes As New Windows.Forms.Timer With {.Interval = 200}
+                AddHandler yes.Tick, Sub() Application.OpenForms.OfType(Of UI.MessageBox).ToList.ForEach(Sub(box) box.DialogResult = DialogResult.Yes)
+                yes.Start()
+                SimulatedProgram.Part(Of Button)(wizard, "btnCancel").PerformClick()
+            End Using
+            Assert.Equal(before, Globals.gActiveSetup.Name)
+            Assert.True(Setup.Exists(before))
+            Assert.False(Setup.Exists("A34"))
         Finally
+            _machine.InjectionInhibit = False
             wizard.Close()
         End Try
     End Sub
