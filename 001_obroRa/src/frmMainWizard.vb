@@ -20,7 +20,7 @@ Public Class frmMainWizard
     ''' rollback began deleted.
     ''' </summary>
     Public Shared Sub RollbackChanges(uc As UserControl)
-        UI.MessageBox.Show(LanguageI18N.I18N_RollbackChanges, MessageBoxButtons.OK, frmMainWizard)
+        UI.MessageBox.Show(LanguageI18N.I18N_RollbackChanges, MessageBoxButtons.OK, uc.ParentForm)
         ' Read before the recall so the name is that of the setup active when rollback started.
         Dim setupName = Globals.gActiveSetup.Name
         If Setup.RecallAndCommit(backupSetupname) Then
@@ -340,8 +340,7 @@ Public Class frmMainWizard
         ' With a junction box, its calibration is inserted between the save and the screw steps.
         If (Globals.Controller.Capabilities.HasJunctionBox(ValueSelector.PendingValue)) Then
             Dim jbCalibration = CalibrationHelper.CreateJBCalibrationSteps()
-            savePreCalRecipe.NextSteps = Nothing
-            savePreCalRecipe.NextStep = jbCalibration.FirstStep
+            savePreCalRecipe.NextSteps = {jbCalibration.FirstStep}
             jbCalibration.LinkNextStep(skipScrewMove)
         End If
 
