@@ -43,16 +43,18 @@ Public Class LiveControllerTests
                 Assert.True(server.GetValue(Of Integer)("p454", version))
                 Assert.Equal(controller.GpAscii("p454").Split("="c)(1).Trim(), version.ToString())
 
-                ' A gather set up through gpascii, run by gather_csv and fetched by SFTP.
-                For Each gpascii As String In {"Gather.Addr[0]=Motor[1].ActPos.a", "Gather.Addr[1]=sys.Ddata[12].a", "Gather.Items=2", "Gather.MaxSamples=1000", "Gather.Period=1", "Gather.Enable=2"}
+                ' A cycle's gather set up through gpascii at the program's 0.05 s (in servo periods of
+                ' Sys.ServoPeriod ms), run for 1 s, by gather_csv and fetched by SFTP.
+                Dim period = CInt(50 / server.GetValue("Sys.ServoPeriod")(0))
+                For Each gpascii As String In {"Gather.Addr[0]=Motor[1].ActPos.a", "Gather.Addr[1]=sys.Ddata[12].a", "Gather.Items=2", "Gather.MaxSamples=1000", $"Gather.Period={period}", "Gather.Enable=2"}
                     server.SendCommand(gpascii, 1000)
                 Next
-                Thread.Sleep(500)
+                Thread.Sleep(1000)
                 ' Collected once stopped, as the controller's own gather is (a running one grows while it is read).
                 server.SendCommand("Gather.Enable=0", 1000)
                 Dim sample = CType(server.CollectGatherData(), PowerPMacGatherDataSample)
                 Assert.True(sample.Success)
-                Assert.True(sample.Samples > 0)
+                Assert.InRange(sample.Samples, 15, 25)
                 Assert.All(sample.DataCache, Sub(row) Assert.Equal(2, row.Length))
 
                 ' The mold manager's settings file on the controller (Mode=1).

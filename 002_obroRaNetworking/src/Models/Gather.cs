@@ -186,7 +186,7 @@ namespace obroRa.Networking.Models
         }
 
         private EnableState _lastEnableState;
-        private int _periodCounter;
+        private double _periodCounter;
 
         public void Tick(Controller controller)
         {
@@ -213,13 +213,15 @@ namespace obroRa.Networking.Models
 
         private void AddToCollection()
         {
-            // Period 0 disables sampling. Period 3 samples on ticks 3, 6, 9 and so on.
+            // Period 0 disables sampling. Period counts servo cycles (Sys.ServoPeriod ms each), and
+            // one tick stands for TickInterval / ServoPeriod of them: Period 113 samples about every 50 ms.
             if (Period == 0)
                 return;
 
-            if (++_periodCounter < Period) // throttle sampling
+            _periodCounter += Controller.TickInterval / Controller.ServoPeriod;
+            if (_periodCounter < Period) // throttle sampling
                 return;
-            _periodCounter = 0;
+            _periodCounter %= Period;
 
             // Element 0's count stands for all sampled elements. A MaxSamples of 0 collects
             // nothing.
