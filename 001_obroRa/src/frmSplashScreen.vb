@@ -321,10 +321,10 @@ Public Class frmSplashScreen
             StartMode(OperationMode.NoConnection)
             Return
         End If
-        ' Checks run in priority order. A connection with a severe failure goes to CallJaldenex,
-        ' and both recipe conditions go to BadRecipe, where StartBadRecipe picks the message.
-        ' Anything else counts as NoConnection.
-        If _connectionMgr.IsConnected Then
+        ' Checks run in priority order. A severe failure (its connection is not raised as
+        ' connected) goes to CallJaldenex, and both recipe conditions go to BadRecipe, where
+        ' StartBadRecipe picks the message. Anything else counts as NoConnection.
+        If _connectionMgr.IsConnected OrElse _connectionMgr.SevereFailure Then
             StartMode(If(_connectionMgr.SevereFailure, OperationMode.CallJaldenex, OperationMode.Connected))
         ElseIf _connectionMgr.NeedsWizard Then
             StartMode(OperationMode.WizardNeeded)
