@@ -1,8 +1,9 @@
 Imports RALBETO.Framework.Core.UI
 
 ''' <summary>
-''' The IMM interface signals of the setup: which IMM signals are wired and what the additional
-''' signal means. UpdateUI shows the pending values; KillMe stores the choices as pending values.
+''' The IMM interface signals of the setup: which IMM signals are wired, what the additional
+''' signal means and whether an HPU is used. UpdateUI shows the pending values; KillMe stores the
+''' choices as pending values.
 ''' </summary>
 Public Class ucSetupSettingsImmOpts
     Inherits UserControl
@@ -14,11 +15,12 @@ Public Class ucSetupSettingsImmOpts
     Private ReadOnly chkScrew2 As New Windows.Forms.CheckBox
     Private ReadOnly lblAdditional As New Label
     Private ReadOnly cboAdditional As New ComboBox
+    Private ReadOnly chkHPU As New Windows.Forms.CheckBox
 
     Public Sub New()
         Dim font As New Font("Source Sans Pro", 16)
         Dim y = 10
-        For Each ctl As Control In {chkMoldClamped, chkMoldTempSp, chkInjSignal2, chkScrew1, chkScrew2, lblAdditional, cboAdditional}
+        For Each ctl As Control In {chkMoldClamped, chkMoldTempSp, chkInjSignal2, chkScrew1, chkScrew2, lblAdditional, cboAdditional, chkHPU}
             ctl.Font = font
             ctl.SetBounds(10, y, 600, 40)
             y += 50
@@ -39,6 +41,9 @@ Public Class ucSetupSettingsImmOpts
         chkScrew1.Text = LanguageI18N.I18N_Sp1Installed
         chkScrew2.Text = LanguageI18N.I18N_Sp2Installed
         lblAdditional.Text = LanguageI18N.I18N_AdditioalIMMSignal
+        chkHPU.Text = LanguageI18N.I18N_UseJaldenexHPU
+        ' Shown under the condition the IMM report lists the HPU choice.
+        chkHPU.Visible = Globals.Controller.Capabilities.SupportsHPU(ValueSelector.PendingValue)
         cboAdditional.Items.Clear()
         ' Item index = AdditionalIMMSignal value.
         cboAdditional.Items.AddRange({LanguageI18N.I18N_NONE, LanguageI18N.I18N_ThirdInjectionSignal, LanguageI18N.I18N_AutomaticPurgeSignal,
@@ -51,6 +56,7 @@ Public Class ucSetupSettingsImmOpts
         chkInjSignal2.Checked = setup.InjSignal2.PendingUserValue
         chkScrew1.Checked = setup.AnalogInput1.PendingUserValue
         chkScrew2.Checked = setup.AnalogInput2.PendingUserValue
+        chkHPU.Checked = setup.HPUAvailable.PendingUserValue
         Dim additional = setup.AdditionalIMMSignalType.PendingUserValue
         cboAdditional.SelectedIndex = If(additional >= 0 AndAlso additional < cboAdditional.Items.Count, additional, 0)
     End Sub
@@ -63,6 +69,7 @@ Public Class ucSetupSettingsImmOpts
         setup.InjSignal2.PendingUserValue = chkInjSignal2.Checked
         setup.AnalogInput1.PendingUserValue = chkScrew1.Checked
         setup.AnalogInput2.PendingUserValue = chkScrew2.Checked
+        setup.HPUAvailable.PendingUserValue = chkHPU.Checked
         setup.AdditionalIMMSignalType.PendingUserValue = cboAdditional.SelectedIndex
     End Sub
 End Class
