@@ -706,7 +706,7 @@ namespace obroRa.Networking.Models
             var status = GetCommonImmStatus();
             // The pump motor runs while its run command output is on.
             BitField.SetTo(ref status, 1, !HPU.MotorNotRunning && p_a_hpu_control >= 0 && ECAT[0].IO[p_a_hpu_control].Data != 0);
-            if (p_HPU_oil_temp_enabled)
+            if (p_HPU_oil_filter_enabled)
                 BitField.SetTo(ref status, 8, !HPU.FilterClogged);
             BitField.SetTo(ref status, 10, !HPU.AccumulatorNotCharged);
             BitField.SetTo(ref status, 12, !HPU.OilTemperatureHigh);
