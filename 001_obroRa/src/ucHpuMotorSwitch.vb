@@ -88,9 +88,11 @@ Public Class ucHpuMotorSwitch
             Dim oldState As Boolean = IsMotorRunning()
             If oldState <> MotorState Then
                 _UpdateMotorState()
-                EnableControl()
                 RaiseEvent MotorStateChanged(Me, EventArgs.Empty)
             End If
+            ' Also when the alarms confirm the state the switch already shows (the motor stopped
+            ' after Off), so the next On is not refused while the lock of the Off still runs.
+            EnableControl()
         End If
     End Sub
     Private Sub _disableTimer_Tick(sender As Object, e As EventArgs) Handles _disabledTimer.Tick
