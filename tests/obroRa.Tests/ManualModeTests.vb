@@ -163,4 +163,48 @@ Public Class ManualModeTests
             CommittableVarBase.Commit()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub A11_HpuSwitchTakesAnOnRightAfterAnOffAndTheFilterSignalRaisesOnlyItsAlarm()
+        Dim c = Globals.Controller
+        Dim hpu = _server.Simulator.Controller.HPU
+        c.HPU_available.PendingUserValue = True
+        c.HPU_oil_filter_enabled.PendingUserValue = True ' the only HPU signal on
+        CommittableVarBase.Commit()
+        c.HPU_control.PendingIoValue = True
+        Dim panel As ucHpuMotorSwitch = Nothing
+        Try
+            Assert.True(WaitFor(Function() Globals.HPU.MotorRunning))
+            panel = SimulatedProgram.Show(New ucHpuMotorSwitch)
+            Dim switch = SimulatedProgram.Part(Of ucSwitch)(panel, "motorSwitch")
+            Dim click = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Assert.True(switch.Checked)
+            ' The controller has done starting the pump, as it has after the 20 s an On keeps the switch locked.
+            Assert.True(WaitFor(Function() Read("p609") = 0))
+
+            ' Off, and once the motor has stopped, On again: the switch takes it and the motor runs.
+            switch.Checked = False
+            click.Invoke(switch, {EventArgs.Empty})
+            Assert.True(SimulatedProgram.Until(Function() Not Globals.HPU.MotorRunning AndAlso panel.Enabled))
+            switch.Checked = True
+            click.Invoke(switch, {EventArgs.Empty})
+            Assert.True(SimulatedProgram.Until(Function() Globals.HPU.MotorRunning))
+            Assert.True(Globals.HPU.FilterOK) ' read in the same poll as the motor's state
+
+            hpu.FilterClogged = True
+            Assert.True(WaitFor(Function() Not Globals.HPU.FilterOK))
+            Assert.True(Globals.HPU.OilTemperatureOK AndAlso Globals.HPU.OilLevelOK AndAlso Globals.HPU.AccumulatorCharged)
+        Finally
+            hpu.FilterClogged = False
+            If panel IsNot Nothing Then
+                Dim host = panel.FindForm
+                host.Controls.Remove(panel) ' as the workspace clears its tab, which detaches the switch's alarm handler
+                host.Close()
+            End If
+            c.HPU_control.PendingIoValue = False
+            c.HPU_oil_filter_enabled.PendingUserValue = False
+            c.HPU_available.PendingUserValue = False
+            CommittableVarBase.Commit()
+        End Try
+    End Sub
 End Class
