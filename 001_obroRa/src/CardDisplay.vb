@@ -130,8 +130,7 @@ Public MustInherit Class CardDisplay
         Dim sizeF As New SizeF
         Dim g = CreateGraphics()
         sizeF = g.MeasureString("0000", MainHeader.Font)
-        ' The header is 1.2 times the height of "0000" in its own font. Data rows below get no
-        ' extra margin.
+        ' The header is 1.2 times the height of "0000" in its own font.
         MainHeader.Height = CInt(sizeF.Height * 1.2)
 
         'Build rows by cardName
@@ -146,9 +145,10 @@ Public MustInherit Class CardDisplay
                     .DisplayTopDivider = cardInfo.InputNumber.StartsWith("A1") OrElse cardInfo.InputNumber = "1",
                     .MeasurementIsDigital = MeasurementIsDigital
                 }
-                ' now recalculate.  Calculate needs to happen after show card name
+                ' now recalculate.  Calculate needs to happen after show card name. The text
+                ' row gets the text's height; the top and bottom divider rows come on top of it.
                 sizeF = g.MeasureString("0000", row.Font)
-                row.Height = CInt(sizeF.Height)
+                row.Height = CInt(sizeF.Height + row.MainLayoutPanel.RowStyles(0).Height + row.MainLayoutPanel.RowStyles(2).Height)
                 ' The position in this list must match the position in the data later passed to
                 ' UpdateDisplay.
                 _cardRows.Add(row.Info)
