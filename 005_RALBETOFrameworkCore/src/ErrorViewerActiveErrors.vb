@@ -62,10 +62,11 @@ Public Class ErrorViewerActiveErrors
                                        Do
                                            _alarmsCts.Token.ThrowIfCancellationRequested()
 
-                                           ' This passes the shared list itself, not a copy, and
-                                           ' _LoadAlarmsTable moves to the UI thread before
-                                           ' reading it.
-                                           _LoadAlarmsTable(_alarms)
+                                           ' The list is loaded on the control's own thread. The
+                                           ' first pass runs while the control is still being
+                                           ' created, when Mono's InvokeRequired still answers
+                                           ' False off that thread, so the call is always posted.
+                                           BeginInvoke(Sub() _LoadAlarmsTable(_alarms))
 
                                            Threading.Thread.Sleep(1000)
                                        Loop
@@ -86,12 +87,9 @@ Public Class ErrorViewerActiveErrors
     End Sub
 
     Private Sub _AlarmsChangedHandler(sender As Object, e As EventArgs)
-        If InvokeRequired Then
-            ' The event may arrive off the UI thread, and Visible must be read on it.
-            BeginInvoke(Sub() _AlarmsChangedHandler(sender, e))
-        Else
-            _LoadAlarms()
-        End If
+        ' The event may arrive off the UI thread, also while the control is still being created
+        ' (InvokeRequired False there), and Visible and the alarm list are read on the UI thread.
+        BeginInvoke(Sub() _LoadAlarms())
     End Sub
 
     Private Sub _LoadAlarmsTable(alarms As IEnumerable(Of HardwareAlarmBase))
