@@ -3690,6 +3690,12 @@ Public Module LanguageI18N
         End Get
     End Property
 
+    Public ReadOnly Property I18N_ValveCommand As String
+        Get
+            Return Language.sTxt("ValveCommand")
+        End Get
+    End Property
+
     Public ReadOnly Property I18N_ValveGateED As String
         Get
             Return Language.sTxt("ValveGateED")
