@@ -6,6 +6,7 @@ Imports RALBETO.Framework.Core.UI
 ''' </summary>
 Public Class ucAISetup
     Inherits UserControl
+    Implements BaseWorkspaceForm.IAmSpecial
 
     Public Event ApplyEnable(enable As Boolean)
     Public Event CalibrationDone()
@@ -37,6 +38,17 @@ Public Class ucAISetup
         Controls.Add(dgvInputs)
         Controls.Add(btnApply)
     End Sub
+
+    Protected Overrides Sub OnLoad(e As EventArgs)
+        MyBase.OnLoad(e)
+        ' As a workspace tab (recipes menu) nothing else fills the table; the wizard step does through UpdateLanguage too.
+        UpdateLanguage()
+    End Sub
+
+    ''' <summary>As a workspace tab the table fills the workspace.</summary>
+    Public Function WantFill() As Boolean Implements BaseWorkspaceForm.IAmSpecial.WantFill
+        Return True
+    End Function
 
     Private ReadOnly Property Ai As AiObject
         Get
