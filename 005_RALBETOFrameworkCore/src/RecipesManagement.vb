@@ -124,11 +124,11 @@ Public Class RecipesManagement
                                                        ' DoDragDrop, because GiveFeedback reads it
                                                        ' throughout the drag.
                                                        Dim dataObject = _ActivateReplacementCursor(RecipesManagementSource.ActiveRecipe, ActiveRecipe.Text, ActiveRecipe.Text)
-                                                       ActiveRecipe.DoDragDrop(dataObject, DragDropEffects.All)
-                                                       ' DoDragDrop returns only when the drag ends.
-                                                       ' Clearing the flag stops the next mouse move from
-                                                       ' starting a second drag.
+                                                       ' Cleared before the drag: the label still gets mouse
+                                                       ' moves while it runs (Mono), and each would start a
+                                                       ' drag of its own, which loses the drop.
                                                        _mouseDown = False
+                                                       ActiveRecipe.DoDragDrop(dataObject, DragDropEffects.All)
                                                    End If
                                                End Sub
             AddHandler ActiveRecipe.MouseLeave, Sub()
