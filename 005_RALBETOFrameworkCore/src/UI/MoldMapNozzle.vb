@@ -171,6 +171,9 @@ Public Class MoldMapNozzle
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
+        ' A nozzle the map has just replaced (ChangeNozzles) can still get a paint it had queued
+        ' (Mono): it has no map to take its font from then.
+        If Me.Parent Is Nothing Then Return
         Select Case Shape
             Case NozzleShape.Circle
                 DrawCircle(pe.Graphics, Me.NozzleColor, Me.BorderColor)
