@@ -164,3 +164,52 @@ Public Class ManualModeTests
         End Try
     End Sub
 End Class
+
+''' <summary>A10's preload on a motor-driven controller: the simulator is started again on a SeGate setup (README).</summary>
+<Collection("Program")>
+Public Class PreloadTests
+    ' A10: a pin set to tapered in the pin type popup shows preload; the preload wizard sends the value
+    ' with its homing request, and the value reaches the controller and the recipe.
+    <Fact>
+    Public Sub A10_TaperedPinIsPreloadedOnAMotorDrivenController()
+        Dim settings = obroRa.My.MySettings.Default, previous = settings.SimulatorRecipe
+        IO.File.WriteAllText(IO.Path.Combine(Globals.sSoftwareSetupPath, "A10.xml"),
+                             IO.File.ReadAllText(IO.Path.Combine("Setups", "_DefaultSimulation.xml")).Replace("ControllerType=""2""", "ControllerType=""0"""))
+        Dim restart = Sub(name As String)
+                          settings.SimulatorRecipe = name
+                          Assert.True(SimulatedProgram.Reload(Sub()
+                                                                  ConnectionMgr.Current.Disconnect()
+                                                                  ConnectionMgr.Current.StartConnection(name, False)
+                                                              End Sub))
+                      End Sub
+        SimulatedProgram.Start()
+        Try
+            restart("A10")
+            Dim c = Globals.Controller
+            Assert.Equal(ControllerCapabilities.ActuatorType.Motor, c.Capabilities.SupportedActuatorType(ValueSelector.LiveValue))
+
+            Dim popup = SimulatedProgram.Show(New ucSetPinType())
+            Dim types = popup.Controls.OfType(Of ucSetZoneTypeAssignmentsHelper)().Single()
+            SimulatedProgram.Part(Of Button)(types, "btnSelectAllPins").PerformClick()
+            SimulatedProgram.Part(Of RadioButton)(types, "opt2").Checked = True
+            SimulatedProgram.Part(Of Button)(types, "btnApply").PerformClick()
+            SimulatedProgram.Close(popup)
+            Assert.True(SimulatedProgram.Holds("p1157", PMAC_Commands.PinType.k_Tapered), "pin type")
+            Dim row = SimulatedProgram.Show(New ucCloseAndStrokeValue(0))
+            Assert.True(SimulatedProgram.Part(Of Control)(row, "stdPreLoad").Visible, "preload shown")
+            SimulatedProgram.Close(row)
+
+            c.SelectAllNozzles(False)
+            c(0) = True
+            Assert.True(SimulatedProgram.Until(Function() c(0)), "pin selected")
+            frmWizPreLoad.value = 0.4F
+            SimulatedProgram.Show(New ucWizPreLoadMessageBox()).PerformAction(New WizardForm.CompletedEventArgs(WizardForm.Action.NextStep))
+            Assert.True(SimulatedProgram.Holds("p6961", 0.4), "controller " & SimulatedProgram.Read("p6961"))
+            Dim recipe = IO.Path.Combine(Globals.sSoftwareSetupPath, "A10.xml")
+            Assert.True(SimulatedProgram.Until(Function() IO.File.ReadAllText(recipe).Contains("<_pre_load PAddress=""p6961"">0.4<")))
+        Finally
+            SimulatedProgram.Stop()
+            restart(previous)
+        End Try
+    End Sub
+End Class
