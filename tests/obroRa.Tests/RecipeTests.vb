@@ -108,6 +108,24 @@ Public Class RecipeTests
         Assert.True(tops.Count > 1 AndAlso tops.Distinct().Count() = tops.Count)
     End Sub
 
+    ' A18: the older manager's Active box dragged onto the stick's list saves the active recipe there, the
+    ' drag made with the pointer of the tests' X display (xdotool), so the label gets its moves during the drag.
+    <Fact>
+    Public Sub A18_ActiveBoxDroppedOnTheStickSavesTheActiveRecipe()
+        Dim stick = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UsbStick")
+        Directory.CreateDirectory(stick)
+        Locator.CurrentMutable.RegisterConstant(New UsbDetect())
+        Dim manager = SimulatedProgram.Show(New ucSetupRecipesManagement2())
+        Dim saved = Path.Combine(stick, Globals.gActiveSetup.Name & ".xml")
+        File.Delete(saved)
+        Dim from = manager.Controls.Find("ActiveRecipe", True).Single(), onto = manager.Controls.Find("RecipesOnUsb", True).Single()
+        Dim a = from.PointToScreen(New Point(20, 20)), b = onto.PointToScreen(New Point(onto.Width \ 2, onto.Height \ 2))
+        ' The last click, off every drop target, ends a drag still running (a second one the moves started).
+        Process.Start("xdotool", $"mousemove {a.X} {a.Y} sleep 0.3 mousedown 1 sleep 0.3 mousemove {a.X + 30} {a.Y} sleep 0.3 mousemove {(a.X + b.X) \ 2} {(a.Y + b.Y) \ 2} sleep 0.3 mousemove {b.X} {b.Y} sleep 0.5 mouseup 1 sleep 1 mousemove {a.X - 150} {a.Y} click 1")
+        Assert.True(SimulatedProgram.Until(Function() File.Exists(saved), 15))
+        SimulatedProgram.Close(manager)
+    End Sub
+
     ' A19: a PID gain changed on a step of the sequence reaches the controller and the recipe.
     <Fact>
     Public Sub A19_StepPidChangeReachesControllerAndRecipe()
