@@ -48,6 +48,15 @@ Public Class ucProductInfo
         UpdateText()
     End Sub
 
+    ''' <summary>
+    ''' Setting the WithEvents field to Nothing unhooks its handler, so the connections after this
+    ''' header's form has closed (a Log Out) no longer reach it.
+    ''' </summary>
+    Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
+        _connectionMgr = Nothing
+        MyBase.OnHandleDestroyed(e)
+    End Sub
+
     Private Sub connectionMgr_Connected(sender As Object, e As EventArgs) Handles _connectionMgr.ConnectionStarted
 
         ' ConnectionStarted may be raised off the UI thread; BeginInvoke reruns this handler on

@@ -126,8 +126,7 @@ Public Class StartTests
     End Sub
 
     ' The main menu's tiles take their texts from the language files shipped beside the program.
-    ' The tiles are the menu's shared controls; no menu form is made (its header would stay
-    ' subscribed to the connection for the tests after this one).
+    ' The tiles are the menu's shared controls; no menu form is made.
     <Fact>
     Public Sub A1_MainMenuTilesShowTextsOfTheLanguageFiles()
         Dim folder = Language.LanguagePath
@@ -182,6 +181,11 @@ Public Class StartTests
 
     <Fact>
     Public Sub A4_LostConnectionIsReportedAndReconnects()
+        ' A Log Out first: the menu's version header goes with its closed form.
+        Using menu As New Form
+            menu.Controls.Add(New ucProductInfo)
+            menu.Show()
+        End Using
         Dim server = DirectCast(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer)
         _start.Lost.Reset()
         server.Simulator.Stop(-1)
