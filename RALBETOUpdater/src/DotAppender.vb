@@ -55,6 +55,7 @@ Public Class DotAppender
                                      list.Items(index) = text
                                  End If
                              End Sub
-        If control.InvokeRequired Then control.BeginInvoke(show) Else show()
+        ' A control whose window has gone (its form closed) takes no more dots.
+        If Not control.InvokeRequired Then show() Else If control.IsHandleCreated Then control.BeginInvoke(show)
     End Sub
 End Class
