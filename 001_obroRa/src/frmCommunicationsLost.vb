@@ -220,6 +220,15 @@ Public Class frmCommunicationsLost
         _CleanUpAndExit()
     End Sub
     ''' <summary>
+    ''' A close by Exit leaves no retry behind: the timers stop and the manager's events are unhooked.
+    ''' </summary>
+    Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
+        _rescheduleTimer.Stop()
+        _timeoutTimer.Stop()
+        _connectionMgr = Nothing
+        MyBase.OnFormClosed(e)
+    End Sub
+    ''' <summary>
     ''' Each failed attempt waits one full reschedule delay before the next one.
     ''' </summary>
     Private Sub StartNoConnection()
