@@ -260,7 +260,15 @@ namespace RALBETO.Framework.Networking
             var client = (BaseSocket)ar.AsyncState;
             if (client.IsConnected == true)
             {
-                client.Socket.EndSend(ar);
+                try
+                {
+                    client.Socket.EndSend(ar);
+                }
+                catch (Exception ex) // the connection dropped while the packet was on its way
+                {
+                    Logger.Write(ex);
+                    client.Close();
+                }
             }
         }
 
