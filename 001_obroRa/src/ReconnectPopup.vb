@@ -114,6 +114,8 @@ Public Class ReconnectPopup
         Else
             If ConnectionMgr.Current.IsConnected Then
                 Me.Log.Info("Connection re-established after taking picture")
+                ' Done: later connections (the lost-connection screen's) no longer reach the closed popup.
+                RemoveHandler ConnectionMgr.Current.ConnectionFinished, AddressOf OnConnectionFinished
                 RaiseEvent Closed(Me, EventArgs.Empty)
             Else
                 _retryTimer.Start()
