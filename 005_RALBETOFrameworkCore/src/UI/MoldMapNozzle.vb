@@ -171,6 +171,8 @@ Public Class MoldMapNozzle
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
+        ' Taken off its map (Mono paints it while ReloadChildren adds the nozzles again), it draws nothing.
+        If Parent Is Nothing Then Return
         Select Case Shape
             Case NozzleShape.Circle
                 DrawCircle(pe.Graphics, Me.NozzleColor, Me.BorderColor)
