@@ -62,6 +62,8 @@ Public Class NetworkDeviceServer
             End If
         End If
 
+        ' A simulator a dropped connection left running is stopped first, or its threads outlive the program.
+        Simulator?.Stop(-1)
         Simulator = New SimulatorServer()
         Simulator.Recipe = recipeName
         LogHost.Log(Me).Debug($"NetworkDeviceServer: starting with recipe {recipeName}")
@@ -172,7 +174,7 @@ Public Class NetworkDeviceServer
         _client = Nothing
         If Simulator IsNot Nothing Then
             Simulator.Stop(-1)
-            Simulator.Dispose()
+            Simulator?.Dispose() ' its Exited handler may have disposed and cleared it already
             Simulator = Nothing
         End If
     End Sub
