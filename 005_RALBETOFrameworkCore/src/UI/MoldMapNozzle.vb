@@ -171,8 +171,8 @@ Public Class MoldMapNozzle
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
-        ' A nozzle the map has just replaced (ChangeNozzles) can still get a paint it had queued
-        ' (Mono): it has no map to take its font from then.
+        ' A nozzle the map has just replaced or taken off (ChangeNozzles, ReloadChildren) can still
+        ' get a paint it had queued (Mono): it has no map to take its font from then.
         If Me.Parent Is Nothing Then Return
         Select Case Shape
             Case NozzleShape.Circle
