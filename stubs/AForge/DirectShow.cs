@@ -110,8 +110,7 @@ namespace AForge.Video.DirectShow
                     }
                     catch (Exception)
                     {
-                        // A handler that fails ends the capture, as a device error would.
-                        return;
+                        // A handler that fails loses this frame; the camera goes on sending.
                     }
                 }
             } while (!stop.WaitOne(FrameInterval));

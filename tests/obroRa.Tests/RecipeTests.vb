@@ -242,6 +242,7 @@ Public Class RecipeTests
         Assert.True(take.Visible)
         Dim firstFrame As Image = Nothing
         Dim frame As Bitmap = Nothing
+        Dim waited = 0
         Using camera As New Timer With {.Interval = 100}
             AddHandler camera.Tick, Sub()
                                         Dim popup = Application.OpenForms.OfType(Of frmCamera).FirstOrDefault(Function(f) f.Visible)
@@ -249,6 +250,8 @@ Public Class RecipeTests
                                         Dim view = ControlsHelpers.GetChildren(popup).OfType(Of Camera).Single
                                         Dim live = SimulatedProgram.Part(Of PictureBox)(view, "pboxImage").Image
                                         If firstFrame Is Nothing Then firstFrame = live
+                                        waited += 1
+                                        If waited = 200 Then SimulatedProgram.Part(Of Button)(ControlsHelpers.GetChildren(popup).OfType(Of CameraPopup).Single, "btnCancel").PerformClick() ' no second frame in 20 s: the test fails, not hangs
                                         If live Is Nothing OrElse live Is firstFrame Then Return
                                         ' A second frame has come: take the picture, then OK.
                                         frame = New Bitmap(live)
@@ -259,6 +262,7 @@ Public Class RecipeTests
             RecipeStart.AnswerMessages(Sub() take.PerformClick())
         End Using
         obroRa.My.MySettings.Default.CameraAvailable = False
+        Assert.NotNull(frame)
 
         Dim saved = SimulatedProgram.Part(Of UI.MoldMap)(screen, "ucMoldMap").ImageFile
         Assert.Equal(Globals.sMoldSetupPath, Path.GetDirectoryName(saved))
