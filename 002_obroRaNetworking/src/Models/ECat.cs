@@ -105,7 +105,7 @@ namespace obroRa.Networking.Models
                 }
                 else
                 {
-                    value = _Si2Ui(controller.Motor[actuatorIndex].ActPos);
+                    value = _Si2Ui(controller.Motor[actuatorIndex + 1].ActPos);
                 }
 
                 // A -1 marker suppresses the write, so that slot keeps its previous value.
