@@ -121,8 +121,10 @@ Public Class RecipeTests
         Dim from = manager.Controls.Find("ActiveRecipe", True).Single(), onto = manager.Controls.Find("RecipesOnUsb", True).Single()
         Dim a = from.PointToScreen(New Point(20, 20)), b = onto.PointToScreen(New Point(onto.Width \ 2, onto.Height \ 2))
         ' The last click, off every drop target, ends a drag still running (a second one the moves started).
-        Process.Start("xdotool", $"mousemove {a.X} {a.Y} sleep 0.3 mousedown 1 sleep 0.3 mousemove {a.X + 30} {a.Y} sleep 0.3 mousemove {(a.X + b.X) \ 2} {(a.Y + b.Y) \ 2} sleep 0.3 mousemove {b.X} {b.Y} sleep 0.5 mouseup 1 sleep 1 mousemove {a.X - 150} {a.Y} click 1")
+        Dim pointer = Process.Start("xdotool", $"mousemove {a.X} {a.Y} sleep 0.3 mousedown 1 sleep 0.3 mousemove {a.X + 30} {a.Y} sleep 0.3 mousemove {(a.X + b.X) \ 2} {(a.Y + b.Y) \ 2} sleep 0.3 mousemove {b.X} {b.Y} sleep 0.5 mouseup 1 sleep 1 mousemove {a.X - 150} {a.Y} click 1")
         Assert.True(SimulatedProgram.Until(Function() File.Exists(saved), 15))
+        ' The last click comes a second after the drop: it must land here, not on a later test's screen.
+        SimulatedProgram.Until(Function() pointer.HasExited, 15)
         SimulatedProgram.Close(manager)
     End Sub
 
