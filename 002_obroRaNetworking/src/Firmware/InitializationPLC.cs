@@ -195,9 +195,9 @@ namespace obroRa.Networking.Firmware
                         controller.p_enabled_latch[i] = controller.p_enabled(i);
                     }
 
-                    // LeGate types and k_None run without PID and with a 0.05 tolerance; every
+                    // LeGate types and SeGate run without PID and with a 0.05 tolerance; every
                     // other type is treated as hGate.
-                    if ((controller.p_Controller_Type == Controller.ControllerType.k_LeGate1) || (controller.p_Controller_Type == Controller.ControllerType.k_LeGate2) || (controller.p_Controller_Type == Controller.ControllerType.k_LeGate) || (controller.p_Controller_Type == Controller.ControllerType.k_None))
+                    if ((controller.p_Controller_Type == Controller.ControllerType.k_LeGate1) || (controller.p_Controller_Type == Controller.ControllerType.k_LeGate2) || (controller.p_Controller_Type == Controller.ControllerType.k_LeGate) || (controller.p_Controller_Type == Controller.ControllerType.k_SeGate))
                     {
                         controller.is_hGate = false;
                         controller.p_Controller_Needs_PID = false;
@@ -207,7 +207,7 @@ namespace obroRa.Networking.Firmware
                         {
                             var motorNum = i + 1;
 
-                            if (controller.p_Controller_Type == Controller.ControllerType.k_None)
+                            if (controller.p_Controller_Type == Controller.ControllerType.k_SeGate)
                             {
                                 // Per-motor value in P[6600+i], chosen by controller type and
                                 // motor; only motors below p_num_motors are set.

@@ -109,9 +109,9 @@ namespace obroRa.Networking.Firmware
                                     if( controller.is_hGate ) // preload_nuGate
                                     {
                                         // Stores the closed-minus-opened count span per millimetre
-                                        // of travel. For example, a 4000-count span over 8 mm
-                                        // gives 500.
-                                        controller.P[581 + iMotor] = 
+                                        // of travel (the calibrated open travel, as homing does).
+                                        // For example, a 4000-count span over 8 mm gives 500.
+                                        controller.P[Controller.ControllerVariable.open_travel + iMotor] = 
                                             (controller.p_nuGate_Closed_Cnts(iMotor) - controller.p_nuGate_Opened_Cnts(iMotor)) / controller.p_max_travel(iMotor);
                                         controller.Motor[MotorNum].CoordSf[6] = controller.p_cnts_per_mm(iMotor);
                                     }
@@ -146,7 +146,7 @@ namespace obroRa.Networking.Firmware
                                 // example, 50 mm/s at 1000 counts/mm gives 50.
                                 controller.Motor[MotorNum].MaxSpeed = controller.p_max_pgm_vel_Ix16
                                         * controller.p_cnts_per_mm(iMotor) / 1000;
-                                controller.Motor[MotorNum].SetPinLimitsIfNoTravel();
+                                controller.Motor[MotorNum].SetPinLimitsFromSetup();
                                 // On hGate the in-position band and following-error limits are set
                                 // to zero. Other types scale the operator's millimetre values to
                                 // counts.

@@ -913,7 +913,7 @@ namespace obroRa.Networking.Firmware
                                 case Controller.ControllerType.k_LeGate1:
                                 case Controller.ControllerType.k_LeGate2:
                                 case Controller.ControllerType.k_LeGate:
-                                case Controller.ControllerType.k_None:
+                                case Controller.ControllerType.k_SeGate:
                                     // LeGate-type controllers jog to the closed position only
                                     // after homing. hGate types drive the output to full instead.
                                     if (controller.Motor[MotorNum].HomeComplete)

@@ -129,11 +129,12 @@ namespace obroRa.Networking.Models {
         }
 
         /// <summary>
-        /// A motor the loaded setup did not hold was given no travel; once the HMI has set it up,
-        /// it gets the travel a loaded motor gets from its closed position.
+        /// A motor the loaded setup did not hold was given no travel, and a motor-driven pin's travel
+        /// follows its counts per mm (set by the initialization) and pin type; once the HMI has set
+        /// it up, it gets the travel a loaded motor gets from its closed position.
         /// </summary>
-        internal void SetPinLimitsIfNoTravel() {
-            if (_hard_closed == _full_back)
+        internal void SetPinLimitsFromSetup() {
+            if (_hard_closed == _full_back || !_controller.is_hGate)
                 SetPinLimits(false);
         }
 
@@ -326,7 +327,6 @@ namespace obroRa.Networking.Models {
                 else
                     newPos -= diff;
                 double resolution = controller.p_cnts_per_mm(_iMotor);
-                SetCurrent((newPos - ActPos) / resolution);
                 double closedMax = _hard_closed;
                 // A tapered pin already past the hard closed limit may bend further by
                 // PinBending×10 mm, e.g. 0.1×10×300 = 300 counts beyond its current position.
@@ -335,6 +335,8 @@ namespace obroRa.Networking.Models {
                 double clamped = 
                     Math.Min(Math.Max(newPos, _full_back), closedMax);
                 ActPos = clamped;
+                // The current follows the part of the command the pin could not follow (a stop).
+                SetCurrent((newPos - ActPos) / resolution);
             }
         }
 
