@@ -56,11 +56,12 @@ Public Class ucWizardhGateCalibration
     End Sub
 
     ''' <summary>
-    ''' Reload the calibration, drop pending user edits, commit, then wait one timer interval before
-    ''' moving to the next step.
+    ''' Reload the calibration and the closed positions the preload of tapered pins found, drop
+    ''' pending user edits, commit, then wait one timer interval before moving to the next step.
     ''' </summary>
     Private Sub StopHoming()
         Globals.Controller.ReadnuGateCalibration()
+        Globals.Controller.ReadClosePosForEnabledTaperedPin()
         CommittableVarBase.ResetPendingUserValues()
         CommittableVarBase.Commit()
         DelayTimer.Start()

@@ -213,7 +213,8 @@ End Class
 <Collection("Program")>
 Public Class PreloadTests
     ' A10: a pin set to tapered in the pin type popup shows preload; the preload wizard sends the value
-    ' with its homing request, and the value reaches the controller and the recipe.
+    ' with its homing request, and the value reaches the controller and the recipe; the calibration then
+    ' pushes the pin onto its seat, whose closed position the program reads back.
     <Fact>
     Public Sub A10_TaperedPinIsPreloadedOnAMotorDrivenController()
         Dim settings = obroRa.My.MySettings.Default, previous = settings.SimulatorRecipe
@@ -251,6 +252,14 @@ Public Class PreloadTests
             Assert.True(SimulatedProgram.Holds("p6961", 0.4), "controller " & SimulatedProgram.Read("p6961"))
             Dim recipe = IO.Path.Combine(Globals.sSoftwareSetupPath, "A10.xml")
             Assert.True(SimulatedProgram.Until(Function() IO.File.ReadAllText(recipe).Contains("<_pre_load PAddress=""p6961"">0.4<")))
+
+            c.SelectAllNozzles(True)
+            c.HmiChanged.PendingIoValue = 10
+            CommittableVarBase.Commit()
+            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p503") = 2), "homing")
+            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p609") = 0 AndAlso SimulatedProgram.Read("p503") <> 2, 60))
+            c.ReadClosePosForEnabledTaperedPin()
+            Assert.InRange(c._closed_pos(0).IoValue, 9.4F, 9.6F) ' the seat, 0.5 mm before 10 as the pin homes 0.5 mm in
         Finally
             SimulatedProgram.Stop()
             restart(previous)
