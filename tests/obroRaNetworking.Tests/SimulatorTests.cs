@@ -129,6 +129,17 @@ namespace obroRa.Networking.Tests
         }
 
         [Fact]
+        public void AnalogInputsOfTheRecipeReachTheController()
+        {
+            var path = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "AiRecipe.xml");
+            System.IO.File.WriteAllText(path, System.IO.File.ReadAllText("Setups/_DefaultSimulation.xml").Replace("</Setup>",
+                "<AnalogInputSetup><NewDataSet><AnalogInput><AiID>1</AiID><description>Cavity</description><type>1</type><span>20000</span><Offset>0</Offset></AnalogInput></NewDataSet></AnalogInputSetup></Setup>"));
+            Assert.True(_sim.Server.ReloadRecipe(path));
+            Assert.Equal("P148=1\r\nP244=20000", _sim.Ask("p148 p244"));   // input 1: type Pressure, span
+            Assert.Equal("Cavity", QVariables.ToAiDescription(_sim.Server.Controller.Q, QVariables.AiDescriptionIndex(0)));
+        }
+
+        [Fact]
         public void BadCommandGetsAnErrorReply()
         {
             Assert.IsType<NakPacket>(_sim.Transact("xyzzy"));
