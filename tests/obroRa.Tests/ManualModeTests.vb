@@ -260,6 +260,16 @@ Public Class PreloadTests
             Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p609") = 0 AndAlso SimulatedProgram.Read("p503") <> 2, 60))
             c.ReadClosePosForEnabledTaperedPin()
             Assert.InRange(c._closed_pos(0).IoValue, 9.4F, 9.6F) ' the seat, 0.5 mm before 10 as the pin homes 0.5 mm in
+
+            ' Once homed, the wizard's homing request preloads the selected pin again: from a closed position
+            ' set short of the seat, the pin is pushed back onto it.
+            c._closed_pos(0).PendingUserValue = 9.0F
+            CommittableVarBase.Commit()
+            Assert.True(SimulatedProgram.Holds("p6864", 9.0), "closed position set")
+            SimulatedProgram.Show(New ucWizPreLoadMessageBox()).PerformAction(New WizardForm.CompletedEventArgs(WizardForm.Action.NextStep))
+            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p503") = 2), "homing again")
+            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p609") = 0 AndAlso SimulatedProgram.Read("p503") <> 2, 60))
+            Assert.InRange(SimulatedProgram.Read("p6864"), 9.4, 9.6)
         Finally
             SimulatedProgram.Stop()
             restart(previous)

@@ -1196,8 +1196,10 @@ namespace obroRa.Networking.Firmware
                     //needs to be done once uses the current and coordinates to move very very slowly to set the desvel zero
                     //high speed is not allowed there.
                     controller.preload_use_selection = controller.p_HMI_New_Parameters;
-                    // Preload here is requested once for all motors. Unlike leGate, no motor is
-                    // re-selected, and there is no check of pin type.
+                    // Preload here is requested once for all motors: the selection taken at Start
+                    // is put back, as a homing request preloads only the selected pins.
+                    for (iMotor = 0; iMotor < controller.p_num_motors; iMotor++)
+                        controller.p_selected_Value(iMotor, local_Selected[iMotor]);
                     controller.p_HMI_New_Parameters = Models.Controller.HmiNewParameters.k_Apply_Pre_Load;
                     return (int)TickSteps.seGateTaperPreloadWait;
 
