@@ -2,7 +2,8 @@ Imports RALBETO.Framework.Core.UI
 
 ''' <summary>
 ''' Waits while the controller applies the preload: Next is enabled once the controller has taken
-''' the command (HmiChanged back to 0); motors whose preload failed are listed.
+''' the command (HmiChanged back to 0); the closed positions the preload found are read back, and
+''' motors whose preload failed are listed.
 ''' </summary>
 Public Class ucWizPreLoadWait
     Inherits WizardForm.WizardStepControl
@@ -43,6 +44,7 @@ Public Class ucWizPreLoadWait
         If Globals.Controller.HmiChanged.PendingIoValue <> 0 Then Return
 
         RemoveHandler PMAC.PollCompleted, AddressOf OnPollCompleted
+        Globals.Controller.ReadClosePosForEnabledTaperedPin()
         Dim lines As New List(Of String)
         For i = 0 To Globals.giNumMotorsMinusOne
             Select Case CType(Globals.Controller._preload_status(i).IoValue, PMAC_Commands.PreLoad_Status)
