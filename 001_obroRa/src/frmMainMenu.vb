@@ -125,7 +125,7 @@ Public Class frmMainMenu
         flpMenu.Controls.Clear()
 
         ' The wizard tile is added first so it leads the row, and only for the Setup group.
-        If Globals.gActiveUserGroup = CoreEnum.UserTypeEnum.Setup Then
+        If Globals.gActiveUserGroup = CoreEnum.UserTypeEnum.Setup AndAlso Not _optSetupWizardMode.IsDisposed Then
             flpMenu.Controls.Add(_optSetupWizardMode)
             _optSetupWizardMode.Localize()
             AddHandler _optSetupWizardMode.Click, AddressOf Wizard_Click
