@@ -19,10 +19,10 @@ Public Class PolledData
     End Sub
 
     Public Sub Copy(ByVal src As PolledData)
-        ' Pins typed as closed are stored as distance from their closed position: closed 10, read
-        ' 3 gives 7. Other pins copy unchanged. Each source index also indexes the controller's
-        ' pin tables.
-        ArrayCopy(PinPositionMm, src.PinPositionMm.Select(Function(val As Double, idx As Integer) If(Controller._PinType(idx).PendingUserValue = PMAC_Commands.PinType.k_Tapered, Controller._closed_pos(idx).PendingUserValue - val, val)).ToArray())
+        ' Pins of type 3 are stored as their closed position minus the reading, as the gathered data
+        ' stores them: closed 10, read 3 gives 7. Other pins copy unchanged. Each source index also
+        ' indexes the controller's pin tables.
+        ArrayCopy(PinPositionMm, src.PinPositionMm.Select(Function(val As Double, idx As Integer) If(Controller._PinType(idx).PendingUserValue = PMAC_Commands.PinType.k_Thermal, Controller._closed_pos(idx).PendingUserValue - val, val)).ToArray())
         ArrayCopy(ExtraAIs, src.ExtraAIs)
         ArrayCopy(XaiIDs, src.XaiIDs)
         ArrayCopy(Current, src.Current)

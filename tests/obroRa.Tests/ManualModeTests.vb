@@ -212,21 +212,26 @@ End Class
 ''' <summary>A10's preload on a motor-driven controller: the simulator is started again on a SeGate setup (README).</summary>
 <Collection("Program")>
 Public Class PreloadTests
+    ''' <summary>Writes the SeGate setup A10.xml; restart then starts the simulator again on a setup.</summary>
+    Private Shared Function SeGate() As Action(Of String)
+        IO.File.WriteAllText(IO.Path.Combine(Globals.sSoftwareSetupPath, "A10.xml"),
+                             IO.File.ReadAllText(IO.Path.Combine("Setups", "_DefaultSimulation.xml")).Replace("ControllerType=""2""", "ControllerType=""0"""))
+        Return Sub(name As String)
+                   obroRa.My.MySettings.Default.SimulatorRecipe = name
+                   Assert.True(SimulatedProgram.Reload(Sub()
+                                                           ConnectionMgr.Current.Disconnect()
+                                                           ConnectionMgr.Current.StartConnection(name, False)
+                                                       End Sub))
+               End Sub
+    End Function
+
     ' A10: a pin set to tapered in the pin type popup shows preload; the preload wizard sends the value
     ' with its homing request, and the value reaches the controller and the recipe; the calibration then
     ' pushes the pin onto its seat, whose closed position the program reads back.
     <Fact>
     Public Sub A10_TaperedPinIsPreloadedOnAMotorDrivenController()
         Dim settings = obroRa.My.MySettings.Default, previous = settings.SimulatorRecipe
-        IO.File.WriteAllText(IO.Path.Combine(Globals.sSoftwareSetupPath, "A10.xml"),
-                             IO.File.ReadAllText(IO.Path.Combine("Setups", "_DefaultSimulation.xml")).Replace("ControllerType=""2""", "ControllerType=""0"""))
-        Dim restart = Sub(name As String)
-                          settings.SimulatorRecipe = name
-                          Assert.True(SimulatedProgram.Reload(Sub()
-                                                                  ConnectionMgr.Current.Disconnect()
-                                                                  ConnectionMgr.Current.StartConnection(name, False)
-                                                              End Sub))
-                      End Sub
+        Dim restart = SeGate()
         SimulatedProgram.Start()
         Try
             restart("A10")
@@ -270,6 +275,40 @@ Public Class PreloadTests
             Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p503") = 2), "homing again")
             Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p609") = 0 AndAlso SimulatedProgram.Read("p503") <> 2, 60))
             Assert.InRange(SimulatedProgram.Read("p6864"), 9.4, 9.6)
+        Finally
+            SimulatedProgram.Stop()
+            restart(previous)
+        End Try
+    End Sub
+
+    ' A6: once homed, the map reads a tapered pin from its seat as it reads a straight pin: 0 closed, minus its stroke open.
+    <Fact>
+    Public Sub A6_TaperedPinReadsFromItsSeatInTheMap()
+        Dim previous = obroRa.My.MySettings.Default.SimulatorRecipe
+        Dim restart = SeGate()
+        SimulatedProgram.Start()
+        Try
+            restart("A10")
+            Dim c = Globals.Controller
+            Dim popup = SimulatedProgram.Show(New ucSetPinType())
+            Dim types = popup.Controls.OfType(Of ucSetZoneTypeAssignmentsHelper)().Single()
+            SimulatedProgram.Part(Of Button)(types, "btnSelectAllPins").PerformClick()
+            SimulatedProgram.Part(Of RadioButton)(types, "opt2").Checked = True
+            SimulatedProgram.Part(Of Button)(types, "btnApply").PerformClick()
+            SimulatedProgram.Close(popup)
+            c.SelectAllNozzles(True)
+            c.HmiChanged.PendingIoValue = 10
+            CommittableVarBase.Commit()
+            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p503") = 2), "homing")
+            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p609") = 0 AndAlso SimulatedProgram.Read("p503") <> 2, 60))
+            c.ReadClosePosForEnabledTaperedPin()
+            Assert.InRange(c._closed_pos(0).IoValue, 9.4F, 9.6F)
+            Dim pin = Function() Globals._pmac.PinPositionsMmFromClosed(0)
+
+            Assert.True(SimulatedProgram.Until(Function() Math.Abs(pin()) < 0.1), "closed " & pin())
+            c.OpenGate()
+            CommittableVarBase.Commit()
+            Assert.True(SimulatedProgram.Until(Function() Math.Abs(pin() + c._stroke(0).IoValue) < 0.1), "open " & pin())
         Finally
             SimulatedProgram.Stop()
             restart(previous)
