@@ -236,4 +236,12 @@ Public Partial Class KeyPadForm
         RaiseEvent KeyPadOpened(_numericInput)
     End Sub
 
+    Protected Overrides Sub OnShown(e As EventArgs)
+        MyBase.OnShown(e)
+        ' Mono raises no Activated where no window manager activates the form, so the text is
+        ' focused and selected on every show as well.
+        UcKeyPad1.txtDisplay.Focus()
+        UcKeyPad1.txtDisplay.SelectAll()
+    End Sub
+
 End Class
