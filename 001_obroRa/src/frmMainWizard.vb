@@ -239,6 +239,8 @@ Public Class frmMainWizard
         If (Globals.Controller.Capabilities.SupportsAnalogInput(ValueSelector.PendingValue)) Then
 
             selectAi = New WizardForm.WizardStep(Of ucWizAIConfig)
+            ' The motor block's branch list moves to the AI steps, as the pin-type step takes it above.
+            pinLoc.NextSteps = Nothing
             pinLoc.NextStep = selectAi
             If IsNothing(selectPinType) And IsNothing(SetScrewSpeed) Then
                 selectAi.NextSteps = {selectExtInj, savePreCalRecipe}

@@ -482,4 +482,33 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub A34_SystemSetupWizardLinksItsStepsOnAMotorDrivenController()
+        ' The simulator started again on a SeGate setup (README), which senses no current.
+        Dim settings = obroRa.My.MySettings.Default, previous = settings.SimulatorRecipe
+        File.WriteAllText(Path.Combine(Globals.sSoftwareSetupPath, "A34SeGate.xml"),
+                          File.ReadAllText(Path.Combine("Setups", "_DefaultSimulation.xml")).Replace("ControllerType=""2""", "ControllerType=""0"""))
+        Dim restart = Sub(name As String)
+                          settings.SimulatorRecipe = name
+                          Assert.True(SimulatedProgram.Reload(Sub()
+                                                                  ConnectionMgr.Current.Disconnect()
+                                                                  ConnectionMgr.Current.StartConnection(name, False)
+                                                              End Sub))
+                      End Sub
+        Dim wizard As frmMainWizard = Nothing
+        Try
+            restart("A34SeGate")
+            Assert.Equal(ControllerCapabilities.ActuatorType.Motor, Globals.Controller.Capabilities.SupportedActuatorType(ValueSelector.LiveValue))
+            SimulatedProgram.ClearMessages()
+            wizard = New frmMainWizard
+            wizard.Show()
+            Application.DoEvents()
+            Assert.Empty(SimulatedProgram.Messages)
+        Finally
+            If wizard IsNot Nothing Then wizard.Close()
+            restart(previous)
+            File.Delete(Path.Combine(Globals.sSoftwareSetupPath, "A34SeGate.xml"))
+        End Try
+    End Sub
+
 End Class
