@@ -86,6 +86,13 @@ Public Class ErrorViewerActiveErrors
         End If
     End Sub
 
+    Private Sub ErrorViewerActiveErrors_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        ' A viewer on a form of its own is disposed with the form and keeps its Parent, so it
+        ' stops polling and unsubscribes here too.
+        _alarmsCts?.Cancel()
+        RemoveHandler _alarmManager.AlarmsChanged, AddressOf _AlarmsChangedHandler
+    End Sub
+
     Private Sub _AlarmsChangedHandler(sender As Object, e As EventArgs)
         ' The event may arrive off the UI thread, also while the control is still being created
         ' (InvokeRequired False there), and Visible and the alarm list are read on the UI thread.

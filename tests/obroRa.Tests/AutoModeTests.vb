@@ -165,4 +165,32 @@ Public Class AutoModeTests
             Assert.True(WaitFor(Function() Not alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
         End Using
     End Sub
+
+    ' A16: Clear errors after a viewer opened from the main menu's error bar was closed: the closed
+    ' viewer no longer reacts to the alarms, and the open one's list is cleared.
+    <Fact>
+    Public Sub A16_ClearErrorsAfterAClosedViewer()
+        Dim alarms = HardwareAlarmManager.Current
+        Using menu As New Form With {.StartPosition = FormStartPosition.Manual}, bar As New ucStatusBar()
+            menu.Controls.Add(bar)
+            menu.Show()
+            AddHandler bar.ErrorBarClicked, Sub(s, e) e.FullScreen = True ' as the main menu does
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(SimulatedProgram.Part(Of Control)(bar, "lblMessage"), {EventArgs.Empty})
+            Application.DoEvents()
+            SimulatedProgram.Part(Of Button)(menu.OwnedForms.Single().Controls.OfType(Of ErrorViewerActiveErrors).Single(), "CloseButton").PerformClick()
+            Application.DoEvents()
+
+            ConnectionMgr.Current.DeviceServer.SendCommand("p18=2", 1000)
+            Assert.True(WaitFor(Function() alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
+            Dim viewer As New ErrorViewerActiveErrors With {.AllowClear = True}
+            menu.Controls.Add(viewer)
+            Dim list = SimulatedProgram.Part(Of ErrorViewerErrors)(viewer, "ErrorViewer")
+            Assert.True(WaitFor(Function() list.Items.Any(), 5))
+            SimulatedProgram.Part(Of Button)(viewer, "ClearErrorsButton").PerformClick()
+            Assert.Empty(list.Items)
+
+            ConnectionMgr.Current.DeviceServer.SendCommand("p18=0", 1000)
+            Assert.True(WaitFor(Function() Not alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
+        End Using
+    End Sub
 End Class
