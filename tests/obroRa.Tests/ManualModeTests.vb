@@ -225,6 +225,28 @@ Public Class PreloadTests
                End Sub
     End Function
 
+    ''' <summary>Sets every pin to tapered through the pin type popup.</summary>
+    Private Shared Sub SetAllPinsTapered()
+        Dim popup = SimulatedProgram.Show(New ucSetPinType())
+        Dim types = popup.Controls.OfType(Of ucSetZoneTypeAssignmentsHelper)().Single()
+        SimulatedProgram.Part(Of Button)(types, "btnSelectAllPins").PerformClick()
+        SimulatedProgram.Part(Of RadioButton)(types, "opt2").Checked = True
+        SimulatedProgram.Part(Of Button)(types, "btnApply").PerformClick()
+        SimulatedProgram.Close(popup)
+    End Sub
+
+    ''' <summary>Homes every pin; each tapered pin is pushed onto its seat, whose closed position is read back.</summary>
+    Private Shared Sub HomeAllPinsOntoTheSeat()
+        Dim c = Globals.Controller
+        c.SelectAllNozzles(True)
+        c.HmiChanged.PendingIoValue = 10
+        CommittableVarBase.Commit()
+        Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p503") = 2), "homing")
+        Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p609") = 0 AndAlso SimulatedProgram.Read("p503") <> 2, 60))
+        c.ReadClosePosForEnabledTaperedPin()
+        Assert.InRange(c._closed_pos(0).IoValue, 9.4F, 9.6F) ' the seat, 0.5 mm before 10 as the pin homes 0.5 mm in
+    End Sub
+
     ' A10: a pin set to tapered in the pin type popup shows preload; the preload wizard sends the value
     ' with its homing request, and the value reaches the controller and the recipe; the calibration then
     ' pushes the pin onto its seat, whose closed position the program reads back.
@@ -238,12 +260,7 @@ Public Class PreloadTests
             Dim c = Globals.Controller
             Assert.Equal(ControllerCapabilities.ActuatorType.Motor, c.Capabilities.SupportedActuatorType(ValueSelector.LiveValue))
 
-            Dim popup = SimulatedProgram.Show(New ucSetPinType())
-            Dim types = popup.Controls.OfType(Of ucSetZoneTypeAssignmentsHelper)().Single()
-            SimulatedProgram.Part(Of Button)(types, "btnSelectAllPins").PerformClick()
-            SimulatedProgram.Part(Of RadioButton)(types, "opt2").Checked = True
-            SimulatedProgram.Part(Of Button)(types, "btnApply").PerformClick()
-            SimulatedProgram.Close(popup)
+            SetAllPinsTapered()
             Assert.True(SimulatedProgram.Holds("p1157", PMAC_Commands.PinType.k_Tapered), "pin type")
             Dim row = SimulatedProgram.Show(New ucCloseAndStrokeValue(0))
             Assert.True(SimulatedProgram.Part(Of Control)(row, "stdPreLoad").Visible, "preload shown")
@@ -258,13 +275,7 @@ Public Class PreloadTests
             Dim recipe = IO.Path.Combine(Globals.sSoftwareSetupPath, "A10.xml")
             Assert.True(SimulatedProgram.Until(Function() IO.File.ReadAllText(recipe).Contains("<_pre_load PAddress=""p6961"">0.4<")))
 
-            c.SelectAllNozzles(True)
-            c.HmiChanged.PendingIoValue = 10
-            CommittableVarBase.Commit()
-            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p503") = 2), "homing")
-            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p609") = 0 AndAlso SimulatedProgram.Read("p503") <> 2, 60))
-            c.ReadClosePosForEnabledTaperedPin()
-            Assert.InRange(c._closed_pos(0).IoValue, 9.4F, 9.6F) ' the seat, 0.5 mm before 10 as the pin homes 0.5 mm in
+            HomeAllPinsOntoTheSeat()
 
             ' Once homed, the wizard's homing request preloads the selected pin again: from a closed position
             ' set short of the seat, the pin is pushed back onto it.
@@ -290,19 +301,8 @@ Public Class PreloadTests
         Try
             restart("A10")
             Dim c = Globals.Controller
-            Dim popup = SimulatedProgram.Show(New ucSetPinType())
-            Dim types = popup.Controls.OfType(Of ucSetZoneTypeAssignmentsHelper)().Single()
-            SimulatedProgram.Part(Of Button)(types, "btnSelectAllPins").PerformClick()
-            SimulatedProgram.Part(Of RadioButton)(types, "opt2").Checked = True
-            SimulatedProgram.Part(Of Button)(types, "btnApply").PerformClick()
-            SimulatedProgram.Close(popup)
-            c.SelectAllNozzles(True)
-            c.HmiChanged.PendingIoValue = 10
-            CommittableVarBase.Commit()
-            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p503") = 2), "homing")
-            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p609") = 0 AndAlso SimulatedProgram.Read("p503") <> 2, 60))
-            c.ReadClosePosForEnabledTaperedPin()
-            Assert.InRange(c._closed_pos(0).IoValue, 9.4F, 9.6F)
+            SetAllPinsTapered()
+            HomeAllPinsOntoTheSeat()
             Dim pin = Function() Globals._pmac.PinPositionsMmFromClosed(0)
 
             Assert.True(SimulatedProgram.Until(Function() Math.Abs(pin()) < 0.1), "closed " & pin())
