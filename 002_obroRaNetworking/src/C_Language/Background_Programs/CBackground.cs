@@ -85,7 +85,7 @@ namespace obroRa.Networking.C_Language.Background_Programs
         }
 
         /// <summary>
-        /// Waits at most 500 ms for the thread; if it has not exited by then the references are
+        /// Waits at most 500 ms for the thread; if it has not exited by then the thread reference is
         /// dropped anyway and the thread keeps running until it next checks the exit event.
         /// </summary>
         public void Stop()
@@ -96,11 +96,11 @@ namespace obroRa.Networking.C_Language.Background_Programs
                 this._exitEvent.Set();
 
                 // Wait for the thread to close.
-                this._thread.Join(500);
+                bool exited = this._thread.Join(500);
 
-                // Clear references to even t and thread for garbage collection.
+                // Clear the thread reference, and the event once the thread has exited.
                 this._thread = null;
-                this._exitEvent = null;
+                if (exited) this._exitEvent = null;
             }
         }
 
