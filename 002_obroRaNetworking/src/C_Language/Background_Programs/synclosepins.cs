@@ -27,6 +27,8 @@ namespace obroRa.Networking.C_Language.Background_Programs
         /// </summary>
         private long _enable_flags;
 
+        private readonly object _bitFieldLock = new object();
+
         public synclosepins(Controller controller) : base("synclosepins", controller) { }
 
         protected override void Emulate()
@@ -255,6 +257,8 @@ namespace obroRa.Networking.C_Language.Background_Programs
 
                             this.theController.areMotorsAffected = false;
 
+                            if (this.theController.InjectionActive[0] == 1) closepins_all_was_selected = true;
+
                             for (int iMotor = 0; iMotor < this.theController.p_num_motors; iMotor++)
                             {
                                 // for all motors to do
@@ -331,24 +335,24 @@ namespace obroRa.Networking.C_Language.Background_Programs
                 // Do we have trouble?
                 if (this.CHECK_IF_PROCESSING_STEPS_ACTIVE(iMotor) && !isPinClosed)
                 {
-                    this.theController.p_bf_ss_notdone_error = BitField.SetTo(this.theController.p_bf_ss_notdone_error, iMotor, true);
+                    lock (this._bitFieldLock) { this.theController.p_bf_ss_notdone_error = BitField.SetTo(this.theController.p_bf_ss_notdone_error, iMotor, true); }
 
                     // PLC numbers are offset by 8 from the motor index, e.g. motor index 0 uses
                     // plc8.
                     this.svg_command(iMotor, string.Format("disable plc{0}", 8 + iMotor));
 
-                    this.theController.p_bf_enable_motor_control = BitField.SetTo(this.theController.p_bf_enable_motor_control, iMotor, false);
+                    lock (this._bitFieldLock) { this.theController.p_bf_enable_motor_control = BitField.SetTo(this.theController.p_bf_enable_motor_control, iMotor, false); }
 
-                    this.theController.p_bf_pin_opened_error = BitField.SetTo(this.theController.p_bf_pin_opened_error, iMotor, true);
+                    lock (this._bitFieldLock) { this.theController.p_bf_pin_opened_error = BitField.SetTo(this.theController.p_bf_pin_opened_error, iMotor, true); }
 
                     // Open Pin Error!
                     this.theController.P[73 + iMotor]++;
 
                     bool abortSuccess = this.Abort_motion(iMotor);
 
-                    // Leaves the worker loop for good if the abort command reports this motor
-                    // should not run; the thread then ends and later triggers do nothing.
-                    if (!abortSuccess)
+                    // Leaves the worker loop for good only when the enable snapshot signals abort;
+                    // the thread then ends and later triggers do nothing.
+                    if (!abortSuccess && this._enable_flags == -1)
                         break;
 
                     this.theController.p_synclosepins_status_arr[iMotor] = 10;
@@ -357,7 +361,7 @@ namespace obroRa.Networking.C_Language.Background_Programs
                 }
                 else
                 {
-                    this.theController.p_bf_ss_notdone_error = BitField.SetTo(this.theController.p_bf_ss_notdone_error, iMotor, false);
+                    lock (this._bitFieldLock) { this.theController.p_bf_ss_notdone_error = BitField.SetTo(this.theController.p_bf_ss_notdone_error, iMotor, false); }
 
                     // PINS okay
                     this.theController.p_synclosepins_status_arr[iMotor] = 999;
@@ -386,7 +390,7 @@ namespace obroRa.Networking.C_Language.Background_Programs
                     this.svg_command(iMotor, string.Format("enable plc{0}", iMotor + 8));
 
                     // Sendevent: closepins_cycled
-                    this.theController.p_bf_enable_motor_control = BitField.SetTo(this.theController.p_bf_enable_motor_control, iMotor, true);
+                    lock (this._bitFieldLock) { this.theController.p_bf_enable_motor_control = BitField.SetTo(this.theController.p_bf_enable_motor_control, iMotor, true); }
 
                     this.theController.p_synclosepins_status_arr[iMotor] = 12; //done
                 }
