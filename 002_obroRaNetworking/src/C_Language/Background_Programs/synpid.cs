@@ -455,8 +455,7 @@ namespace obroRa.Networking.C_Language.Background_Programs
             if (IsHGate())
             {
                 // nuGate uses the position value from the drive
-                pRtInputs.curPosition = (Int16)(
-                    this.GetEcatInt16(this.theController.ECAT[0].IO[base_ai + ai + 8].Data) / this.theController.p_cnts_per_mm(zone));
+                pRtInputs.curPosition = this.GetEcatInt16(this.theController.ECAT[0].IO[base_ai + ai + 8].Data);
 
                 pRtInputs.canControl = true;
             } 
@@ -693,7 +692,7 @@ namespace obroRa.Networking.C_Language.Background_Programs
 
             this.theController.P[1] += 10000;
             // The profile has run past its last point.
-            if (pProfScratch.si > 15 /* PROF_STEPS */)
+            if (pProfScratch.si >= 15 /* PROF_STEPS */)
             { // 1
                 this.theController.P[1] *= -1;
                 this.DeclareProfileComplete(zone);
@@ -741,16 +740,15 @@ namespace obroRa.Networking.C_Language.Background_Programs
                 this.theController.P[1] -= 100000;
             }
             
-            // The Int16 cast wraps outputs beyond its range before OutputControlVariable applies
-            // its limits.
-            Int16 controlVariable = (Int16)this.regulate(zone, pZone.RegulatorDef, input, pZone.RegulatorScratch);
+            // The output is passed unnarrowed so OutputControlVariable applies its limits.
+            double controlVariable = this.regulate(zone, pZone.RegulatorDef, input, pZone.RegulatorScratch);
 
             this.theController.P[1] += 1;
             this.OutputControlVariable(zone, controlVariable);
 
             // Writes the profile pressure back over the zone's input for display; this uses the
-            // zone index, not the mapped index used for reading.
-            this.theController.ECAT[0].IO[(int)this.theController.p_a_xai + zone].Data = profilePressure;
+            // same mapped index used for reading.
+            this.theController.ECAT[0].IO[(int)this.theController.p_a_xai + this.GetZoneIndexForAiAndPosition(zone)].Data = profilePressure;
 
             this.theController.P[1] += 1;
             this.LastActPos[zone] = this.theController.Motor[zone + 1].ActPos;
