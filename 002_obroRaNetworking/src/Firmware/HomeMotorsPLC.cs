@@ -1230,7 +1230,7 @@ namespace obroRa.Networking.Firmware
                     {
                         // Selected motors that failed while enabled get their coordinates
                         // undefined, zero set at the current spot, and are killed. Selected motors
-                        // that succeeded skip straight ahead without the selection restore below.
+                        // that succeeded get their selection back and skip straight ahead.
                         if (controller.p_calibration_status(iMotor) != Models.Controller.CalibrationStatus.k_cal_status_OK && controller.p_enabled(iMotor))
                         {
                             controller.Cmd(string.Format("&{0} undefine", MotorNum));
@@ -1239,6 +1239,7 @@ namespace obroRa.Networking.Firmware
                         }
                         else
                         {
+                            controller.p_selected_Value(iMotor, local_Selected[iMotor]);
                             return (int)TickSteps.CleanupLoopIter;
                         }
                     }
