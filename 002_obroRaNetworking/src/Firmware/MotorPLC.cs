@@ -96,11 +96,11 @@ namespace obroRa.Networking.Firmware
         private double p_fe_recovery_notok_counter { get { return _controller.P[7744 + iMotor]; } set { _controller.P[7744 + iMotor] = value; } }
         private double p_fe_recovery_ok_counter { get { return _controller.P[7720 + iMotor]; } set { _controller.P[7720 + iMotor] = value; } }
         /// <summary>
-        /// Boost and boost delay are indexed from step_index, so they follow the current
-        /// p_ss_ith_step directly rather than ZoneStepIndex.
+        /// Boost and boost delay are indexed from p_ss_ith_step, so they follow the current
+        /// step number directly rather than ZoneStepIndex.
         /// </summary>
-        private double p_ss_boost { get { return _controller.P[4602 + (iMotor * 8) + step_index]; } }
-        private double p_ss_boost_delay { get { return _controller.P[4794 + (iMotor * 8) + step_index]; } }
+        private double p_ss_boost { get { return _controller.P[4602 + (iMotor * 8) + p_ss_ith_step]; } }
+        private double p_ss_boost_delay { get { return _controller.P[4794 + (iMotor * 8) + p_ss_ith_step]; } }
         
         private Controller.InjectionAssignment p_injection_number { get { return _controller.p_injection_number(iMotor); } }
         
@@ -671,7 +671,7 @@ namespace obroRa.Networking.Firmware
                             {
                                 controller.Motor[MotorNum].JogSpeed = controller.p_max_pgm_vel_Ix16 * controller.p_cnts_per_mm(iMotor) / 1000.0;
                                 controller.Motor[MotorNum].ProgJogPos = controller.p_closed_pos(iMotor) * controller.p_cnts_per_mm(iMotor);
-                                controller.Motor[MotorNum].JogSpeed = controller.p_open_close_speed;
+                                controller.Motor[MotorNum].JogSpeed = controller.p_open_close_speed * controller.p_cnts_per_mm(iMotor) / 1000.0;
                                 Jog("=*");
                             }
                             return (int)TickSteps.WaitForSynPIDNoMotion;
