@@ -83,9 +83,9 @@ namespace obroRa.Networking.Models
 
                     double pressureSpan = controller.p_xio_pspan(_aiIndex);
 
-                    // The scaled pressure is clamped to 0..span before the offset is added, then
+                    // The scaled pressure is clamped to 0..15000 before the offset is added, then
                     // truncated to short.
-                    Value = (short)(Math.Max(0, Math.Min(p * 15000.0 / pressureSpan, pressureSpan)) + controller.p_xio_offset(_aiIndex));
+                    Value = (short)(Math.Max(0, Math.Min(p * 15000.0 / pressureSpan, 15000.0)) + controller.p_xio_offset(_aiIndex));
                     return Value;
                 default:
                     throw new NotImplementedException(string.Format("XioType {0} is not supported", controller.p_xio_type(_aiIndex)));
