@@ -152,7 +152,7 @@ namespace obroRa.Networking.Models
                 double ss = _controller.P[_controller.ZoneStepIndex[idxAxis] + 6]; // ss is a scalar 6 parameters into the Zone Step Table
                 double pos = _controller.p_move_to_pos[idxAxis];
                 // A nonzero soft stop splits the move into two segments. Example: current 100,
-                // target 20, ss 5 gives 100 to 95 at feedRate, then 95 to 20 at ssFeedRate. From 0
+                // target 20, ss 5 gives 100 to 25 at feedRate, then 25 to 20 at ssFeedRate. From 0
                 // to 50 it gives 45 at feedRate, then 50 at ssFeedRate.
                 if (ss != 0)
                 {
@@ -161,7 +161,7 @@ namespace obroRa.Networking.Models
                     _feedrates.Enqueue(ssFeedRate);
                     // Read once at program start. The split point is not recomputed while moving.
                     double currentPos = AxisValue;
-                    _positionsMm.Enqueue(currentPos > pos ? currentPos - ss : pos - ss);
+                    _positionsMm.Enqueue(currentPos > pos ? pos + ss : pos - ss);
                 }
                 _positionsMm.Enqueue(pos);
 
