@@ -177,7 +177,7 @@ namespace obroRa.Networking.Models
                 int nAos = 2 * controller.p_a_ao;
                 if (nAos > i)
                 {
-                    i -= nAos;
+                    // Below the boundary the input index is used as is.
                 }
                 else
                 {
