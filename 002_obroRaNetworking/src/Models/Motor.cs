@@ -277,13 +277,15 @@ namespace obroRa.Networking.Models {
         internal void Out(double percent) {
             if (percent > 100) percent = 100;
             else if (percent < -100) percent = -100;
-            _moves.Clear();
-            // The percent is clamped to ±100 and becomes an offset in counts, e.g. 50% of MaxDac
-            // 15000 with multiplier 1 moves 7500 counts from the current position. Any queued
-            // moves are dropped.
-            Move m = new Move(this, ActPos + SimulatorOutMultiplier * MaxDac * percent / 100, MaxSpeed);
-            _moves.Enqueue(m);
-            ClosedLoop = false;
+            lock (_lock) {
+                _moves.Clear();
+                // The percent is clamped to ±100 and becomes an offset in counts, e.g. 50% of MaxDac
+                // 15000 with multiplier 1 moves 7500 counts from the current position. Any queued
+                // moves are dropped.
+                Move m = new Move(this, ActPos + SimulatorOutMultiplier * MaxDac * percent / 100, MaxSpeed);
+                _moves.Enqueue(m);
+                ClosedLoop = false;
+            }
         }
 
         internal void Tick(Controller controller) {
