@@ -28,7 +28,7 @@ namespace obroRa.Networking.Models
 
             protected override void WriteAttributes(XmlElement element)
             {
-                AppendAttribute(element, _attributeMagnitude, Magnitude.ToString());
+                AppendAttribute(element, _attributeMagnitude, Magnitude.ToString(GpAscii.English));
             }
 
             protected override bool Compare(object obj)
@@ -57,11 +57,10 @@ namespace obroRa.Networking.Models
             }
 
             /// <summary>
-            /// Uses only the milliseconds part of the elapsed time, so the input stays between 0
-            /// and 0.999 seconds. IEEERemainder rounds to nearest, so the result lies within half a
-            /// period of zero and can be negative.
+            /// Uses the total elapsed time, reduced modulo the period and divided by it, so the
+            /// result lies between 0 and just under 1.
             /// </summary>
-            protected double FractionOfCycle => (Math.IEEERemainder((DateTime.Now - _start).Milliseconds / 1000.0, _period));
+            protected double FractionOfCycle => (((DateTime.Now - _start).TotalSeconds % _period) / _period);
 
             protected override bool Compare(object obj)
             {
@@ -74,7 +73,7 @@ namespace obroRa.Networking.Models
             protected override void WriteAttributes(XmlElement element)
             {
                 base.WriteAttributes(element);
-                AppendAttribute(element, _attributePeriod, _period.ToString());
+                AppendAttribute(element, _attributePeriod, _period.ToString(GpAscii.English));
             }
         }
 
@@ -135,8 +134,8 @@ namespace obroRa.Networking.Models
             protected override bool Compare(object obj)
             {
                 var other = (RandomNoise)obj;
-                // Only the seed is compared, not the magnitude.
-                return _seed == other._seed;
+                // Both the seed and the magnitude are compared.
+                return _seed == other._seed && base.Compare(obj);
             }
 
             public override double Sample => ((_rng.NextDouble() - 0.5) * 2.0) * Magnitude;
@@ -236,17 +235,16 @@ namespace obroRa.Networking.Models
                 case NoiseType.None:
                     return (new NullNoise());
                 case NoiseType.DownRamp:
-                    // The parent element is passed, not the noise element, so attributes are read
-                    // from the parent.
-                    return (new DownRampNoise(parentElement, defaultNoise));
+                    // The noise element is passed, so attributes are read from it.
+                    return (new DownRampNoise(noiseElement, defaultNoise));
                 case NoiseType.Random:
-                    return (new RandomNoise(parentElement, defaultNoise));
+                    return (new RandomNoise(noiseElement, defaultNoise));
                 case NoiseType.Sawtooth:
-                    return (new SawtoothNoise(parentElement, defaultNoise));
+                    return (new SawtoothNoise(noiseElement, defaultNoise));
                 case NoiseType.Sinusoidal:
-                    return (new SinusoidalNoise(parentElement, defaultNoise));
+                    return (new SinusoidalNoise(noiseElement, defaultNoise));
                 case NoiseType.UpRamp:
-                    return (new UpRampNoise(parentElement, defaultNoise));
+                    return (new UpRampNoise(noiseElement, defaultNoise));
             }
             Logger.WriteLine($"Unimplemented noise type {type}", true);
             if (defaultNoise != null)
@@ -280,9 +278,9 @@ namespace obroRa.Networking.Models
             XmlElement noiseElement = parent.OwnerDocument.CreateElement(GetClassElementName(noiseClass));
             parent.AppendChild(noiseElement);
 
-            // Only the type is written here; WriteAttributes is never called, so magnitude, period
-            // and seed are not saved.
+            // The type is written first, then WriteAttributes saves magnitude, period and seed.
             AppendAttribute(noiseElement, _attributeType, Type.ToString());
+            WriteAttributes(noiseElement);
         }
 
         protected void AppendAttribute(XmlElement elem, string attrName, string attrValue)
