@@ -36,9 +36,10 @@ namespace obroRa.Networking.Models
 
             public SetupContext(XmlElement root) 
             {
-                // An absent attribute yields an empty separator string, which the number parser
-                // then uses as given.
-                Formatter.NumberDecimalSeparator = root.GetAttribute("DecimalSeparator");
+                // An absent decimal separator keeps the default one; an absent group separator
+                // yields an empty string, which the number parser then uses as given.
+                string decimalSeparator = root.GetAttribute("DecimalSeparator");
+                if (decimalSeparator.Length > 0) Formatter.NumberDecimalSeparator = decimalSeparator;
                 Formatter.NumberGroupSeparator = root.GetAttribute("GroupSeparator");
                 Formatter.CurrencyDecimalSeparator = Formatter.NumberDecimalSeparator;
                 Formatter.CurrencyGroupSeparator = Formatter.NumberGroupSeparator;
