@@ -181,7 +181,7 @@ namespace obroRa.Networking
             // The simulation runs until a stop request; Imm is stopped even when RunLogic was
             // false.
             KillEvent.WaitOne();
-            Imm.Stop();
+            Imm?.Stop(); // a failed reload has already stopped and cleared it
         }
 
         protected override void OnStateChanged(EventArgs e)
