@@ -82,11 +82,11 @@ namespace RALBETO.Framework.Networking
         /// <returns>True if the client was successfully connected, or false if there was a connect exception.</returns>
         public bool Start(byte[] ipAddress, int port, int bufferSize)
         {
-            if (ipAddress.Length == 4 || ipAddress.Length == 6)
+            if (ipAddress.Length == 4 || ipAddress.Length == 16)
             {
                 return Start(new IPAddress(ipAddress), port, bufferSize);
             }
-            ConnectionException = new ArgumentException("ipAddress must have either 4 or 6 bytes");
+            ConnectionException = new ArgumentException("ipAddress must have either 4 or 16 bytes");
             return false;
         }
 
