@@ -127,7 +127,14 @@ namespace RALBETO.Framework.Networking
                 }
                 else try
                 {
-                    server.CompleteAccept(server.Socket.EndAccept(ar));
+                    try
+                    {
+                        server.CompleteAccept(server.Socket.EndAccept(ar));
+                    }
+                    catch (Exception ex)
+                    {
+                        Logger.Write(ex);
+                    }
                     server.PostAccept();
                 }
                 catch
