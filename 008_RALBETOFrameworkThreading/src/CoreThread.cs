@@ -169,6 +169,8 @@ namespace RALBETO.Framework.Threading
 
             if (disposing)
             {
+                // Disposed from its own thread (a StateChanged handler), it only signals: joining itself never returns.
+                Stop(System.Threading.Thread.CurrentThread == Thread ? 0 : -1);
                 if (KillEvent != null)
                 {
                     KillEvent.Dispose();
