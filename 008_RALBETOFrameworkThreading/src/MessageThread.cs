@@ -46,9 +46,10 @@ namespace RALBETO.Framework.Threading
         {
             lock (ThreadLock)
             {
-                // Every transfer throws unless State is Running. Writes return false when the pipe
+                // Every transfer throws unless State is Running, except that Read still returns
+                // output already posted by the worker. Writes return false when the pipe
                 // is full, and reads return false when it is empty.
-                if (State != ThreadState.Running)
+                if (State != ThreadState.Running && !_fromThreadPipe.DataAvailable)
                 {
                     throw new InvalidOperationException();
                 }
