@@ -354,7 +354,7 @@ namespace RALBETO.Framework.WiFi
                 var found = false;
                 while (true)
                 {
-                    _remoteProcesses = Process.GetProcessesByName(monitorName);
+                    _remoteProcesses = Process.GetProcessesByName(monitorName ?? System.IO.Path.GetFileNameWithoutExtension(processName));
                     int count = _remoteProcesses != null ? _remoteProcesses.Count() : 0;
                     if (!found)
                     {
@@ -364,7 +364,7 @@ namespace RALBETO.Framework.WiFi
                             _DebugWriteLine(string.Format("Found {0} instances of {1}", count, monitorName));
                             var p = _remoteProcesses[0];
                             var handle = p.MainWindowHandle;
-                            SetWindowPos(handle, ((IntPtr)(-1)), 0, 0, 0, 0, SetWindowPosFlags.ShowWindow);
+                            SetWindowPos(handle, ((IntPtr)(-1)), 0, 0, 0, 0, SetWindowPosFlags.ShowWindow | SetWindowPosFlags.IgnoreMove | SetWindowPosFlags.IgnoreResize);
                         }
                         }
                     else
