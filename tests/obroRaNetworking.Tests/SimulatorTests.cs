@@ -140,6 +140,27 @@ namespace obroRa.Networking.Tests
         }
 
         [Fact]
+        public void SetupWithoutDecimalSeparatorLoads()
+        {
+            var path = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "NoSeparatorRecipe.xml");
+            System.IO.File.WriteAllText(path, System.IO.File.ReadAllText("Setups/_DefaultSimulation.xml").Replace(" DecimalSeparator=\".\"", ""));
+            Assert.True(_sim.Server.ReloadRecipe(path));
+            Assert.Equal("P1131=0.1", _sim.Ask("p1131"));                    // _slow_jog_inc
+        }
+
+        [Fact]
+        public void NoiseSettingsSurviveSaveAndReload()
+        {
+            var doc = new System.Xml.XmlDocument();
+            doc.LoadXml("<Motors><PinNoise NoiseType=\"Random\" seed=\"7\" /><Motor ID=\"1\"><PinNoise NoiseType=\"Random\" NoiseMagnitude=\"0.5\" seed=\"7\" /></Motor></Motors>");
+            var pin = Models.Noise.NoiseClass.Pin;
+            var defaultNoise = Models.Noise.CreateNoise(doc.DocumentElement, pin);
+            var saved = doc.CreateElement("Motor");
+            Models.Noise.CreateNoise((System.Xml.XmlElement)doc.DocumentElement.LastChild, pin, defaultNoise).Write(saved, pin, defaultNoise);
+            Assert.Equal("<PinNoise NoiseType=\"Random\" NoiseMagnitude=\"0.5\" seed=\"7\" />", saved.InnerXml);
+        }
+
+        [Fact]
         public void BadCommandGetsAnErrorReply()
         {
             Assert.IsType<NakPacket>(_sim.Transact("xyzzy"));
