@@ -101,6 +101,22 @@ namespace obroRa.Networking.Tests
         }
 
         [Fact]
+        public void SoftStopSlowsTheLastStretchOfADownwardMove()
+        {
+            _sim.Ask("Motor[2].JogSpeed=100");
+            _sim.Ask("#2j=100");
+            _sim.AskUntil("Motor[2].ActPos", r => Math.Abs(Value(r) - 100) < 1);
+            _sim.Ask("p5=1000 p6=5 p7=10");          // feed rate, soft-stop distance, soft-stop feed rate
+            _sim.Ask("&2#2->X");
+            _sim.Ask("&2b1r");
+            // From 100 to 0 the soft stop runs the last 5 at 10 per second, the 95 before it at 1000.
+            var reply = _sim.AskUntil("Motor[2].ActPos", r => Value(r) < 5);
+            _sim.Ask("&2a");
+            _sim.Ask("&2undefine");
+            Assert.InRange(Value(reply), 0, 5);
+        }
+
+        [Fact]
         public void PlcIsEnabledAndDisabled()
         {
             Assert.Equal("ENABLE PLC 3", _sim.Ask("enable plc 3"));
