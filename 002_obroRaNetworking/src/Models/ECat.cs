@@ -108,8 +108,9 @@ namespace obroRa.Networking.Models
                     value = _Si2Ui(controller.Motor[actuatorIndex + 1].ActPos);
                 }
 
-                // A -1 marker suppresses the write, so that slot keeps its previous value.
-                if (controller.PressureUpdateValue[i] != -1)
+                // A zone's -1 marker suppresses the write of its pressure input, so that slot keeps
+                // its previous value.
+                if (hint != AiHint.Pressure || controller.PressureUpdateValue[actuatorIndex] != -1)
                 {
                     controller.ECAT[0].IO[iAi + i].Data = value;
                 }
@@ -162,8 +163,8 @@ namespace obroRa.Networking.Models
 
         /// <summary>
         /// Above the 2 * p_a_ao boundary, inputs come in groups of 8. Even groups are pressures and
-        /// odd groups are positions, with actuator = group / 2 + index % 8. Example: input 13 is
-        /// group 1, so position, actuator 0 + 5 = 5.
+        /// odd groups are positions, with actuator = group / 2 * 8 + index % 8. Example: input 13
+        /// is group 1, so position, actuator 0 + 5 = 5.
         /// </summary>
         private void GetAiInfo(Controller controller, int iAiIndex, out int actuatorIndex, out AiHint hint)
         {
@@ -190,7 +191,7 @@ namespace obroRa.Networking.Models
                     // Verify the IO panel as well.
                     l = g / 2;
                     int rem = (i % 8);
-                    actuatorIndex = l + rem;
+                    actuatorIndex = l * 8 + rem;
                     return;
                 }
             }
