@@ -69,6 +69,7 @@ namespace obroRa.Networking.Tests
         }
     }
 
+    [Collection("Simulator")]
     public class SimulatorTests : IClassFixture<SimulatorFixture>
     {
         private readonly SimulatorFixture _sim;
@@ -182,6 +183,27 @@ namespace obroRa.Networking.Tests
             Assert.IsType<NakPacket>(_sim.Transact("xyzzy"));
             Assert.IsType<NakPacket>(_sim.Transact("Gather.Enable=1"));
             Assert.IsType<NakPacket>(_sim.Transact("#1 jump"));
+        }
+    }
+
+    /// <summary>Homes the default recipe's motors, so it has a simulator of its own, started after the
+    /// other one is done.</summary>
+    [Collection("Simulator")]
+    public class HomingTests : IClassFixture<SimulatorFixture>
+    {
+        private readonly SimulatorFixture _sim;
+
+        public HomingTests(SimulatorFixture sim) { _sim = sim; }
+
+        [Fact]
+        public void HomedMotorsStaySelected()
+        {
+            Assert.Equal("P24=15", _sim.Ask("p24=15"));                     // all four motors selected
+            _sim.Ask("p609=11");                                            // home
+            Assert.Equal("P503=2", _sim.AskUntil("p503", r => r == "P503=2"));
+            for (var i = 0; i < 60 && _sim.Ask("p503") == "P503=2"; i++) Thread.Sleep(1000);
+            Assert.Equal("P581=1\r\nP582=1\r\nP583=1\r\nP584=1", _sim.Ask("p581..584"));  // calibrated
+            Assert.Equal("P24=15", _sim.Ask("p24"));
         }
     }
 }
