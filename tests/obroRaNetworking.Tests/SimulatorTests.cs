@@ -69,6 +69,7 @@ namespace obroRa.Networking.Tests
         }
     }
 
+    [Collection("Simulator")]
     public class SimulatorTests : IClassFixture<SimulatorFixture>
     {
         private readonly SimulatorFixture _sim;
@@ -98,6 +99,22 @@ namespace obroRa.Networking.Tests
             Assert.Equal("#2J=500", _sim.Ask("#2j=500"));
             var reply = _sim.AskUntil("Motor[2].ActPos", r => Math.Abs(Value(r) - 500) < 1);
             Assert.Equal(500, Value(reply), 0);
+        }
+
+        [Fact]
+        public void SoftStopSlowsTheLastStretchOfADownwardMove()
+        {
+            _sim.Ask("Motor[2].JogSpeed=100");
+            _sim.Ask("#2j=100");
+            _sim.AskUntil("Motor[2].ActPos", r => Math.Abs(Value(r) - 100) < 1);
+            _sim.Ask("p5=1000 p6=5 p7=10");          // feed rate, soft-stop distance, soft-stop feed rate
+            _sim.Ask("&2#2->X");
+            _sim.Ask("&2b1r");
+            // From 100 to 0 the soft stop runs the last 5 at 10 per second, the 95 before it at 1000.
+            var reply = _sim.AskUntil("Motor[2].ActPos", r => Value(r) < 5);
+            _sim.Ask("&2a");
+            _sim.Ask("&2undefine");
+            Assert.InRange(Value(reply), 0, 5);
         }
 
         [Fact]
@@ -140,11 +157,53 @@ namespace obroRa.Networking.Tests
         }
 
         [Fact]
+        public void SetupWithoutDecimalSeparatorLoads()
+        {
+            var path = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "NoSeparatorRecipe.xml");
+            System.IO.File.WriteAllText(path, System.IO.File.ReadAllText("Setups/_DefaultSimulation.xml").Replace(" DecimalSeparator=\".\"", ""));
+            Assert.True(_sim.Server.ReloadRecipe(path));
+            Assert.Equal("P1131=0.1", _sim.Ask("p1131"));                    // _slow_jog_inc
+        }
+
+        [Fact]
+        public void NoiseSettingsSurviveSaveAndReload()
+        {
+            var doc = new System.Xml.XmlDocument();
+            doc.LoadXml("<Motors><PinNoise NoiseType=\"Random\" seed=\"7\" /><Motor ID=\"1\"><PinNoise NoiseType=\"Random\" NoiseMagnitude=\"0.5\" seed=\"7\" /></Motor></Motors>");
+            var pin = Models.Noise.NoiseClass.Pin;
+            var defaultNoise = Models.Noise.CreateNoise(doc.DocumentElement, pin);
+            var saved = doc.CreateElement("Motor");
+            Models.Noise.CreateNoise((System.Xml.XmlElement)doc.DocumentElement.LastChild, pin, defaultNoise).Write(saved, pin, defaultNoise);
+            Assert.Equal("<PinNoise NoiseType=\"Random\" NoiseMagnitude=\"0.5\" seed=\"7\" />", saved.InnerXml);
+        }
+
+        [Fact]
         public void BadCommandGetsAnErrorReply()
         {
             Assert.IsType<NakPacket>(_sim.Transact("xyzzy"));
             Assert.IsType<NakPacket>(_sim.Transact("Gather.Enable=1"));
             Assert.IsType<NakPacket>(_sim.Transact("#1 jump"));
+        }
+    }
+
+    /// <summary>Homes the default recipe's motors, so it has a simulator of its own, started after the
+    /// other one is done.</summary>
+    [Collection("Simulator")]
+    public class HomingTests : IClassFixture<SimulatorFixture>
+    {
+        private readonly SimulatorFixture _sim;
+
+        public HomingTests(SimulatorFixture sim) { _sim = sim; }
+
+        [Fact]
+        public void HomedMotorsStaySelected()
+        {
+            Assert.Equal("P24=15", _sim.Ask("p24=15"));                     // all four motors selected
+            _sim.Ask("p609=11");                                            // home
+            Assert.Equal("P503=2", _sim.AskUntil("p503", r => r == "P503=2"));
+            for (var i = 0; i < 60 && _sim.Ask("p503") == "P503=2"; i++) Thread.Sleep(1000);
+            Assert.Equal("P581=1\r\nP582=1\r\nP583=1\r\nP584=1", _sim.Ask("p581..584"));  // calibrated
+            Assert.Equal("P24=15", _sim.Ask("p24"));
         }
     }
 }
