@@ -165,7 +165,7 @@ Public Class AiPlotHelpers
                 ' This is the plot's position among the analog input plots, used as its column
                 ' into aiData or ActualExtraAi. Realtime aiData therefore needs at least one
                 ' value per such plot.
-                Dim i = CType(AiPlots(plotControl).ToList, List(Of RALBETO.Framework.Plotting.WaveformPlot)).IndexOf(p)
+                Dim i = AiPlots(plotControl).ToList.IndexOf(p)
                 Dim sampleData(-1) As Double
                 Dim aiValue As Double
                 If isRealtime Then

@@ -166,11 +166,11 @@ Public MustInherit Class CardDisplay
     Protected Sub _HideColumn(columnName As String)
         ' First throws if no header label has this Name. The same column index is then zeroed in
         ' every row, so rows must share the header's column layout.
-        Dim index = CType(MainHeader.MainLayoutPanel, TableLayoutPanel).GetColumn(ControlsHelpers.GetChildren(Of Label)(MainHeader.MainLayoutPanel).First(Function(l) l.Name = columnName))
-        CType(MainHeader.MainLayoutPanel, TableLayoutPanel).ColumnStyles(index).Width = 0
+        Dim index = MainHeader.MainLayoutPanel.GetColumn(ControlsHelpers.GetChildren(Of Label)(MainHeader.MainLayoutPanel).First(Function(l) l.Name = columnName))
+        MainHeader.MainLayoutPanel.ColumnStyles(index).Width = 0
 
         For Each row As CardRow In ControlsHelpers.GetChildren(Of CardRow)(CardRowsViewPort)
-            CType(row.MainLayoutPanel, TableLayoutPanel).ColumnStyles(index).Width = 0
+            row.MainLayoutPanel.ColumnStyles(index).Width = 0
         Next
     End Sub
 

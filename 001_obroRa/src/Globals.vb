@@ -1129,7 +1129,7 @@ Public Module Globals
     ''' scaled by the largest pressure span instead.
     ''' </summary>
     Public Function CountsToPressure(counts As Single, aiID As Integer, pressureUnits As PressureUnitsType) As Single
-        Dim sngPressure As Single = CSng(counts)
+        Dim sngPressure As Single = counts
 
         Dim blnIsActive As Boolean = GlobalAiObj.GetActiveIDs(ValueSelector.PendingValue).Contains(aiID)
         Dim intIndex As Integer = If(blnIsActive, GlobalAiObj.GetAnalogIndexFromID(aiID), -1)
@@ -1157,7 +1157,7 @@ Public Module Globals
     ''' 3000 gives 15000 + 200 = 15200 counts.
     ''' </summary>
     Public Function PressureToCounts(value As Single, aiID As Integer, pressureUnits As PressureUnitsType) As Single
-        Dim sngCounts As Single = CSng(value)
+        Dim sngCounts As Single = value
 
         Dim blnIsActive As Boolean = GlobalAiObj.GetActiveIDs(ValueSelector.PendingValue).Contains(aiID)
         Dim intIndex As Integer = If(blnIsActive, GlobalAiObj.GetAnalogIndexFromID(aiID), -1)

@@ -662,7 +662,7 @@ Public Class cwDataPlotDisplay
             ' it starts at the first SOI sample equal to 1, e.g. index 250 at 0.002 s per sample
             ' gives 0.5 s. Zone 1 reads SOI1 and any other zone SOI2. With no such sample
             ' FindIndex gives -1 and the offset is minus one increment.
-            If (CType(Controller.start_gather_on_mc, Bitmask.BitmaskBit).PendingUserValue) Then
+            If (Controller.start_gather_on_mc.PendingUserValue) Then
                 pressureProfileOffset(_motorIndex) = 0
             Else
                 Dim index As Integer = 0

@@ -636,13 +636,13 @@ Public Class cwDetailedCyclePlot
         ' The flags are copied from settings only here. Later changes to these settings take
         ' effect only on the next SetupAndLoad, unlike the current and pressure checks, which read
         ' My.Settings directly.
-        Me._bPltActualPosition = CBool(My.Settings.bPltActualPosition)
-        Me._bPltActualVelocity = CBool(My.Settings.bPltActualVelocity)
-        Me._bPltFollowingError = CBool(My.Settings.bPltFollowingError)
+        Me._bPltActualPosition = My.Settings.bPltActualPosition
+        Me._bPltActualVelocity = My.Settings.bPltActualVelocity
+        Me._bPltFollowingError = My.Settings.bPltFollowingError
 
-        Me._bDisplayXAxis = CBool(My.Settings.bDisplayXAxis)
-        Me._bDisplayYAxes = CBool(My.Settings.bDisplayYAxes)
-        Me._displayPlotGrid = CBool(My.Settings.DisplayPlotGrid)
+        Me._bDisplayXAxis = My.Settings.bDisplayXAxis
+        Me._bDisplayYAxes = My.Settings.bDisplayYAxes
+        Me._displayPlotGrid = My.Settings.DisplayPlotGrid
 
         ' Caption colours are set only in caption mode. Otherwise the designer defaults stay in
         ' effect.

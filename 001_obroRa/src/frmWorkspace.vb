@@ -87,7 +87,7 @@ Public Class frmWorkspace
     End Function
 
     Protected Overrides Sub EditStdNumericInput(ByVal input As ucSTDNumericInput)
-        KeyPadForm.ShowKeypad(input, CType(input, Control))
+        KeyPadForm.ShowKeypad(input, input)
     End Sub
 
     Private Sub MainPanel_ControlAdded(ByVal sender As Object, ByVal e As ControlEventArgs) Handles MainPanel.ControlAdded
@@ -102,7 +102,7 @@ Public Class frmWorkspace
 
     Private Sub MainPanel_ControlRemoved(ByVal sender As Object, ByVal e As ControlEventArgs) Handles MainPanel.ControlRemoved
         ' Detaching keeps the panel's handler from referencing controls that were removed.
-        RemoveHandler (CType(e.Control, Control)).SizeChanged, AddressOf ContentSizeCheck
+        RemoveHandler e.Control.SizeChanged, AddressOf ContentSizeCheck
     End Sub
 
     Private Sub ContentSizeCheck(sender As Object, e As EventArgs)
