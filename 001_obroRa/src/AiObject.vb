@@ -247,7 +247,7 @@ Public Class AiObject
             ' All types are cleared first, so an input with no row in the file ends up NotUsed
             ' instead of keeping its previous setting.
             For Index = 0 To MaxIndex
-                _type(Index).PendingUserValue = 0
+                _type(Index).PendingUserValue = AiType.NotUsed
             Next
 
             If Not AiDs Is Nothing Then

@@ -11,7 +11,7 @@ Public Module ChangePinCount
         For iScrew As Integer = pinCount To CInt(Globals.giNumMotors) - 1
             Globals.Controller._enabled(iScrew).PendingUserValue = False
             If Globals.Controller.Capabilities.HasMotorAnalogInput(ValueSelector.PendingValue) Then
-                Globals.GlobalAiObj._type(Globals.GlobalAiObj.GetMotorAiIndex(iScrew)).PendingUserValue = 0
+                Globals.GlobalAiObj._type(Globals.GlobalAiObj.GetMotorAiIndex(iScrew)).PendingUserValue = AiObject.AiType.NotUsed
             End If
         Next
 
@@ -33,7 +33,7 @@ Public Module ChangePinCount
             For iScrew As Integer = fromIndex To toIndex
                 ' The description is one-based: index 4 gives "5".
                 Globals.GlobalAiObj._description(iScrew).PendingValue = $"{(iScrew + 1)}"
-                Globals.GlobalAiObj._type(Globals.GlobalAiObj.GetMotorAiIndex(iScrew)).PendingUserValue = 1
+                Globals.GlobalAiObj._type(Globals.GlobalAiObj.GetMotorAiIndex(iScrew)).PendingUserValue = AiObject.AiType.Pressure
             Next
 
         End If

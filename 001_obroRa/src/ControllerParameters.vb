@@ -166,11 +166,11 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
     ''' ClearCounters.
     ''' </summary>
     Public Sub OpenGate()
-        Controller.HmiChanged.PendingIoValue = 7
+        Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_gate_open
     End Sub
 
     Public Sub CloseGate()
-        Controller.HmiChanged.PendingIoValue = 8
+        Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_gate_close
     End Sub
 
     ''' <summary>
@@ -425,7 +425,7 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
         If InActiveCycle() Then
             Return False
         Else
-            Controller.HmiChanged.PendingIoValue = 13
+            Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_clear_counters
             CommittableVarBase.Commit()
             Return True
         End If
@@ -438,7 +438,7 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
         If InActiveCycle() Then
             Return False
         Else
-            Controller.HmiChanged.PendingIoValue = 14
+            Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_clear_Cycle_Counter
             CommittableVarBase.Commit()
             Return True
         End If
@@ -527,7 +527,7 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
                 If IsDifferent(MyBase.PendingIoValue, value) Then
                     MyBase.PendingIoValue = value
                     If IsDifferent(MyBase.IoValue, value) Then
-                        Controller.HmiChanged.PendingIoValue = 23
+                        Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_New_ControllerType
                     End If
                 End If
             End Set
@@ -552,7 +552,7 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
                 If IsDifferent(MyBase.PendingIoValue, value) Then
                     MyBase.PendingIoValue = value
                     If IsDifferent(MyBase.IoValue, value) Then
-                        Controller.HmiChanged.PendingIoValue = 2
+                        Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_New_Setup_Parameters
                     End If
                 End If
             End Set
@@ -577,7 +577,7 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
                 If IsDifferent(MyBase.PendingIoValue, value) Then
                     MyBase.PendingIoValue = value
                     If IsDifferent(MyBase.IoValue, value) Then
-                        Controller.HmiChanged.PendingIoValue = 12
+                        Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_set_Ix69
                     End If
                 End If
             End Set

@@ -832,11 +832,11 @@ Public Module Globals
         Select Case injectionSignal
             ' This is a fix for screws on INJ1 here if it is set to start on SOI 2 do not leave it starting on SOI 2 for ever
             Case 1
-                Return Controller._ZoneAssignment(iMotor).PendingUserValue = 1 And
+                Return Controller._ZoneAssignment(iMotor).PendingUserValue = InjAssignment.Inj1 And
                        (iStartsOn = StepSequencer.MoveTriggerType.SOI1_ON OrElse iStartsOn = StepSequencer.MoveTriggerType.SP1)
 
             Case 2
-                Return Controller._ZoneAssignment(iMotor).PendingUserValue = 2 And
+                Return Controller._ZoneAssignment(iMotor).PendingUserValue = InjAssignment.Inj2 And
                        (iStartsOn = StepSequencer.MoveTriggerType.SOI1_ON OrElse iStartsOn = StepSequencer.MoveTriggerType.SP1)
 
             Case Else

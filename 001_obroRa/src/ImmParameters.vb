@@ -138,7 +138,7 @@ Public Class ImmParameters
                     MyBase.PendingIoValue = value
                     ' Checked again after the base setter runs, so HmiChanged is set only if
                     ' IoValue still differs from the new value.
-                    If IsDifferent(IoValue, value) Then Controller.HmiChanged.PendingIoValue = 3
+                    If IsDifferent(IoValue, value) Then Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_New_Gather_Parameters
                 End If
             End Set
         End Property
@@ -175,9 +175,8 @@ Public Class ImmParameters
             WriteLine(I18N_mcInstalled, setup.MoldClamped.PendingUserValue)
             WriteLine(I18N_mtInstalled, setup.MoldTempSp.PendingUserValue)
             WriteLine(I18N_soi2Installed, setup.InjSignal2.PendingUserValue)
-            ' The numbers 1 to 4 follow the order of AdditionalIMMSignal, and any other value
-            ' prints as none. IIf evaluates every branch, even the ones it does not return.
-            WriteLine(I18N_AdditioalIMMSignal, IIf(setup.AdditionalIMMSignalType.PendingUserValue = 1, I18N_ThirdInjectionSignal, IIf(setup.AdditionalIMMSignalType.PendingUserValue = 2, I18N_AutomaticPurgeSignal, IIf(setup.AdditionalIMMSignalType.PendingUserValue = 3, I18N_gssGhStage1Sop & String.Format("({0}1)", I18N_Injection), IIf(setup.AdditionalIMMSignalType.PendingUserValue = 4, I18N_gssGhStage1Sop & String.Format("({0}2)", I18N_Injection), I18N_NONE)))))
+            ' Any other value prints as none. IIf evaluates every branch, even the ones it does not return.
+            WriteLine(I18N_AdditioalIMMSignal, IIf(setup.AdditionalIMMSignalType.PendingUserValue = AdditionalIMMSignal.ThirdInjection, I18N_ThirdInjectionSignal, IIf(setup.AdditionalIMMSignalType.PendingUserValue = AdditionalIMMSignal.Purge, I18N_AutomaticPurgeSignal, IIf(setup.AdditionalIMMSignalType.PendingUserValue = AdditionalIMMSignal.SOPForInj1, I18N_gssGhStage1Sop & String.Format("({0}1)", I18N_Injection), IIf(setup.AdditionalIMMSignalType.PendingUserValue = AdditionalIMMSignal.SOPForInj2, I18N_gssGhStage1Sop & String.Format("({0}2)", I18N_Injection), I18N_NONE)))))
             ' An uninstalled screw gets only its flag row, with no counts or stroke.
             If setup.AnalogInput1.PendingUserValue = False Then
                 WriteLine(I18N_Sp1Installed, False)

@@ -754,7 +754,7 @@ Public Class cwDataPlotDisplay
                     ScrewDataPlotHelper.PlotScrewData(1, gathered.ScrewPosition2.Contents(MotorIndex).ToArray(), _
                                                                  cwPlot, increment)
                 Case 3
-                    If Imm._AdditionalIMMSignalType.UserValue <> 0 Then
+                    If Imm._AdditionalIMMSignalType.UserValue <> ImmParameters.AdditionalIMMSignal.None Then
                         If gathered.SOI3.Count > 0 Then
                             cwPlot.Plots(7).PlotY(gathered.SOI3.ToArray, 0, increment)
                         End If

@@ -516,7 +516,7 @@ Public Class cwDetailedCyclePlot
                             ' check if the signal is enabled, since the
                             ' signal may be disabled but the IMM check
                             ' doesn't have to be modified
-                            If Globals.Imm._AdditionalIMMSignalType.UserValue <> 0 Then
+                            If Globals.Imm._AdditionalIMMSignalType.UserValue <> ImmParameters.AdditionalIMMSignal.None Then
                                 If GatherData.SOI3.Count > 0 Then
                                     Me.cwPlot.Plots(7).PlotY(GatherData.SOI3.ToArray, 0, sampleTime)
                                 End If
@@ -535,7 +535,7 @@ Public Class cwDetailedCyclePlot
                         End If
                     End If
                 Case 3 'IMM
-                    If Globals.Imm._AdditionalIMMSignalType.UserValue <> 0 Then
+                    If Globals.Imm._AdditionalIMMSignalType.UserValue <> ImmParameters.AdditionalIMMSignal.None Then
                         If GatherData.SOI3.Count > 0 Then
                             Me.cwPlot.Plots(7).PlotY(GatherData.SOI3.ToArray, 0, sampleTime)
                         End If

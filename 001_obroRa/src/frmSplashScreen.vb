@@ -143,7 +143,7 @@ Public Class frmSplashScreen
             AddHandler Language.LanguageChanged, AddressOf _LanguageChanged
             _LanguageChanged()
             Dim initText As String
-            If My.Settings.ConnectionSelectionMode = 1 Then
+            If My.Settings.ConnectionSelectionMode = ConnectionSelectionMode.AskEveryTime Then
                 '
                 ' Connection wizard runs by default (overrides _FullInit())
                 '
