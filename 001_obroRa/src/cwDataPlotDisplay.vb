@@ -297,8 +297,6 @@ Public Class cwDataPlotDisplay
             Return
         End If
 
-        Dim _restartFromCurrentCycle As Boolean = False
-
         ' Start realtime plot data.
         _plotRealtimeData = True
 

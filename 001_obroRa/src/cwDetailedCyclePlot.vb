@@ -106,9 +106,6 @@ Public Class cwDetailedCyclePlot
     ''' </summary>
     Private Sub _ApplyPlotOptions()
 
-        Static bSet As Boolean = False
-        Static bAh As Boolean = True
-
         Try
 
             With Me.cwPlot
@@ -352,7 +349,6 @@ Public Class cwDetailedCyclePlot
 
             NumGatheredSamples = GatherData.NumGatheredSamples(_selectedMotorIndex)
 
-            Dim LastGatheredSample As Integer = NumGatheredSamples - 1
             Dim sampleTime As Double = PlotHelper.GetSampleIncrement
 
             ' The caption is refreshed per cycle only in multi-motor caption mode.
