@@ -117,36 +117,36 @@ Public Class cwDataPlotDisplay
                 ' and 9 current. YAxes are 0 position, 1 velocity, 2 following error, 3 screw, 4
                 ' analog input and 5 current. Reordering the designer lists breaks every index
                 ' here.
-                .Plots(0).Visible = My.Settings.bPltActualPosition
-                .YAxes(0).Visible = My.Settings.bPltActualPosition _
+                .Plots(Plots.Pos).Visible = My.Settings.bPltActualPosition
+                .YAxes(YaxisIndex.Pos).Visible = My.Settings.bPltActualPosition _
                                         And My.Settings.bDisplayYAxes
-                .Plots(9).Visible = My.Settings.bPltCurrent _
+                .Plots(Plots.Current).Visible = My.Settings.bPltCurrent _
                                     And Controller.Capabilities.HasCurrent
-                .YAxes(5).Visible = My.Settings.bPltCurrent _
+                .YAxes(YaxisIndex.Current).Visible = My.Settings.bPltCurrent _
                                     And My.Settings.bDisplayYAxes _
                                     And Controller.Capabilities.HasCurrent
 
-                .Plots(1).Visible = My.Settings.bPltActualVelocity
-                .YAxes(1).Visible = My.Settings.bPltActualVelocity _
+                .Plots(Plots.Vel).Visible = My.Settings.bPltActualVelocity
+                .YAxes(YaxisIndex.Vel).Visible = My.Settings.bPltActualVelocity _
                                         And My.Settings.bDisplayYAxes
 
-                .Plots(2).Visible = My.Settings.bPltFollowingError
-                .YAxes(2).Visible = My.Settings.bPltFollowingError _
+                .Plots(Plots.Fe).Visible = My.Settings.bPltFollowingError
+                .YAxes(YaxisIndex.Fe).Visible = My.Settings.bPltFollowingError _
                                         And My.Settings.bDisplayYAxes
-                .YAxes(3).Visible = False
-                .YAxes(3).CaptionBackColor = PlottingTraceColors.ScrewPosition(Controller._ZoneAssignment(MotorIndex).UserValue)
+                .YAxes(YaxisIndex.Sp).Visible = False
+                .YAxes(YaxisIndex.Sp).CaptionBackColor = PlottingTraceColors.ScrewPosition(Controller._ZoneAssignment(MotorIndex).UserValue)
                 obroRa.PlotHelper.screwPlotOption(PlotHelper.ScrewIndex.Screw1,
                                                  cwPlot, 3, 3, PlottingTraceColors.ScrewPosition1)
 
-                CType(.Plots(5), XYPlot).LineColor = PlottingTraceColors.StartOfInjection1
-                .Plots(5).LineStyle = LineStyle.Solid
+                CType(.Plots(Plots.inj1), XYPlot).LineColor = PlottingTraceColors.StartOfInjection1
+                .Plots(Plots.inj1).LineStyle = LineStyle.Solid
 
 
                 obroRa.PlotHelper.screwPlotOption(PlotHelper.ScrewIndex.Screw2,
                                                  cwPlot, 4, 3, PlottingTraceColors.ScrewPosition2)
 
-                CType(.Plots(6), XYPlot).LineColor = PlottingTraceColors.StartOfInjection2
-                .Plots(6).LineStyle = LineStyle.Solid
+                CType(.Plots(Plots.inj2), XYPlot).LineColor = PlottingTraceColors.StartOfInjection2
+                .Plots(Plots.inj2).LineStyle = LineStyle.Solid
 
                 TimeAxis.Visible = My.Settings.bDisplayXAxis
                 PlotHelper.ApplyPlotColor(cwPlot, PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.PinPosition))
@@ -161,22 +161,22 @@ Public Class cwDataPlotDisplay
                 ' The pressure axis shows only when Y axes are displayed and pressure plotting is
                 ' on.
                 If My.Settings.bDisplayYAxes Then
-                    cwPlot.YAxes(4).Visible = My.Settings.bPltPressure
+                    cwPlot.YAxes(YaxisIndex.ExtraAi).Visible = My.Settings.bPltPressure
                 Else
-                    cwPlot.YAxes(4).Visible = False
+                    cwPlot.YAxes(YaxisIndex.ExtraAi).Visible = False
                 End If
 
                 _SetupAiRange()
                 If (AiPlotHelpers.IsMandatory(MotorIndex, MotorIndex)) Then
-                    cwPlot.YAxes(4).CaptionBackColor = PlottingTraceColors.AnalogInput
+                    cwPlot.YAxes(YaxisIndex.ExtraAi).CaptionBackColor = PlottingTraceColors.AnalogInput
                 Else
-                    cwPlot.YAxes(4).CaptionBackColor = PlottingTraceColors.PressureAxis(MotorIndex)
+                    cwPlot.YAxes(YaxisIndex.ExtraAi).CaptionBackColor = PlottingTraceColors.PressureAxis(MotorIndex)
                 End If
                 obroRa.AiPlotHelpers.SetAiLineColors(cwPlot, MotorIndex)
 
             Else
                 obroRa.AiPlotHelpers.SetAiVisibility(cwPlot, False)
-                cwPlot.YAxes(4).Visible = False
+                cwPlot.YAxes(YaxisIndex.ExtraAi).Visible = False
             End If
 
             _UnitsChanged()
@@ -207,7 +207,7 @@ Public Class cwDataPlotDisplay
 
         End If
 
-        cwPlot.YAxes(4).Range = New Range(CountsToPressure(My.Settings.sngPlotAIRealMinRange, -1, pressUnit),
+        cwPlot.YAxes(YaxisIndex.ExtraAi).Range = New Range(CountsToPressure(My.Settings.sngPlotAIRealMinRange, -1, pressUnit),
                                          CountsToPressure(My.Settings.sngPlotAIRealMaxRange, -1, pressUnit))
 
     End Sub
@@ -226,12 +226,12 @@ Public Class cwDataPlotDisplay
 
                     With Me.cwPlot
 
-                        .YAxes(0).Caption = AppendUnitsText(I18N_fromClosed, EnumUnitsType.UnitsTypePosition, False)
-                        .YAxes(1).Caption = AppendUnitsText(I18N_Velocity, EnumUnitsType.UnitsTypeVelocityOutput, False)
-                        .YAxes(2).Caption = AppendUnitsText(I18N_FollowingError, EnumUnitsType.UnitsTypePosition, False)
-                        .YAxes(3).Caption = AppendUnitsText(I18N_gssScrewPos, EnumUnitsType.UnitsTypePosition, False)
-                        .YAxes(4).Caption = AppendUnitsText(I18N_Pressure, EnumUnitsType.UnitsTypePressure, False)
-                        .YAxes(5).Caption = AppendUnitsText(I18N_Current, EnumUnitsType.UnitsTypeCurrent, False)
+                        .YAxes(YaxisIndex.Pos).Caption = AppendUnitsText(I18N_fromClosed, EnumUnitsType.UnitsTypePosition, False)
+                        .YAxes(YaxisIndex.Vel).Caption = AppendUnitsText(I18N_Velocity, EnumUnitsType.UnitsTypeVelocityOutput, False)
+                        .YAxes(YaxisIndex.Fe).Caption = AppendUnitsText(I18N_FollowingError, EnumUnitsType.UnitsTypePosition, False)
+                        .YAxes(YaxisIndex.Sp).Caption = AppendUnitsText(I18N_gssScrewPos, EnumUnitsType.UnitsTypePosition, False)
+                        .YAxes(YaxisIndex.ExtraAi).Caption = AppendUnitsText(I18N_Pressure, EnumUnitsType.UnitsTypePressure, False)
+                        .YAxes(YaxisIndex.Current).Caption = AppendUnitsText(I18N_Current, EnumUnitsType.UnitsTypeCurrent, False)
                         Me.TimeAxis.Caption = AppendUnitsText(I18N_CycleTime, EnumUnitsType.UnitsTypeSeconds, False)
                     End With
                 Catch ex As Exception
@@ -253,20 +253,20 @@ Public Class cwDataPlotDisplay
             With Me.cwPlot
                 ' Fixed ranges come from the Detail limits. Velocity is symmetric about zero, so a
                 ' maximum of 200 gives -200 to 200.
-                .YAxes(0).Range = New Range(DetailPosMin, DetailPosMax)
-                .YAxes(0).Mode = AxisMode.Fixed
-                .YAxes(5).Range = New Range(DetailCurrentMin, DetailCurrentMax)
-                .YAxes(5).Mode = AxisMode.Fixed
-                .YAxes(1).Range = New Range(-DetailVelMax, DetailVelMax)
-                .YAxes(1).Mode = AxisMode.Fixed
-                .YAxes(2).Range = New Range(DetailFeMin, DetailFeMax)
-                .YAxes(2).Mode = AxisMode.Fixed
+                .YAxes(YaxisIndex.Pos).Range = New Range(DetailPosMin, DetailPosMax)
+                .YAxes(YaxisIndex.Pos).Mode = AxisMode.Fixed
+                .YAxes(YaxisIndex.Current).Range = New Range(DetailCurrentMin, DetailCurrentMax)
+                .YAxes(YaxisIndex.Current).Mode = AxisMode.Fixed
+                .YAxes(YaxisIndex.Vel).Range = New Range(-DetailVelMax, DetailVelMax)
+                .YAxes(YaxisIndex.Vel).Mode = AxisMode.Fixed
+                .YAxes(YaxisIndex.Fe).Range = New Range(DetailFeMin, DetailFeMax)
+                .YAxes(YaxisIndex.Fe).Mode = AxisMode.Fixed
 
                 ' The screw axis range is set only when either screw has an analog input
                 ' installed.
                 If (Imm._ScrewData(0).AnalogInputInstalled.UserValue Or Imm._ScrewData(1).AnalogInputInstalled.UserValue) Then
-                    .YAxes(3).Range = New Range(DetailSpMin, DetailSpMax)
-                    .YAxes(3).Mode = AxisMode.Fixed
+                    .YAxes(YaxisIndex.Sp).Range = New Range(DetailSpMin, DetailSpMax)
+                    .YAxes(YaxisIndex.Sp).Mode = AxisMode.Fixed
                 End If
 
                 Me._SetupAiRange()
@@ -462,12 +462,12 @@ Public Class cwDataPlotDisplay
                 TimeAxis.MajorDivisions.Interval = TimeAxis.Range.Value / 10
             End If
             _currentPosition = pos
-            cwPlot.Plots(0).PlotYAppend(_currentPosition, sampleTime)
+            cwPlot.Plots(Plots.Pos).PlotYAppend(_currentPosition, sampleTime)
 
             ' The count check keeps a short current list from throwing an index error.
             If Controller.Capabilities.HasCurrent And My.Settings.bPltCurrent _
                 And pmacData.Currents.Count > MotorIndex Then
-                cwPlot.Plots(9).PlotYAppend(pmacData.Currents(MotorIndex), sampleTime)
+                cwPlot.Plots(Plots.Current).PlotYAppend(pmacData.Currents(MotorIndex), sampleTime)
             End If
             If obroRa.AiPlotHelpers.DisplayAiPlots() Then
                 ' The analog-input range is read from settings again on every sample, so range
@@ -686,7 +686,7 @@ Public Class cwDataPlotDisplay
                 ' position of 20.0 plots as 105.0.
                 tempArray = (From c In gathered.ActualPosition.Contents(MotorIndex) Select c - Controller._closed_pos(MotorIndex).UserValue).ToArray()
 
-                cwPlot.Plots(0).PlotY(tempArray, 0, increment)
+                cwPlot.Plots(Plots.Pos).PlotY(tempArray, 0, increment)
 
                 If PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.PinPosition) Then
                     PmShare.PlotOutOfToleranceForCycle(cwPlot, MotorIndex, PM_MonitorType.PinPosition, 0, True, True)
@@ -710,11 +710,11 @@ Public Class cwDataPlotDisplay
             End If
 
             If Controller.Capabilities.HasCurrent And My.Settings.bPltCurrent Then
-                cwPlot.Plots(9).PlotY(gathered.MotorCurrent.Contents(MotorIndex).ToArray(), 0, increment)
+                cwPlot.Plots(Plots.Current).PlotY(gathered.MotorCurrent.Contents(MotorIndex).ToArray(), 0, increment)
             End If
 
             If My.Settings.bPltActualVelocity Then
-                cwPlot.Plots(1).PlotY(gathered.ActualVelocity.Contents(MotorIndex).ToArray(), 0, increment)
+                cwPlot.Plots(Plots.Vel).PlotY(gathered.ActualVelocity.Contents(MotorIndex).ToArray(), 0, increment)
 
             End If
 
@@ -723,7 +723,7 @@ Public Class cwDataPlotDisplay
             If My.Settings.bPltFollowingError Then
                 ' Following error is plotted with its sign inverted.
                 Dim myData As Double() = (From s In gathered.FollowingError.Contents(MotorIndex) Select -s).ToArray()
-                cwPlot.Plots(2).PlotY(myData, 0, increment)
+                cwPlot.Plots(Plots.Fe).PlotY(myData, 0, increment)
             End If
 
             ' Zone 1 draws SOI1 on plot 5 and screw 0, and zone 2 draws SOI2 on plot 6 and screw
@@ -735,7 +735,7 @@ Public Class cwDataPlotDisplay
 
                     ' SOI 1 & 2
                     If gathered.SOI1 IsNot Nothing AndAlso gathered.SOI1.Count > 0 Then
-                        cwPlot.Plots(5).PlotY(gathered.SOI1.ToArray, 0, increment)
+                        cwPlot.Plots(Plots.inj1).PlotY(gathered.SOI1.ToArray, 0, increment)
                     End If
                     ' Screw Position - only do z1.
                     ScrewDataPlotHelper.PlotScrewData(0, gathered.ScrewPosition1.Contents(MotorIndex).ToArray(), _
@@ -745,7 +745,7 @@ Public Class cwDataPlotDisplay
                 Case 2
                     ' SOI 1 & 2
                     If gathered.SOI2 IsNot Nothing AndAlso gathered.SOI2.Count > 0 Then
-                        cwPlot.Plots(6).PlotY(gathered.SOI2.ToArray, 0, increment)
+                        cwPlot.Plots(Plots.inj2).PlotY(gathered.SOI2.ToArray, 0, increment)
                     End If
 
 
@@ -754,7 +754,7 @@ Public Class cwDataPlotDisplay
                 Case 3
                     If Imm._AdditionalIMMSignalType.UserValue <> ImmParameters.AdditionalIMMSignal.None Then
                         If gathered.SOI3.Count > 0 Then
-                            cwPlot.Plots(7).PlotY(gathered.SOI3.ToArray, 0, increment)
+                            cwPlot.Plots(Plots.inj3).PlotY(gathered.SOI3.ToArray, 0, increment)
                         End If
                     End If
 

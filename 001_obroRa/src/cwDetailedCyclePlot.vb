@@ -116,55 +116,55 @@ Public Class cwDetailedCyclePlot
                     ' Position, 1 Velocity, 2 FollowingError, 5-7 SOI1-3, 8 Pressure, 9 Current.
                     ' YAxes: 0 Position, 1 Velocity, 2 FollowingError, 3 Screw, 4 AI, 5 Current.
                     ' Reordering the designer Adds breaks every index here and in _PlotData.
-                    .Plots(0).Visible = True
+                    .Plots(Globals.Plots.Pos).Visible = True
                     If Me._bDisplayYAxes Then
-                        .YAxes(0).Visible = True
+                        .YAxes(Globals.YaxisIndex.Pos).Visible = True
                     Else
-                        .YAxes(0).Visible = False
+                        .YAxes(Globals.YaxisIndex.Pos).Visible = False
                     End If
                 Else
-                    .Plots(0).Visible = False
-                    .YAxes(0).Visible = False
+                    .Plots(Globals.Plots.Pos).Visible = False
+                    .YAxes(Globals.YaxisIndex.Pos).Visible = False
                 End If
 
                 '' Set current visibility'
-                .Plots(9).Visible = My.Settings.bPltCurrent And Globals.Controller.Capabilities.HasCurrent
-                .YAxes(5).Visible = My.Settings.bPltCurrent And My.Settings.bDisplayYAxes And Globals.Controller.Capabilities.HasCurrent
+                .Plots(Globals.Plots.Current).Visible = My.Settings.bPltCurrent And Globals.Controller.Capabilities.HasCurrent
+                .YAxes(Globals.YaxisIndex.Current).Visible = My.Settings.bPltCurrent And My.Settings.bDisplayYAxes And Globals.Controller.Capabilities.HasCurrent
 
                 'Set actual Velocity visibility
                 If Me._bPltActualVelocity Then
-                    .Plots(1).Visible = True
+                    .Plots(Globals.Plots.Vel).Visible = True
                     If Me._bDisplayYAxes Then
-                        .YAxes(1).Visible = True
+                        .YAxes(Globals.YaxisIndex.Vel).Visible = True
                     Else
-                        .YAxes(1).Visible = False
+                        .YAxes(Globals.YaxisIndex.Vel).Visible = False
                     End If
                 Else
-                    .Plots(1).Visible = False
-                    .YAxes(1).Visible = False
+                    .Plots(Globals.Plots.Vel).Visible = False
+                    .YAxes(Globals.YaxisIndex.Vel).Visible = False
                 End If
 
                 'Set following error visibility
                 If Me._bPltFollowingError Then
-                    .Plots(2).Visible = True
+                    .Plots(Globals.Plots.Fe).Visible = True
                     If Me._bDisplayYAxes Then
-                        .YAxes(2).Visible = True
+                        .YAxes(Globals.YaxisIndex.Fe).Visible = True
                     Else
-                        .YAxes(2).Visible = False
+                        .YAxes(Globals.YaxisIndex.Fe).Visible = False
                     End If
                 Else
-                    .Plots(2).Visible = False
-                    .YAxes(2).Visible = False
+                    .Plots(Globals.Plots.Fe).Visible = False
+                    .YAxes(Globals.YaxisIndex.Fe).Visible = False
                 End If
 
                 ' The screw position axis is always hidden here. Only its caption colour is set
                 ' below, from the zone assigned to this motor.
-                .YAxes(3).Visible = False
+                .YAxes(Globals.YaxisIndex.Sp).Visible = False
 
                 ' Apply plot color for PMac enabled monitors
                 PlotHelper.ApplyPlotColor(Me.cwPlot, PmShare.MonitorIsEnabled(MotorIndex, PM_MotorParam.PinPosition))
 
-                .YAxes(3).CaptionBackColor = PlottingTraceColors.ScrewPosition(Globals.Controller._ZoneAssignment(Me.MotorIndex).UserValue)
+                .YAxes(Globals.YaxisIndex.Sp).CaptionBackColor = PlottingTraceColors.ScrewPosition(Globals.Controller._ZoneAssignment(Me.MotorIndex).UserValue)
 
                 'Update the X axis
                 If Me._bDisplayXAxis Then
@@ -197,9 +197,9 @@ Public Class cwDetailedCyclePlot
                 If My.Settings.bDisplayYAxes Then
                     ' The AI axis appears only when both the Y-axes setting and the pressure
                     ' setting are on.
-                    Me.cwPlot.YAxes(4).Visible = My.Settings.bPltPressure
+                    Me.cwPlot.YAxes(Globals.YaxisIndex.ExtraAi).Visible = My.Settings.bPltPressure
                 Else
-                    Me.cwPlot.YAxes(4).Visible = False
+                    Me.cwPlot.YAxes(Globals.YaxisIndex.ExtraAi).Visible = False
                 End If
 
                 Dim u As Globals.PressureUnitsType = CType(My.Settings.PressureUnits, Globals.PressureUnitsType)
@@ -215,10 +215,10 @@ Public Class cwDetailedCyclePlot
                 ''If the pressure plot is to be displayed set the min and max and other attributes
 
                 'Set AI line color and axis backcolor
-                Me.cwPlot.YAxes(4).CaptionBackColor = If(AiPlotHelpers.IsMandatory(MotorIndex, MotorIndex), PlottingTraceColors.AnalogInput, PlottingTraceColors.PressureAxis(Me.MotorIndex))
+                Me.cwPlot.YAxes(Globals.YaxisIndex.ExtraAi).CaptionBackColor = If(AiPlotHelpers.IsMandatory(MotorIndex, MotorIndex), PlottingTraceColors.AnalogInput, PlottingTraceColors.PressureAxis(Me.MotorIndex))
                 ' The range is built only after the validation above, so it always gets the
                 ' checked or default limits.
-                Me.cwPlot.YAxes(4).Range = New Range(CountsToPressure(My.Settings.sngPlotAIRealMinRange, -1, u),
+                Me.cwPlot.YAxes(Globals.YaxisIndex.ExtraAi).Range = New Range(CountsToPressure(My.Settings.sngPlotAIRealMinRange, -1, u),
                                                      CountsToPressure(My.Settings.sngPlotAIRealMaxRange, -1, u))
 
 
@@ -227,7 +227,7 @@ Public Class cwDetailedCyclePlot
 
             Else '' Do not display AI plots
                 AiPlotHelpers.SetAiVisibility(Me.cwPlot, False)
-                Me.cwPlot.YAxes(4).Visible = False
+                Me.cwPlot.YAxes(Globals.YaxisIndex.ExtraAi).Visible = False
             End If
 
             '   Set the current units
@@ -388,7 +388,7 @@ Public Class cwDetailedCyclePlot
             ' The profile is drawn onto Plots(8) and shifted by the offset computed above.
             If Globals.Controller.ProfileNeeded(_selectedMotorIndex, ValueSelector.LiveValue) Then
                 PressureProfileCollection.PlotProfile(_selectedMotorIndex,
-                                                              cwPlot.Plots(8),
+                                                              cwPlot.Plots(Globals.Plots.Pressure),
                                                               True, pressureProfileOffset(_selectedMotorIndex))
             End If
 
@@ -406,7 +406,7 @@ Public Class cwDetailedCyclePlot
                 ReDim PosArray(0)
 
                 PosArray = (From c As Double In GatherData.ActualPosition.Contents(_selectedMotorIndex) Select c - Globals.Controller._closed_pos(Me._selectedMotorIndex).UserValue).ToArray
-                cwPlot.Plots(0).PlotY(PosArray, 0, sampleTime)
+                cwPlot.Plots(Globals.Plots.Pos).PlotY(PosArray, 0, sampleTime)
 
                 ' These monitor checks sit inside the actual-position branch. With position
                 ' plotting off, no CP or PC out-of-tolerance regions are drawn, even when those
@@ -443,18 +443,18 @@ Public Class cwDetailedCyclePlot
             If Globals.Controller.Capabilities.HasCurrent And My.Settings.bPltCurrent Then
                 ' The plots will already have the right units from the call to plotWFP
                 '   no need to attempt to divide the units down
-                Me.cwPlot.Plots(9).PlotY(GatherData.MotorCurrent.Contents(_selectedMotorIndex).ToArray, 0, sampleTime)
+                Me.cwPlot.Plots(Globals.Plots.Current).PlotY(GatherData.MotorCurrent.Contents(_selectedMotorIndex).ToArray, 0, sampleTime)
             End If
 
             ' Plot the actual velocity
             If Me._bPltActualVelocity Then
-                Me.cwPlot.Plots(1).PlotY(GatherData.ActualVelocity.Contents(_selectedMotorIndex).ToArray, 0, sampleTime)
+                Me.cwPlot.Plots(Globals.Plots.Vel).PlotY(GatherData.ActualVelocity.Contents(_selectedMotorIndex).ToArray, 0, sampleTime)
             End If
 
             ' Plot the following error - Since open loop drivers return position 0
             If Me._bPltFollowingError Then
                 ' The following error is plotted with its sign inverted.
-                Me.cwPlot.Plots(2).PlotY((From c As Double In GatherData.FollowingError.Contents(_selectedMotorIndex) Select -c).ToArray, 0, sampleTime)
+                Me.cwPlot.Plots(Globals.Plots.Fe).PlotY((From c As Double In GatherData.FollowingError.Contents(_selectedMotorIndex) Select -c).ToArray, 0, sampleTime)
             End If
 
             ''' plot the AI/Pressure data
@@ -497,14 +497,14 @@ Public Class cwDetailedCyclePlot
                         Case 0 'Hydraulic
                             ' Empty signal lists are skipped rather than passed to PlotY.
                             If GatherData.SOI1.Count > 0 Then
-                                Me.cwPlot.Plots(5).PlotY(GatherData.SOI1.ToArray, 0, sampleTime)
+                                Me.cwPlot.Plots(Globals.Plots.inj1).PlotY(GatherData.SOI1.ToArray, 0, sampleTime)
                             End If
                         Case 1 'Electric
                             ' SOI2 is drawn only when injection 2 is enabled, even if samples
                             ' exist.
                             If Globals.Controller.inj_2_enabled.UserValue Then
                                 If GatherData.SOI2.Count > 0 Then
-                                    Me.cwPlot.Plots(6).PlotY(GatherData.SOI2.ToArray, 0, sampleTime)
+                                    Me.cwPlot.Plots(Globals.Plots.inj2).PlotY(GatherData.SOI2.ToArray, 0, sampleTime)
                                 End If
                             End If
                         Case 2 'IMM
@@ -514,7 +514,7 @@ Public Class cwDetailedCyclePlot
                             ' doesn't have to be modified
                             If Globals.Imm._AdditionalIMMSignalType.UserValue <> ImmParameters.AdditionalIMMSignal.None Then
                                 If GatherData.SOI3.Count > 0 Then
-                                    Me.cwPlot.Plots(7).PlotY(GatherData.SOI3.ToArray, 0, sampleTime)
+                                    Me.cwPlot.Plots(Globals.Plots.inj3).PlotY(GatherData.SOI3.ToArray, 0, sampleTime)
                                 End If
                             End If
 
@@ -522,18 +522,18 @@ Public Class cwDetailedCyclePlot
 
                 Case 1 'Hydraulic
                     If GatherData.SOI1.Count > 0 Then
-                        Me.cwPlot.Plots(5).PlotY(GatherData.SOI1.ToArray, 0, sampleTime)
+                        Me.cwPlot.Plots(Globals.Plots.inj1).PlotY(GatherData.SOI1.ToArray, 0, sampleTime)
                     End If
                 Case 2 'Electric
                     If Globals.Controller.inj_2_enabled.UserValue Then
                         If GatherData.SOI2.Count > 0 Then
-                            Me.cwPlot.Plots(6).PlotY(GatherData.SOI2.ToArray, 0, sampleTime)
+                            Me.cwPlot.Plots(Globals.Plots.inj2).PlotY(GatherData.SOI2.ToArray, 0, sampleTime)
                         End If
                     End If
                 Case 3 'IMM
                     If Globals.Imm._AdditionalIMMSignalType.UserValue <> ImmParameters.AdditionalIMMSignal.None Then
                         If GatherData.SOI3.Count > 0 Then
-                            Me.cwPlot.Plots(7).PlotY(GatherData.SOI3.ToArray, 0, sampleTime)
+                            Me.cwPlot.Plots(Globals.Plots.inj3).PlotY(GatherData.SOI3.ToArray, 0, sampleTime)
                         End If
                     End If
 
@@ -676,11 +676,11 @@ Public Class cwDetailedCyclePlot
     Private Sub _UpdateLanguage()
         Try
             With Me.cwPlot
-                .YAxes(0).Caption = AppendUnitsText(LanguageI18N.I18N_fromClosed, Globals.EnumUnitsType.UnitsTypePosition, False)
-                .YAxes(1).Caption = AppendUnitsText(LanguageI18N.I18N_Velocity, Globals.EnumUnitsType.UnitsTypeVelocityOutput, False)
-                .YAxes(2).Caption = AppendUnitsText(LanguageI18N.I18N_FollowingError, Globals.EnumUnitsType.UnitsTypePosition, False)
-                .YAxes(3).Caption = AppendUnitsText(LanguageI18N.I18N_gssScrewPos, Globals.EnumUnitsType.UnitsTypePosition, False)
-                .YAxes(4).Caption = AppendUnitsText(LanguageI18N.I18N_Pressure, Globals.EnumUnitsType.UnitsTypePressure, False)
+                .YAxes(Globals.YaxisIndex.Pos).Caption = AppendUnitsText(LanguageI18N.I18N_fromClosed, Globals.EnumUnitsType.UnitsTypePosition, False)
+                .YAxes(Globals.YaxisIndex.Vel).Caption = AppendUnitsText(LanguageI18N.I18N_Velocity, Globals.EnumUnitsType.UnitsTypeVelocityOutput, False)
+                .YAxes(Globals.YaxisIndex.Fe).Caption = AppendUnitsText(LanguageI18N.I18N_FollowingError, Globals.EnumUnitsType.UnitsTypePosition, False)
+                .YAxes(Globals.YaxisIndex.Sp).Caption = AppendUnitsText(LanguageI18N.I18N_gssScrewPos, Globals.EnumUnitsType.UnitsTypePosition, False)
+                .YAxes(Globals.YaxisIndex.ExtraAi).Caption = AppendUnitsText(LanguageI18N.I18N_Pressure, Globals.EnumUnitsType.UnitsTypePressure, False)
 
                 .XAxes(0).Caption = AppendUnitsText(LanguageI18N.I18N_CycleTime, Globals.EnumUnitsType.UnitsTypeSeconds, False)
             End With
