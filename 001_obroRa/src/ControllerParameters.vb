@@ -947,21 +947,21 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
     Public Class RecipeLoadConditionVar : Inherits AlarmValueIoVar
         Protected Overrides Function GetAlarmType(value As Integer) As HardwareAlarm.AlarmType
             Select Case value
-                Case 0, 1
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_ok, PMAC_Commands.RecipeLoadCondition.k_rlc_running
                     Return HardwareAlarm.AlarmType.Unknown
-                Case 7
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_bad_recipe
                     Return HardwareAlarm.AlarmType.MoldManagerBadRecipe
-                Case 2
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_comm_fail
                     Return HardwareAlarm.AlarmType.MoldManagerCommFail
-                Case 4
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_imm_active
                     Return HardwareAlarm.AlarmType.MoldManagerImmActive
-                Case 5
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_invalid_id
                     Return HardwareAlarm.AlarmType.MoldManagerInvalidId
-                Case 3
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_missing_recipe
                     Return HardwareAlarm.AlarmType.MoldManagerMissingRecipe
-                Case 8
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_terminated
                     Return HardwareAlarm.AlarmType.MoldManagerTerminated
-                Case 9
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_missing_map
                     Return HardwareAlarm.AlarmType.MoldManagerMissingMap
                 Case Else
                     Throw New NotImplementedException()
@@ -1058,11 +1058,11 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
                 WriteLabeledValue(I18N_EnableFeDetection, TrueOrFalseToUser(setup._FE_Auto_Recovery_Enabled.PendingUserValue))
                 ' Codes other than 1, 2 and 3 leave the cell blank.
                 Select Case setup._SetFESignalTrigger.PendingUserValue
-                    Case 2
+                    Case eFESignalTrigger.EOI
                         lblText = I18N_EOI
-                    Case 3
+                    Case eFESignalTrigger.MOLD_OPEN
                         lblText = I18N_gssMoldOpened
-                    Case 1
+                    Case eFESignalTrigger.IMMEDIATE
                         lblText = I18N_zImmediately
                     Case Else
                         lblText = "&nbsp;"

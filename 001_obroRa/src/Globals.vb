@@ -792,9 +792,9 @@ Public Module Globals
                 Throw New ArgumentException()
         End Select
         Select Case intStartsOn
-            Case 4
+            Case StepSequencer.MoveTriggerType.MC_ON
                 Return 0
-            Case 1, 5
+            Case StepSequencer.MoveTriggerType.SOI1_ON, StepSequencer.MoveTriggerType.SP1
                 Return Controller._ZoneAssignment(MotorId).PendingUserValue
             Case Else
                 Return 0

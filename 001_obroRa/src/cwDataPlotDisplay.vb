@@ -666,7 +666,7 @@ Public Class cwDataPlotDisplay
                 Dim index As Integer = 0
 
                 Select Case Controller._ZoneAssignment(_motorIndex).PendingUserValue
-                    Case 1
+                    Case InjAssignment.Inj1
                         index = gathered.SOI1.FindIndex(Function(x) x = 1)
                     Case Else
                         index = gathered.SOI2.FindIndex(Function(x) x = 1)

@@ -373,7 +373,7 @@ Public Class cwDetailedCyclePlot
                 ' index 250 with a 0.002 s increment gives an offset of 0.5 s. A missing signal
                 ' gives an offset of -sampleTime.
                 Select Case Globals.Controller._ZoneAssignment(_selectedMotorIndex).PendingUserValue
-                    Case 1
+                    Case Globals.InjAssignment.Inj1
                         startPinTime = GatherData.SOI1.FindIndex(Function(x) x = 1)
                     Case Else
                         startPinTime = GatherData.SOI2.FindIndex(Function(x) x = 1)
