@@ -201,7 +201,7 @@ Public Class cwDataPlotDisplay
                         CountsToPressure(My.Settings.sngPlotAIRealMaxRange, -1, pressUnit)) Then
 
             My.Settings.sngPlotAIRealMinRange = 0
-            My.Settings.sngPlotAIRealMaxRange = CInt(PSIToeShopUnit(43500))
+            My.Settings.sngPlotAIRealMaxRange = CInt(PSIToeShopUnit(AiObject.DefaultPressureSpan))
             DebugItNow("Invalid Ai range in realTime Plot form and It automatic fixed")
             My.Settings.Save()
 

@@ -207,7 +207,7 @@ Public Class cwDetailedCyclePlot
                 'Ensure that the Settings have valid values
                 If Not IsValidRange(CountsToPressure(My.Settings.sngPlotAIRealMinRange, -1, u), CountsToPressure(My.Settings.sngPlotAIRealMaxRange, -1, u)) Then
                     My.Settings.sngPlotAIRealMinRange = 0
-                    My.Settings.sngPlotAIRealMaxRange = CInt(PSIToeShopUnit(43500))
+                    My.Settings.sngPlotAIRealMaxRange = CInt(PSIToeShopUnit(AiObject.DefaultPressureSpan))
                     DebugItNow("Invalid Ai range in realTime Plot form and It automatic fixed")
                     My.Settings.Save()
                 End If
