@@ -3,7 +3,7 @@ Public Class ConnectionSvc
 
     Private Shared _lock As New Object
 
-    Private _address As New ConnectionInfo
+    Private _connection As New ConnectionInfo
 
     Public Shared ReadOnly Property Current As ConnectionSvc
         Get
@@ -18,13 +18,13 @@ Public Class ConnectionSvc
 
     Public ReadOnly Property Connection As ConnectionInfo
         Get
-            Return _address
+            Return _connection
         End Get
     End Property
 
     Public ReadOnly Property Address As String
         Get
-            Return _address.IpAddress
+            Return _connection.IpAddress
         End Get
     End Property
 

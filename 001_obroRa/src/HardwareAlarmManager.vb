@@ -40,7 +40,7 @@ Public Class HardwareAlarmManager
 
     Public Function GetAlarms() As HardwareAlarm()
         SyncLock _lock
-            Return _history.Where(Function(a) Not String.IsNullOrEmpty(a.Text)).ToArray()
+            Return _activeAlarms.Where(Function(a) Not String.IsNullOrEmpty(a.Text)).ToArray()
         End SyncLock
     End Function
 
@@ -51,7 +51,7 @@ Public Class HardwareAlarmManager
 
     Public Function IsInAlarm(alarm As HardwareAlarm.AlarmType, motor As Integer) As Boolean
         SyncLock _lock
-            Return _history.Any(Function(h) h.Motor = motor And h.Alarm = alarm)
+            Return _activeAlarms.Any(Function(h) h.Motor = motor And h.Alarm = alarm)
         End SyncLock
     End Function
 
@@ -62,23 +62,23 @@ Public Class HardwareAlarmManager
     Public Sub PurgeExcessMotors(numMotors As Integer)
         SyncLock _lock
             Dim toRemove As New List(Of HardwareAlarm)()
-            ' Matches are collected first because removing from _history while enumerating it
+            ' Matches are collected first because removing from _activeAlarms while enumerating it
             ' would throw.
-            For Each alarm In _history
+            For Each alarm In _activeAlarms
                 If alarm.Motor >= numMotors Then
                     toRemove.Add(alarm)
                 End If
             Next
             If toRemove.Count > 0 Then
                 For Each alarm In toRemove
-                    _history.Remove(alarm)
+                    _activeAlarms.Remove(alarm)
                 Next
                 RaiseEvent AlarmsChanged(Me, EventArgs.Empty)
             End If
         End SyncLock
     End Sub
 
-    Private _history As New List(Of HardwareAlarm)()
+    Private _activeAlarms As New List(Of HardwareAlarm)()
     Private Sub OnAlarmsChanged(sender As Object, e As PMAC.AlarmsChangedEventArgs)
         SyncLock _lock
             Dim changed As Boolean = False
@@ -104,8 +104,8 @@ Public Class HardwareAlarmManager
     ''' </summary>
     Public Sub RemoveAllAlarm()
         SyncLock _lock
-            For x As Integer = _history.Count - 1 To 0 Step -1
-                _history.RemoveAt(x)
+            For x As Integer = _activeAlarms.Count - 1 To 0 Step -1
+                _activeAlarms.RemoveAt(x)
             Next
         End SyncLock
     End Sub
@@ -118,8 +118,8 @@ Public Class HardwareAlarmManager
         SyncLock _lock
             Dim updated As Boolean = False
             Dim existing As Integer = -1
-            For x As Integer = 0 To _history.Count - 1
-                If _history(x).Alarm = alarm.Alarm AndAlso _history(x).Motor = alarm.Motor Then
+            For x As Integer = 0 To _activeAlarms.Count - 1
+                If _activeAlarms(x).Alarm = alarm.Alarm AndAlso _activeAlarms(x).Motor = alarm.Motor Then
                     existing = x
                     Exit For
                 End If
@@ -127,7 +127,7 @@ Public Class HardwareAlarmManager
 
             If alarm.Action = HardwareAlarm.AlarmChange.Clear Then
                 If existing <> -1 Then
-                    _history.RemoveAt(existing)
+                    _activeAlarms.RemoveAt(existing)
                     updated = True
                 End If
             Else
@@ -152,7 +152,7 @@ Public Class HardwareAlarmManager
         If alarm IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(alarm.Text) AndAlso alarm.TimeStamp <> DateTime.MinValue Then
             ' The lock is reentrant, so taking it again on the caller's thread does not deadlock.
             SyncLock _lock
-                _history.Add(alarm)
+                _activeAlarms.Add(alarm)
             End SyncLock
             If _errorLoggingSvc IsNot Nothing Then
                 ' The log line is text, user and timestamp, separated by tabs.
