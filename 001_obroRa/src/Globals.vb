@@ -792,9 +792,9 @@ Public Module Globals
                 Throw New ArgumentException()
         End Select
         Select Case intStartsOn
-            Case 4
+            Case StepSequencer.MoveTriggerType.MC_ON
                 Return 0
-            Case 1, 5
+            Case StepSequencer.MoveTriggerType.SOI1_ON, StepSequencer.MoveTriggerType.SP1
                 Return Controller._ZoneAssignment(MotorId).PendingUserValue
             Case Else
                 Return 0
@@ -832,11 +832,11 @@ Public Module Globals
         Select Case injectionSignal
             ' This is a fix for screws on INJ1 here if it is set to start on SOI 2 do not leave it starting on SOI 2 for ever
             Case 1
-                Return Controller._ZoneAssignment(iMotor).PendingUserValue = 1 And
+                Return Controller._ZoneAssignment(iMotor).PendingUserValue = InjAssignment.Inj1 And
                        (iStartsOn = StepSequencer.MoveTriggerType.SOI1_ON OrElse iStartsOn = StepSequencer.MoveTriggerType.SP1)
 
             Case 2
-                Return Controller._ZoneAssignment(iMotor).PendingUserValue = 2 And
+                Return Controller._ZoneAssignment(iMotor).PendingUserValue = InjAssignment.Inj2 And
                        (iStartsOn = StepSequencer.MoveTriggerType.SOI1_ON OrElse iStartsOn = StepSequencer.MoveTriggerType.SP1)
 
             Case Else
@@ -1129,7 +1129,7 @@ Public Module Globals
     ''' scaled by the largest pressure span instead.
     ''' </summary>
     Public Function CountsToPressure(counts As Single, aiID As Integer, pressureUnits As PressureUnitsType) As Single
-        Dim sngPressure As Single = CSng(counts)
+        Dim sngPressure As Single = counts
 
         Dim blnIsActive As Boolean = GlobalAiObj.GetActiveIDs(ValueSelector.PendingValue).Contains(aiID)
         Dim intIndex As Integer = If(blnIsActive, GlobalAiObj.GetAnalogIndexFromID(aiID), -1)
@@ -1157,7 +1157,7 @@ Public Module Globals
     ''' 3000 gives 15000 + 200 = 15200 counts.
     ''' </summary>
     Public Function PressureToCounts(value As Single, aiID As Integer, pressureUnits As PressureUnitsType) As Single
-        Dim sngCounts As Single = CSng(value)
+        Dim sngCounts As Single = value
 
         Dim blnIsActive As Boolean = GlobalAiObj.GetActiveIDs(ValueSelector.PendingValue).Contains(aiID)
         Dim intIndex As Integer = If(blnIsActive, GlobalAiObj.GetAnalogIndexFromID(aiID), -1)
