@@ -510,9 +510,9 @@ Public Class UpdaterHelpers
         Dim rm As New System.Resources.ResourceManager("obroRa.Resources", GetType(AppBootstrapper).Assembly)
         ' If the resource is absent, GetObject returns Nothing and the Write below throws
         ' before the updater is started.
-        Dim decoy_bin As Byte() = CType(rm.GetObject("ralbeto_package"), Byte())
+        Dim packageBytes As Byte() = CType(rm.GetObject("ralbeto_package"), Byte())
         Using writer As New IO.BinaryWriter(IO.File.Open(filepath, IO.FileMode.OpenOrCreate))
-            writer.Write(decoy_bin)
+            writer.Write(packageBytes)
         End Using
 
         ' Positional arguments in a fixed order: version, ip, user, password, package path,
