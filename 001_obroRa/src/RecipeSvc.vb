@@ -467,9 +467,9 @@ Public Class RecipeSvc
                     Dim schema As String
 
                     schema = My.Resources.SetupGraph
-                    Dim abc = XDocument.Parse(schema)
+                    Dim schemaDocument = XDocument.Parse(schema)
 
-                    _schemas.Add("", abc.CreateReader())
+                    _schemas.Add("", schemaDocument.CreateReader())
                 Catch ex As Exception
                     Me.Log().Debug("Cannot find setup schema")
                 End Try

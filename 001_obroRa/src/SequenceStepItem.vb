@@ -64,20 +64,20 @@ Public Class SequenceStepItem
         Dim startvalues(maxindex) As String
         Dim empty As Boolean = False
 
-        Dim testdub As Object
+        Dim shownValue As Object
         For i = 0 To maxindex
             If i <= maxvalid Then
                 If GetType(IoVar(Of Double)).IsAssignableFrom(values(i).GetType) Then
-                    testdub = DirectCast(values(i), IoVar(Of Double)).PendingUserValue
+                    shownValue = DirectCast(values(i), IoVar(Of Double)).PendingUserValue
                 ElseIf GetType(IoVar(Of Single)).IsAssignableFrom(values(i).GetType) Then
-                    testdub = DirectCast(values(i), IoVar(Of Single)).PendingUserValue
+                    shownValue = DirectCast(values(i), IoVar(Of Single)).PendingUserValue
                 Else
-                    testdub = values(i)
+                    shownValue = values(i)
                 End If
                 ' An IoVar is shown by its pending user value, not its committed one. A Double is
                 ' formatted to the field's decimal places, so 3.14159 with 2 places shows "3.14".
-                If GetType(Double).IsAssignableFrom(testdub.GetType) Then
-                    startvalues(i) = CDbl(testdub).ToString(String.Format("F{0}", GetDecimalPlaces(item, i)))
+                If GetType(Double).IsAssignableFrom(shownValue.GetType) Then
+                    startvalues(i) = CDbl(shownValue).ToString(String.Format("F{0}", GetDecimalPlaces(item, i)))
                 Else
                     startvalues(i) = values(i).ToString
                 End If

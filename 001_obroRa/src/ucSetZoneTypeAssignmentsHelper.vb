@@ -115,10 +115,10 @@ Public Class ucSetZoneTypeAssignmentsHelper
         ' Row i is added at position i, and the map click handler relies on this when it looks up
         ' Controls.Item(nozzle ID).
         For i As Integer = 0 To giNumMotorsMinusOne
-            Dim aPU As New ucZonePinType(i)
-            aPU.IsPinType = IsPinType
-            AddHandler aPU.NozzleClicked, AddressOf ucZonePinType_NozzleClicked
-            FlowLayoutPanel1.Controls.Add(aPU)
+            Dim zonePinType As New ucZonePinType(i)
+            zonePinType.IsPinType = IsPinType
+            AddHandler zonePinType.NozzleClicked, AddressOf ucZonePinType_NozzleClicked
+            FlowLayoutPanel1.Controls.Add(zonePinType)
         Next
     End Sub
 

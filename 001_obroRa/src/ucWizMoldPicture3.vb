@@ -65,12 +65,12 @@ Public Class ucWizMoldPicture3
             camera.isWizard = True
             Controls.Add(camera)
             UI.Helper.CenterInParent(camera)
-            AddHandler camera.PicTaken, AddressOf getcam
+            AddHandler camera.PicTaken, AddressOf camera_PicTaken
             AddHandler camera.Retry, AddressOf DisableNext
         Else
             ' Make sure to remove this handler as this object is only
             ' disposed when the app terminates
-            RemoveHandler camera.PicTaken, AddressOf getcam
+            RemoveHandler camera.PicTaken, AddressOf camera_PicTaken
             RemoveHandler camera.Retry, AddressOf DisableNext
             camera.KillMe()
             camera.Dispose()
@@ -81,7 +81,7 @@ Public Class ucWizMoldPicture3
         CType(TopLevelControl, WizardForm).DisableButtons(WizardForm.ButtonFlags.NextButton)
     End Sub
 
-    Private Sub getcam(cam As CameraPopup)
+    Private Sub camera_PicTaken(cam As CameraPopup)
         Dim image As System.Drawing.Image = cam.Image
         ' The picture is named after the current mold image file, or after the setup name when no
         ' image is set yet.
