@@ -1367,7 +1367,6 @@ Partial Public Class MotorParameters
 
     End Sub
     Public Sub DumpSteps(iMotor As Integer, annotation As String)
-        Dim me_ As ControllerParameters = Globals.Controller
 
 
         For i As Integer = 0 To Me._ss_num_steps(iMotor).PendingUserValue - 1
@@ -1443,7 +1442,6 @@ Partial Public Class MotorParameters
     End Sub
 
     Private Sub _CopyStep(ByVal stepFrom As Integer, ByVal stepTo As Integer, ByVal motorFrom As Integer, ByVal motorTo As Integer, ByVal copyPIDs As Boolean)
-        Dim me_ As ControllerParameters = Globals.Controller
         _ss_cavityPressureID(stepTo, motorTo).PendingUserValue = _ss_cavityPressureID(stepFrom, motorFrom).PendingUserValue
         _ss_cavityPressureValue(stepTo, motorTo).PendingUserValue = _ss_cavityPressureValue(stepFrom, motorFrom).PendingUserValue
 
