@@ -10,7 +10,7 @@ Public Class ProcessMonitoringParameters
     Public Property NumCyclesToDisplay As New SetupVar(Of Integer)
     Public Property UseHistory As New SetupVar(Of Boolean)
     ' Cycle Flag
-    Public MotorPM(24 - 1) As PM_Motor
+    Public MotorPM(MotorParameters.MaxMotors - 1) As PM_Motor
 
 
     Public Sub New()

@@ -886,14 +886,14 @@ Public Class Setup
         ' Marks the cells already used by existing nozzles. Two nozzles in the same cell mark it
         ' only once.
         For i = 0 To oldCount - 1
-            X = (size * Me.MoldSetup(i).X.PendingUserValue) \ 900
-            Y = (size * Me.MoldSetup(i).Y.PendingUserValue) \ 900
+            X = (size * Me.MoldSetup(i).X.PendingUserValue) \ MoldMap.StdDimension
+            Y = (size * Me.MoldSetup(i).Y.PendingUserValue) \ MoldMap.StdDimension
             grid(Y, X) = True
         Next
 
         Y = 0
         X = 0
-        Dim interval As Double = CDbl(900) / size
+        Dim interval As Double = MoldMap.StdDimension / size
         ' New nozzles take the first free cells in row-major order, and their descriptions become
         ' their 1-based numbers.
         For i = oldCount To newCount - 1
@@ -1260,7 +1260,7 @@ Public Class Setup
         Dim moldImage As Image = Me.GetImage()
         Dim bitmapLongSide As Integer = Math.Max(moldImage.Width, moldImage.Height)
         Dim scaleFactor As Single = bitmapLongSide / 900.0F
-        Dim nozzleSizeDbl As Single = scaleFactor * 50.0! 'nozzlesize
+        Dim nozzleSizeDbl As Single = scaleFactor * MoldMapNozzle.StdDimension 'nozzlesize
         Dim xCornerOffset As Integer = (bitmapLongSide - moldImage.Width) \ 2
         Dim yCornerOffset As Integer = (bitmapLongSide - moldImage.Height) \ 2
         Dim maxXpoint As Integer = CInt(Math.Floor(CDbl(xCornerOffset + moldImage.Width - nozzleSizeDbl)))
