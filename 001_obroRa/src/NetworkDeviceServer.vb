@@ -349,8 +349,7 @@ Public Class NetworkDeviceServer
 
         ' True only for a reply ending in "=1"; "p662=1" passes, "p662=10" and an empty reply do
         ' not.
-        Dim result = Not String.IsNullOrEmpty(response) AndAlso response.Trim.EndsWith("=1")
-        Return result
+        Return Not String.IsNullOrEmpty(response) AndAlso response.Trim.EndsWith("=1")
     End Function
 End Class
 

@@ -11,11 +11,9 @@ Public Class PlotHelper
     ' The new simulator takes the interval from the PlottingSampleRate setting, and any other mode
     ' uses the sample time of the last gathered data.
     If TheRunMode = RunMode.NewSimulator Then
-      Dim sampleRate As Double = CDbl(Locator.Current.GetService(Of ISettingsSvc)()("PlottingSampleRate"))
-      Return sampleRate
+      Return CDbl(Locator.Current.GetService(Of ISettingsSvc)()("PlottingSampleRate"))
     Else
-      Dim tbval As Double = _pmac.LastGatheredData.mSampleTime
-      Return tbval
+      Return _pmac.LastGatheredData.mSampleTime
     End If
 
   End Function
