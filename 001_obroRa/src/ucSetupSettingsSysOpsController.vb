@@ -35,7 +35,7 @@ Public Class ucSetupSettingsSysOpsController
         Try
             ' These two values have no keypad entry, so they are copied into pending values here,
             ' before Commit.
-            Globals.Controller.closePinsWhenGateOpen.PendingUserValue = CBool(obYes.Checked)
+            Globals.Controller.closePinsWhenGateOpen.PendingUserValue = obYes.Checked
             Globals.Controller.Enable_Cycle_time_Monitoring.PendingUserValue = chkCycleTimeMonitoring.Checked
             CommittableVarBase.Commit()
             My.Settings.Save()
@@ -160,7 +160,7 @@ Public Class ucSetupSettingsSysOpsController
 
             obYes.Checked = Globals.Controller.closePinsWhenGateOpen.UserValue
             ' Keeps the two option buttons mutually exclusive.
-            obNo.Checked = Not CBool(obYes.Checked)
+            obNo.Checked = Not obYes.Checked
 
             ' Max cycle time monitoring- could be a factor of the time a gate is allowed to open to override a pulse
 
