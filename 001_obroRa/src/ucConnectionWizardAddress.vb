@@ -23,21 +23,21 @@ Public Class ucConnectionWizardAddress
             lblPingResult.Text = String.Empty
         End If
     End Sub
-    Private IPaddressOpj As IPAddress
+    Private _ipAddress As IPAddress
 #End Region
 
 #Region " Public Functions "
     Public Overrides Sub Initialize()
         ' Built from the address stored on the wizard form and the four inputs, so the step
         ' reopens with the last accepted address.
-        IPaddressOpj = New IPAddress(ConnectionWizardForm.Address, tboxIPAddress1, tboxIPAddress2, tboxIPAddress3, tboxIPAddress4)
+        _ipAddress = New IPAddress(ConnectionWizardForm.Address, tboxIPAddress1, tboxIPAddress2, tboxIPAddress3, tboxIPAddress4)
         _UpdateUI()
     End Sub
     Public Overrides Sub PerformAction(ByVal e As WizardForm.CompletedEventArgs)
         If e.Action = WizardForm.Action.NextStep Then
             ' The address is written back only when moving forward; Cancel leaves the stored
             ' address untouched.
-            ConnectionWizardForm.Address = IPaddressOpj.ToString
+            ConnectionWizardForm.Address = _ipAddress.ToString
         ElseIf e.Action = WizardForm.Action.Cancel Then
             If Not ConnectionMgr.Current.IsConnected Then
                 'if disconnected now, notify the connection manager
@@ -79,7 +79,7 @@ Public Class ucConnectionWizardAddress
         If Globals.TheRunMode = Globals.RunMode.LiveController Then
             Dim ping As New System.Net.NetworkInformation.Ping()
             Try
-                Dim reply As System.Net.NetworkInformation.PingReply = ping.Send(IPaddressOpj.ToString)
+                Dim reply As System.Net.NetworkInformation.PingReply = ping.Send(_ipAddress.ToString)
                 result = (reply.Status = System.Net.NetworkInformation.IPStatus.Success)
             Catch
                 result = False
@@ -99,7 +99,7 @@ Public Class ucConnectionWizardAddress
     Private Sub _UpdateUI()
         Try
             ' An exception during validation is treated like an invalid address.
-            If IPaddressOpj.validateIP Then
+            If _ipAddress.validateIP Then
                 ' IP Address is valid, enable the next button
                 ConnectionWizardForm.DisableButtons(WizardForm.ButtonFlags.None)
             Else
