@@ -243,7 +243,7 @@ namespace obroRa.Networking.Firmware
 
                         // HPU counts as on only if it is available and bit 1 of the machine status
                         // is set.
-                        controller.p_HPU_is_on = (BitField.Test(controller.Ecat_IMM_Status, 1) && controller.p_HPU_available);
+                        controller.p_HPU_is_on = (BitField.Test(controller.Ecat_IMM_Status, Controller.ImmStatusBit_HpuMotorRunning) && controller.p_HPU_available);
                     }
 
                     controller.p_active_state = Controller.ActiveState.k_as_waiting_to_home;

@@ -388,7 +388,7 @@ namespace obroRa.Networking.Firmware
                     // is dropped.
                     if (!Timer(5))
                         return step;
-                    if (!BitField.Test(controller.Ecat_IMM_Status, 1))
+                    if (!BitField.Test(controller.Ecat_IMM_Status, Controller.ImmStatusBit_HpuMotorRunning))
                     {
                         Set_HPU_Run_Cmd(controller, false);
                         controller.p_HPU_is_on = false;
@@ -414,7 +414,7 @@ namespace obroRa.Networking.Firmware
                     // the charge. If it is not confirmed, the pump is stopped.
                     if (!Timer(15))
                         return step;
-                    if (BitField.Test(controller.Ecat_IMM_Status, 1))
+                    if (BitField.Test(controller.Ecat_IMM_Status, Controller.ImmStatusBit_HpuMotorRunning))
                     {
                         controller.p_HPU_is_on = true;
                     }

@@ -567,18 +567,18 @@ namespace obroRa.Networking.Models
         }
         internal double ecatValue(int index) { return ECAT[0].IO[index].Data; }
 
-        internal bool Ecat_MC(double imm_status) { return BitField.Test(imm_status, 3); }
-        internal bool Ecat_SOI1(double imm_status) { return BitField.Test(imm_status, 4); }
-        internal bool Ecat_SOI2(double imm_status) { return BitField.Test(imm_status, 6); }
-        internal bool Ecat_Safety_Gates(double imm_status) { return BitField.Test(imm_status, 5); }
-        internal bool Ecat_Mold_Temp(double imm_status) { return BitField.Test(imm_status, 2); }
+        internal bool Ecat_MC(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_MoldClosed); }
+        internal bool Ecat_SOI1(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_StartOfInjection1); }
+        internal bool Ecat_SOI2(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_StartOfInjection2); }
+        internal bool Ecat_Safety_Gates(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_SafetyGate); }
+        internal bool Ecat_Mold_Temp(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_MoldTemperature); }
         internal bool Ecat_eStop(double imm_status) { return BitField.Test(imm_status, eStop_bit); }
-        internal bool Ecat_Extra_Inj(double imm_status) { return BitField.Test(imm_status, 8); }
-        internal bool Ecat_HPU_oil_level(double imm_status) { return BitField.Test(imm_status, 14); }
-        internal bool Ecat_HPU_oil_temp(double imm_status) { return BitField.Test(imm_status, 12); }
-        internal bool Ecat_HPU_oil_filter(double imm_status) { return BitField.Test(imm_status, 8); }
-        internal bool Ecat_HPU_acc_charged(double imm_status) { return BitField.Test(imm_status, 10); }
-        internal bool Ecat_HPU_motor_running(double imm_status) { return BitField.Test(imm_status, 1); }
+        internal bool Ecat_Extra_Inj(double imm_status) { return BitField.Test(imm_status, extra_inj_bit); }
+        internal bool Ecat_HPU_oil_level(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_HpuOilLevel); }
+        internal bool Ecat_HPU_oil_temp(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_HpuOilTemperature); }
+        internal bool Ecat_HPU_oil_filter(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_HpuOilFilter); }
+        internal bool Ecat_HPU_acc_charged(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_HpuAccumulatorCharged); }
+        internal bool Ecat_HPU_motor_running(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_HpuMotorRunning); }
 
         public HPU HPU { get; private set; } = new HPU();
 
@@ -705,12 +705,12 @@ namespace obroRa.Networking.Models
         {
             var status = GetCommonImmStatus();
             // The pump motor runs while its run command output is on.
-            BitField.SetTo(ref status, 1, !HPU.MotorNotRunning && p_a_hpu_control >= 0 && ECAT[0].IO[p_a_hpu_control].Data != 0);
+            BitField.SetTo(ref status, ImmStatusBit_HpuMotorRunning, !HPU.MotorNotRunning && p_a_hpu_control >= 0 && ECAT[0].IO[p_a_hpu_control].Data != 0);
             if (p_HPU_oil_filter_enabled)
-                BitField.SetTo(ref status, 8, !HPU.FilterClogged);
-            BitField.SetTo(ref status, 10, !HPU.AccumulatorNotCharged);
-            BitField.SetTo(ref status, 12, !HPU.OilTemperatureHigh);
-            BitField.SetTo(ref status, 14, !HPU.OilLevelLow);
+                BitField.SetTo(ref status, ImmStatusBit_HpuOilFilter, !HPU.FilterClogged);
+            BitField.SetTo(ref status, ImmStatusBit_HpuAccumulatorCharged, !HPU.AccumulatorNotCharged);
+            BitField.SetTo(ref status, ImmStatusBit_HpuOilTemperature, !HPU.OilTemperatureHigh);
+            BitField.SetTo(ref status, ImmStatusBit_HpuOilLevel, !HPU.OilLevelLow);
             return status;
         }
 
@@ -721,13 +721,13 @@ namespace obroRa.Networking.Models
         private long GetCommonImmStatus()
         {
             var status = (long)0;
-            BitField.SetTo(ref status, 2, !IMM.TemperatureSpReached);
-            BitField.SetTo(ref status, 3, IMM.MoldClosed);
-            BitField.SetTo(ref status, 4, IMM.Screws[0].IsInjecting);
-            BitField.SetTo(ref status, 5, IMM.SafetyGate == Imm.SafetyGateCondition.Closed);
+            BitField.SetTo(ref status, ImmStatusBit_MoldTemperature, !IMM.TemperatureSpReached);
+            BitField.SetTo(ref status, ImmStatusBit_MoldClosed, IMM.MoldClosed);
+            BitField.SetTo(ref status, ImmStatusBit_StartOfInjection1, IMM.Screws[0].IsInjecting);
+            BitField.SetTo(ref status, ImmStatusBit_SafetyGate, IMM.SafetyGate == Imm.SafetyGateCondition.Closed);
             // Bit 6 stays 0 unless the second injection unit is enabled.
             if (p_inj_2_enabled)
-                BitField.SetTo(ref status, 6, IMM.Screws[1].IsInjecting);
+                BitField.SetTo(ref status, ImmStatusBit_StartOfInjection2, IMM.Screws[1].IsInjecting);
             BitField.SetTo(ref status, eStop_bit, IMM.EStop == Imm.EStopCondition.NotPressed);
             // Only the SOP choice drives the extra bit. SOP2 and any unlisted value leave it
             // clear.
