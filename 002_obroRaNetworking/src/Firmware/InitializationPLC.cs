@@ -211,11 +211,11 @@ namespace obroRa.Networking.Firmware
                             {
                                 // Per-motor value in P[6600+i], chosen by controller type and
                                 // motor; only motors below p_num_motors are set.
-                                controller.P[6600 + i] = 2531.646;
+                                controller.P[Controller.p_i_cnts_per_mm + i] = 2531.646;
                             }
                             else
                             {
-                                controller.P[6600 + i] = controller.UseParkerMotor ? 10000 : 3276.8;
+                                controller.P[Controller.p_i_cnts_per_mm + i] = controller.UseParkerMotor ? 10000 : 3276.8;
                             }
 
                             controller.Motor[motorNum].InvAmax = 0.2;

@@ -302,7 +302,7 @@ namespace obroRa.Networking.Firmware
                                 var x = GetEcatInt16(controller.ECAT[0].IO[address].Data);
                                 // Stores the signed current scaled by 1/100 in P[120+j], one per
                                 // motor in order.
-                                controller.P[120 + j] = x / 100.0;
+                                controller.P[Controller.p_i_motor_current + j] = x / 100.0;
 
                                 j += 1;
                                 address += yeah;

@@ -477,7 +477,7 @@ namespace obroRa.Networking.Firmware
                         FeLimit[iMotor] = controller.Motor[MotorNum].WarnFeLimit;
                         controller.Motor[MotorNum].WarnFeLimit = 0;
                         controller.Motor[MotorNum].Servo.MaxInt = 0;
-                        controller.Motor[MotorNum].JogSpeed = controller.P[6600 + iMotor] / 1000;
+                        controller.Motor[MotorNum].JogSpeed = controller.P[Controller.p_i_cnts_per_mm + iMotor] / 1000;
                         preload_selected[iMotor] = true;
                     }
 
@@ -527,7 +527,7 @@ namespace obroRa.Networking.Firmware
                     Mark();
                     // Per-motor preload status: 0 means pending, 1 stopped or captured, 2 still
                     // moving after the timeout, 3 push timed out, and 4 reached maximum travel.
-                    controller.P[557 + iMotor] = 0; // preload_nuGate
+                    controller.P[Controller.p_i_preload_status + iMotor] = 0; // preload_nuGate
                     return (int)TickStep.ApplyPreLoadStopLoopDelay;
 
                 case TickStep.ApplyPreLoadStopLoopDelay:
@@ -536,7 +536,7 @@ namespace obroRa.Networking.Firmware
                     {
                         return step;
                     }
-                    controller.P[557 + iMotor]
+                    controller.P[Controller.p_i_preload_status + iMotor]
                                 = (!controller.Motor[MotorNum].DesVelZero) // preload_nuGate
                                 ? 2 // preload_nuGate
                                 : 1; // preload_nuGate
@@ -556,7 +556,7 @@ namespace obroRa.Networking.Firmware
                         return (int)TickStep.ApplyPreLoadFinish;
                     }
                     // Only motors that stopped cleanly (status 1) go on to the push.
-                    if( controller.P[557 + iMotor] 
+                    if( controller.P[Controller.p_i_preload_status + iMotor] 
                             != 1 ) // preload_nuGate
                     {
                         return (int)TickStep.ApplyPreLoadCaptureMotorLoopIter;
@@ -578,8 +578,8 @@ namespace obroRa.Networking.Firmware
                     // Keeps pushing while the magnitude of P[120+i] is below the threshold in
                     // P[6961+i], the time limit has not expired and the position is below maximum
                     // travel.
-                    if (Math.Abs(controller.P[120 + iMotor]) 
-                                < controller.P[6961 + iMotor] // preload_nuGate
+                    if (Math.Abs(controller.P[Controller.p_i_motor_current + iMotor]) 
+                                < controller.P[Controller.p_i_pre_load + iMotor] // preload_nuGate
                             && !Timer(timeout_duration_to_limit) 
                             && ActualPosition < MaxTravel)
                     {
@@ -591,24 +591,24 @@ namespace obroRa.Networking.Firmware
                     // is recorded as 4.
                     if (ActualPosition >= MaxTravel)
                     {
-                        controller.P[557 + iMotor] 
+                        controller.P[Controller.p_i_preload_status + iMotor] 
                                 = 4; // preload_nuGate
                     }
                     else if (Timer(timeout_duration_to_limit))
                     {
-                        controller.P[557 + iMotor] 
+                        controller.P[Controller.p_i_preload_status + iMotor] 
                                 = 3; // preload_nuGate
                     }
                     else
                     {
-                        controller.P[557 + iMotor] 
+                        controller.P[Controller.p_i_preload_status + iMotor] 
                                 = 1; // preload_nuGate
                     }
-                    if (controller.P[557 + iMotor] == 1) // preload_nuGate
+                    if (controller.P[Controller.p_i_preload_status + iMotor] == 1) // preload_nuGate
                     {
                         // Only a successful capture records the position, in millimetres from
                         // home.
-                        controller.P[6864 + iMotor]
+                        controller.P[Controller.p_i_closed_pos + iMotor]
                                 = (controller.Motor[MotorNum].ActPos 
                                 - controller.Motor[MotorNum].HomePos) / controller.p_cnts_per_mm(iMotor); // preload_nuGate
                     }

@@ -84,12 +84,12 @@ namespace obroRa.Networking.Firmware
         {
             for (int iMotor = 0; iMotor < controller.p_num_motors; iMotor++)
             {
-                controller.P[8136 + iMotor] = 0;
-                controller.P[73 + iMotor] = 0.0;
-                controller.P[7768 + iMotor] = 0;
-                controller.P[7792 + iMotor] = 0;
-                controller.P[7720 + iMotor] = 0;
-                controller.P[7744 + iMotor] = 0;
+                controller.P[Networking.Models.Controller.p_i_ss_notdone_counter + iMotor] = 0;
+                controller.P[Networking.Models.Controller.p_i_pin_opened_counter + iMotor] = 0.0;
+                controller.P[Networking.Models.Controller.p_i_forced_closed_counter + iMotor] = 0;
+                controller.P[Networking.Models.Controller.p_i_fe_total_counter + iMotor] = 0;
+                controller.P[Networking.Models.Controller.p_i_fe_recovery_ok_counter + iMotor] = 0;
+                controller.P[Networking.Models.Controller.p_i_fe_recovery_notok_counter + iMotor] = 0;
             }
             controller.p_turned_on_counter = 0;
             controller.p_mold_closed_counter = 0;
@@ -164,7 +164,7 @@ namespace obroRa.Networking.Firmware
                     // Toggles P[14] only for motors whose start bit and exec bit differ.
                     if (BitField.XorTest(controller.p_bf_start_synpid_from_fw, controller.p_bf_exec_synpid_from_synpid, iMotor))
                     {
-                        BitField.Toggle(ref controller.P[14], iMotor);
+                        BitField.Toggle(ref controller.P[Networking.Models.Controller.p_i_bf_start_synpid_from_fw], iMotor);
                     }
                 }
             }
@@ -299,7 +299,7 @@ namespace obroRa.Networking.Firmware
                             controller.p_bf_pin_fe_recover_failed = BitField.SetTo(controller.p_bf_pin_fe_recover_failed, iMotor, false);
                             controller.p_bf_pin_fe_recover_ok = BitField.SetTo(controller.p_bf_pin_fe_recover_ok, iMotor, false);
                             controller.p_fe_error[iMotor] = false;
-                            controller.P[557 + iMotor] = 0.0;
+                            controller.P[Networking.Models.Controller.p_i_preload_status + iMotor] = 0.0;
                             if (controller.p_enabled(iMotor) && controller.Motor[iMotor + 1].FeWarn)
                             {
                                 controller.Cmd("#" + (iMotor + 1) + "k");

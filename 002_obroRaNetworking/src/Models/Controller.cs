@@ -375,8 +375,8 @@ namespace obroRa.Networking.Models
         internal double p_ffe { get { return P[1130]; } }
         internal double p_slow_jog_inc { get { return P[1131]; } }
 
-        internal PinType p_pin_type(int motor) { return (PinType) P[1157 + motor]; }
-        internal double p_SynPID_Jog_Speed(int motor) { return P[1181 + motor]; }
+        internal PinType p_pin_type(int motor) { return (PinType) P[p_i_p_pin_type + motor]; }
+        internal double p_SynPID_Jog_Speed(int motor) { return P[p_i_p_SynPID_Jog_Speed + motor]; }
 
 
         internal const int sequence_steps = 1530;
@@ -597,7 +597,7 @@ namespace obroRa.Networking.Models
             get
             {
                 var setupName = new double[_maxSetupNameLength];
-                Array.Copy(Q, 2001, setupName, 0, _maxSetupNameLength);
+                Array.Copy(Q, QVariables.SetupNameIndex, setupName, 0, _maxSetupNameLength);
                 return QVariables.ToSetupName(setupName, 0);
             }
         }
@@ -653,7 +653,7 @@ namespace obroRa.Networking.Models
                 var setupLoader = new SetupLoader();
                 setupLoader.Load(this, name);
                 _useSynpid = setupLoader.UseSynpid;
-                Q[2000] = 1;
+                Q[QVariables.VersionNumberIndex] = 1;
                 WriteSetupName(name);
                 foreach (var motor in Motor)
                     motor.Initialize();
@@ -672,7 +672,7 @@ namespace obroRa.Networking.Models
         private void WriteSetupName(string setupName)
         {
             var setupNameDigits = QVariables.FromSetupName(Path.GetFileNameWithoutExtension(setupName));
-            Array.Copy(setupNameDigits, 0, Q, 2001, setupNameDigits.Length);
+            Array.Copy(setupNameDigits, 0, Q, QVariables.SetupNameIndex, setupNameDigits.Length);
         }
 
         public void Save(string path)
