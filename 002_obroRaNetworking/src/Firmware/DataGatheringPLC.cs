@@ -44,9 +44,9 @@ namespace obroRa.Networking.Firmware
                     // start-on-mould-close is set; otherwise it waits for start of injection.
                     if (!controller.p_mold_clamped_enabled || !controller.p_start_gather_on_mc)
                     {
-                        return 2;
+                        return (int)TickStep.WaitForSOI_Start;
                     }
-                    return 1;
+                    return (int)TickStep.WaitForMC;
                 case TickStep.WaitForMC:
                     // Waits while the mould-closed positive transition has not been seen; the
                     // transition jumps straight to starting gathering, skipping the injection
@@ -56,14 +56,14 @@ namespace obroRa.Networking.Firmware
                         p_DataGathering_Status = 1;
                         break;
                     }
-                    return 4;
+                    return (int)TickStep.DataGatheringStart;
                 case TickStep.WaitForSOI_Start:
                     p_waiting_for_cycle_start = true;
-                    return 3;
+                    return (int)TickStep.WaitForSOI_Test;
                 case TickStep.WaitForSOI_Test:
                     if (!p_Data_Gathering_Enabled || !p_waiting_for_cycle_start)
                     {
-                        return 4;
+                        return (int)TickStep.DataGatheringStart;
                     }
                     p_DataGathering_Status = 2;
                     // Any enabled injection unit's start clears the wait flag; unit 2 counts only
@@ -82,12 +82,12 @@ namespace obroRa.Networking.Firmware
                     }
                     if (!p_waiting_for_cycle_start)
                     {
-                        return 4;
+                        return (int)TickStep.DataGatheringStart;
                     }
                     break;
                 case TickStep.DataGatheringStart:
                     Mark();
-                    return 5;
+                    return (int)TickStep.DataGatheringStartDelay;
                 case TickStep.DataGatheringStartDelay:
                     // Mark in the previous step sets the reference time for this 0.01 delay.
                     if (!Timer(0.01))
@@ -114,9 +114,9 @@ namespace obroRa.Networking.Firmware
                         // In mould-close mode the flag is raised again so the next step also sees
                         // start of injection before moving to the stop trigger.
                         p_waiting_for_cycle_start = true;
-                        return 6;
+                        return (int)TickStep.WaitForEndOfCycle;
                     }
-                    return 7;
+                    return (int)TickStep.WaitForStopTrigger;
                 case TickStep.WaitForEndOfCycle:
                     // Stays here until an injection start clears the flag, then goes to choose the
                     // stop trigger.
@@ -137,18 +137,18 @@ namespace obroRa.Networking.Firmware
                         }
                         break;
                     }
-                    return 7;
+                    return (int)TickStep.WaitForStopTrigger;
                 case TickStep.WaitForStopTrigger:
                     if (!controller.p_mold_clamped_enabled || !controller.p_end_gather_on_mc)
                     {
-                        return 9;
+                        return (int)TickStep.WaitForEOI;
                     }
-                    return 8;
+                    return (int)TickStep.WaitForMO;
                 case TickStep.WaitForMO:
                     p_DataGathering_Status = 3;
                     if (!p_Data_Gathering_Enabled || controller.p_mold_closed_NT)
                     {
-                        return 10;
+                        return (int)TickStep.DataGatheringDone;
                     }
                     break;
                 case TickStep.WaitForEOI:
@@ -157,13 +157,13 @@ namespace obroRa.Networking.Firmware
                     // taken as end of injection.
                     if (!p_Data_Gathering_Enabled || (!controller.p_soi_1_PT && !controller.p_soi_2_PT && !controller.p_soi_3_PT))
                     {
-                        return 10;
+                        return (int)TickStep.DataGatheringDone;
                     }
                     break;
                 case TickStep.DataGatheringDone:
                     p_DataGathering_Status = 5;
                     Mark();
-                    return 11;
+                    return (int)TickStep.DataGatheringDoneDelay;
                 case TickStep.DataGatheringDoneDelay:
                     // p_Extend_Data_Collection sets how long recording goes on after the stop
                     // trigger before Gather is disabled.
@@ -173,7 +173,7 @@ namespace obroRa.Networking.Firmware
                     }
                     controller.Gather.Enable = 0;
                     controller.p_Data_Gathered_Available = true;
-                    return 12;
+                    return (int)TickStep.WaitForDataCollected;
                 case TickStep.WaitForDataCollected:
                     p_DataGathering_Status = 6;
                     // Holds until the consumer clears p_Data_Gathered_Available, which marks the
@@ -183,7 +183,7 @@ namespace obroRa.Networking.Firmware
                         break;
                     }
                     Mark();
-                    return 13;
+                    return (int)TickStep.DataCollectedDelay;
                 case TickStep.DataCollectedDelay:
                     if (!Timer(0.01))
                     {
@@ -197,7 +197,7 @@ namespace obroRa.Networking.Firmware
                     {
                         return 0;
                     }
-                    return 14;
+                    return (int)TickStep.WaitForFinalMO;
                 case TickStep.WaitForFinalMO:
                     p_DataGathering_Status = 7;
                     if (controller.p_mold_closed_NT || !p_Data_Gathering_Enabled)
