@@ -323,12 +323,12 @@ namespace obroRa.Networking.Firmware
                             if (controller.p_control_mode(iMotor)
                                     == Controller.ControlMode.k_KeepPinClosedControl)
                             {
-                                // A zero controller type is handled like the LeGate types. These
+                                // SeGate is handled like the LeGate types. These
                                 // move by position jog to the closed point, and only after homing.
                                 if (controller.p_Controller_Type == Controller.ControllerType.k_LeGate1
                                         || controller.p_Controller_Type == Controller.ControllerType.k_LeGate2
                                         || controller.p_Controller_Type == Controller.ControllerType.k_LeGate
-                                        || controller.p_Controller_Type == 0
+                                        || controller.p_Controller_Type == Controller.ControllerType.k_SeGate
                                         )
                                 {
                                     MotorNum = iMotor + 1;
@@ -459,7 +459,7 @@ namespace obroRa.Networking.Firmware
                             continue;
                         }
                         // For these requests, only the selected motors get the preload.
-                        if (controller.preload_use_selection == 0 ||
+                        if (controller.preload_use_selection == Controller.HmiNewParameters.k_HMI_Idle ||
                             controller.preload_use_selection == Controller.HmiNewParameters.k_motor_home)
                         {
                                 if (!controller.p_selected(iMotor))
@@ -527,7 +527,7 @@ namespace obroRa.Networking.Firmware
                     Mark();
                     // Per-motor preload status: 0 means pending, 1 stopped or captured, 2 still
                     // moving after the timeout, 3 push timed out, and 4 reached maximum travel.
-                    controller.P[Controller.p_i_preload_status + iMotor] = 0; // preload_nuGate
+                    controller.P[Controller.p_i_preload_status + iMotor] = (int)Controller.PreloadStatus.k_preload_init; // preload_nuGate
                     return (int)TickStep.ApplyPreLoadStopLoopDelay;
 
                 case TickStep.ApplyPreLoadStopLoopDelay:
@@ -538,8 +538,8 @@ namespace obroRa.Networking.Firmware
                     }
                     controller.P[Controller.p_i_preload_status + iMotor]
                                 = (!controller.Motor[MotorNum].DesVelZero) // preload_nuGate
-                                ? 2 // preload_nuGate
-                                : 1; // preload_nuGate
+                                ? (int)Controller.PreloadStatus.k_preload_failed_to_move_back // preload_nuGate
+                                : (int)Controller.PreloadStatus.k_preload_status_OK; // preload_nuGate
                     return (int)TickStep.ApplyPreLoadStopLoopIter;
 
                 case TickStep.ApplyPreLoadStopLoopIter:
@@ -557,7 +557,7 @@ namespace obroRa.Networking.Firmware
                     }
                     // Only motors that stopped cleanly (status 1) go on to the push.
                     if( controller.P[Controller.p_i_preload_status + iMotor] 
-                            != 1 ) // preload_nuGate
+                            != (int)Controller.PreloadStatus.k_preload_status_OK ) // preload_nuGate
                     {
                         return (int)TickStep.ApplyPreLoadCaptureMotorLoopIter;
                     }
@@ -592,19 +592,19 @@ namespace obroRa.Networking.Firmware
                     if (ActualPosition >= MaxTravel)
                     {
                         controller.P[Controller.p_i_preload_status + iMotor] 
-                                = 4; // preload_nuGate
+                                = (int)Controller.PreloadStatus.k_preload_reached_max_travel; // preload_nuGate
                     }
                     else if (Timer(timeout_duration_to_limit))
                     {
                         controller.P[Controller.p_i_preload_status + iMotor] 
-                                = 3; // preload_nuGate
+                                = (int)Controller.PreloadStatus.k_preload_failed_to_find_gate; // preload_nuGate
                     }
                     else
                     {
                         controller.P[Controller.p_i_preload_status + iMotor] 
-                                = 1; // preload_nuGate
+                                = (int)Controller.PreloadStatus.k_preload_status_OK; // preload_nuGate
                     }
-                    if (controller.P[Controller.p_i_preload_status + iMotor] == 1) // preload_nuGate
+                    if (controller.P[Controller.p_i_preload_status + iMotor] == (int)Controller.PreloadStatus.k_preload_status_OK) // preload_nuGate
                     {
                         // Only a successful capture records the position, in millimetres from
                         // home.

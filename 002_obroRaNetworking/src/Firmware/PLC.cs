@@ -102,9 +102,8 @@ namespace obroRa.Networking.Firmware
         {
             for (int iMotor = 0; iMotor < controller.p_num_motors; iMotor++)
             {
-                // An assignment whose numeric value is 0 matches every motor regardless of its
-                // injection number.
-                if (controller.p_injection_number(iMotor) == iInj || (int)iInj == 0)
+                // k_InjAll matches every motor regardless of its injection number.
+                if (controller.p_injection_number(iMotor) == iInj || iInj == Networking.Models.Controller.InjectionAssignment.k_InjAll)
                 {
                     controller.p_close_pin_latch[iMotor] = false;
                 }
@@ -159,7 +158,7 @@ namespace obroRa.Networking.Firmware
         {
             for (int iMotor = 0; iMotor < controller.p_num_motors; iMotor++)
             {
-                if (controller.p_injection_number(iMotor) == iInj || (int)iInj == 0)
+                if (controller.p_injection_number(iMotor) == iInj || iInj == Networking.Models.Controller.InjectionAssignment.k_InjAll)
                 {
                     // Toggles P[14] only for motors whose start bit and exec bit differ.
                     if (BitField.XorTest(controller.p_bf_start_synpid_from_fw, controller.p_bf_exec_synpid_from_synpid, iMotor))
@@ -292,7 +291,7 @@ namespace obroRa.Networking.Firmware
                         {
                             return Finish();
                         }
-                        if (controller.p_injection_number(iMotor) == _inj || _inj == 0)
+                        if (controller.p_injection_number(iMotor) == _inj || _inj == Networking.Models.Controller.InjectionAssignment.k_InjAll)
                         {
                             controller.p_bf_ss_notdone_error = BitField.SetTo(controller.p_bf_ss_notdone_error, iMotor, false);
                             controller.p_bf_pin_opened_error = BitField.SetTo(controller.p_bf_pin_opened_error, iMotor, false);
