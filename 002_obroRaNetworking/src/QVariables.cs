@@ -78,32 +78,32 @@ namespace obroRa.Networking
         /// </summary>
         public static double[] FromSetupName(string name)
         {
-            List<char> tmp = new List<char>(name.ToCharArray());
+            List<char> chars = new List<char>(name.ToCharArray());
 
-            tmp.Add('\0');
-            if ((tmp.Count & 1) == 1)
+            chars.Add('\0');
+            if ((chars.Count & 1) == 1)
             {
-                tmp.Add('\0');
+                chars.Add('\0');
             }
-            if (tmp.Count > MaxSetupNameLength)
+            if (chars.Count > MaxSetupNameLength)
             {
-                tmp.RemoveRange(MaxSetupNameLength, tmp.Count - MaxSetupNameLength);
+                chars.RemoveRange(MaxSetupNameLength, chars.Count - MaxSetupNameLength);
             }
 
-            Queue<char> q = new Queue<char>(tmp);
-            double[] result = new double[q.Count / 2];
-            byte[] arr = new byte[4];
+            Queue<char> queue = new Queue<char>(chars);
+            double[] result = new double[queue.Count / 2];
+            byte[] packed = new byte[4];
 
-            for (int i = 0; q.Count > 0; ++i)
+            for (int i = 0; queue.Count > 0; ++i)
             {
-                byte[] tmp2 = BitConverter.GetBytes(q.Dequeue());
+                byte[] charBytes = BitConverter.GetBytes(queue.Dequeue());
 
-                arr[0] = tmp2[0];
-                arr[1] = tmp2[1];
-                tmp2 = BitConverter.GetBytes(q.Dequeue());
-                arr[2] = tmp2[0];
-                arr[3] = tmp2[1];
-                result[i] = BitConverter.ToInt32(arr, 0);
+                packed[0] = charBytes[0];
+                packed[1] = charBytes[1];
+                charBytes = BitConverter.GetBytes(queue.Dequeue());
+                packed[2] = charBytes[0];
+                packed[3] = charBytes[1];
+                result[i] = BitConverter.ToInt32(packed, 0);
             }
 
             return result;

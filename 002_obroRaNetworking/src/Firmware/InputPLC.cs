@@ -289,23 +289,23 @@ namespace obroRa.Networking.Firmware
                     {
                         // Motors per drive, e.g. 8 motors on 4 drives gives 2; the offset stride
                         // splits what is left of a drive's PDO block between its motors.
-                        var ecat_drives = controller.p_max_motors / controller.p_max_drives;
+                        var motorsPerDrive = controller.p_max_motors / controller.p_max_drives;
 
-                        var yeah = (controller.p_input_drive_pdos - controller.p_o_input_motor_pdo) / ecat_drives;
+                        var motorPdoStride = (controller.p_input_drive_pdos - controller.p_o_input_motor_pdo) / motorsPerDrive;
 
                         for (int i = 0, j = 0; i < controller.p_max_drives && j < controller.p_num_motors; i++)
                         {
                             var address = controller.p_a_drive_input + i * controller.p_input_drive_pdos + controller.p_o_input_motor_pdo + controller.p_o_motor_current;
 
-                            for (int k = 0; k < ecat_drives && j < controller.p_num_motors; k++)
+                            for (int k = 0; k < motorsPerDrive && j < controller.p_num_motors; k++)
                             {
-                                var x = GetEcatInt16(controller.ECAT[0].IO[address].Data);
+                                var current = GetEcatInt16(controller.ECAT[0].IO[address].Data);
                                 // Stores the signed current scaled by 1/100 in P[120+j], one per
                                 // motor in order.
-                                controller.P[Controller.p_i_motor_current + j] = x / 100.0;
+                                controller.P[Controller.p_i_motor_current + j] = current / 100.0;
 
                                 j += 1;
-                                address += yeah;
+                                address += motorPdoStride;
                             }
                         }
                     }
@@ -325,9 +325,9 @@ namespace obroRa.Networking.Firmware
         /// </summary>
         public double GetEcatInt16(double ecatValue)
         {
-            ulong A = (ulong)ecatValue;
-            long x = A <= 0x7fff ? (long)A : -0x8000L | ((long)A & 0x7fff);
-            return x;
+            ulong raw = (ulong)ecatValue;
+            long signedValue = raw <= 0x7fff ? (long)raw : -0x8000L | ((long)raw & 0x7fff);
+            return signedValue;
         }
     }
 }

@@ -52,7 +52,7 @@ namespace obroRa.Networking.Models
     private void InitializeCommandLookup()
     {
       _commandLookup.Add( @"&", ProcessAmpersand );
-      _commandLookup.Add( @"#", ProcessScore );
+      _commandLookup.Add( @"#", ProcessHash );
       _commandLookup.Add( @"$$$", ProcessReset );
       _commandLookup.Add( @"CMD", ProcessCmd );
       _commandLookup.Add( @"DIS", ProcessDisable );
@@ -388,7 +388,7 @@ namespace obroRa.Networking.Models
       return ProcessCommandResult.EchoCommand;
     }
 
-    ProcessCommandResult ProcessFload( ref string resposne, ref string commandLineRemainder, object arg )
+    ProcessCommandResult ProcessFload( ref string response, ref string commandLineRemainder, object arg )
     {
       Oops( @"FLOAD" );
       return ProcessCommandResult.EchoCommand;
@@ -632,7 +632,7 @@ namespace obroRa.Networking.Models
       return ProcessCommandResult.EchoCommand;
     }
 
-    ProcessCommandResult ProcessScore( ref string response, ref string commandLineRemainder, object arg )
+    ProcessCommandResult ProcessHash( ref string response, ref string commandLineRemainder, object arg )
     {
       if ( GetInteger( ref commandLineRemainder, out int motor ) == false ) { return ProcessCommandResult.Error; }
       if ( motor >= _controller.Motor.Length ) { return ProcessCommandResult.Error; }
