@@ -530,19 +530,19 @@ namespace obroRa.Networking.Models
         {
             // Linear map from counts to inches, e.g. counts 5000 of 10000 on a 60 inch stroke from
             // position 0 give 30.
-            return FullForwardPosition + (counts - FullForwardCounts) * (double)FullStroke / FullCounts;
+            return FullForwardPosition + (counts - FullForwardCounts) * FullStroke / FullCounts;
         }
 
         short _P2C(double position)
         {
-            return (short)(FullForwardCounts + (position - FullForwardPosition) * ((double)FullCounts) / FullStroke);
+            return (short)(FullForwardCounts + (position - FullForwardPosition) * FullCounts / FullStroke);
         }
 
         short _GetDistance(short a, short b)
         {
-            // Subtracts as int so two shorts of opposite sign do not overflow before the abs; the
+            // Shorts subtract as int, so two of opposite sign do not overflow before the abs; the
             // result is cast back to short.
-            return (short)Math.Abs(a - (int)b);
+            return (short)Math.Abs(a - b);
         }
     }
 }
