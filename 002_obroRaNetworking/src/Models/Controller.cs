@@ -1134,25 +1134,25 @@ namespace obroRa.Networking.Models
         }
         #endregion
 
-        public double[] PressureUpdateValue = new double[24];
+        public double[] PressureUpdateValue = new double[MaxMotor];
         internal double[] move_started_check = new double[3];
         internal double[] startTriggerTimes = new double[3];
         internal double[] InjectionActive = new double[3];
-        internal bool[] p_close_pin_latch = new bool[24];
-        internal bool[] p_cycle_active = new bool[24];
-        internal double[] p_cycle_status = new double[24];
-        internal double[] p_cycle_timer = new double[24];
-        internal bool[] p_fe_error = new bool[24];
-        internal int[] p_fe_ith_recovery = new int[24];
-        internal double[] p_home_status = new double[24];
-        internal double[] p_move_to_pos = new double[24];
-        internal bool[] p_enabled_latch = new bool[24];
-        internal bool[] p_ok_to_move_me = new bool[24];
+        internal bool[] p_close_pin_latch = new bool[MaxMotor];
+        internal bool[] p_cycle_active = new bool[MaxMotor];
+        internal double[] p_cycle_status = new double[MaxMotor];
+        internal double[] p_cycle_timer = new double[MaxMotor];
+        internal bool[] p_fe_error = new bool[MaxMotor];
+        internal int[] p_fe_ith_recovery = new int[MaxMotor];
+        internal double[] p_home_status = new double[MaxMotor];
+        internal double[] p_move_to_pos = new double[MaxMotor];
+        internal bool[] p_enabled_latch = new bool[MaxMotor];
+        internal bool[] p_ok_to_move_me = new bool[MaxMotor];
         internal bool[] p_soi_latch = new bool[3];
         internal double[] p_synclosepins_status_arr = new double[32];
         internal bool[] p_soi_PT = new bool[3];
         internal bool[] p_soi_NT = new bool[3];
-        internal int[] ZoneStepIndex = new int[24];
+        internal int[] ZoneStepIndex = new int[MaxMotor];
         /// <summary>
         /// The servo counter starts at 40000 rather than 0 and goes up once per tick.
         /// </summary>

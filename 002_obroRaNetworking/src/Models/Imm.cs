@@ -153,11 +153,11 @@ namespace obroRa.Networking.Models {
                                 // Every one of the 24 motors starts out sharing the default noise
                                 // objects; only motors listed with an ID get their own, so Write
                                 // can skip motors whose noise still equals the default.
-                                _pinNoise = new Noise[24];
-                                _profileNoise = new Noise[24];
+                                _pinNoise = new Noise[Controller.MaxMotor];
+                                _profileNoise = new Noise[Controller.MaxMotor];
                                 _defaultPinNoise = Noise.CreateNoise(childElem, Noise.NoiseClass.Pin, null);
                                 _defaultProfileNoise = Noise.CreateNoise(childElem, Noise.NoiseClass.Profile, null);
-                                for (int i = 0; i < 24; ++i) {
+                                for (int i = 0; i < Controller.MaxMotor; ++i) {
                                     _pinNoise[i] = _defaultPinNoise;
                                     _profileNoise[i] = _defaultProfileNoise;
                                 }
@@ -173,7 +173,7 @@ namespace obroRa.Networking.Models {
                                         // Motor IDs are 1-based in XML (1..24) and map to array
                                         // slots 0..23; a non-numeric or out-of-range ID aborts the
                                         // whole load.
-                                        if (!int.TryParse(sMotorId, out motorId) || motorId < 1 || motorId > 24)
+                                        if (!int.TryParse(sMotorId, out motorId) || motorId < 1 || motorId > Controller.MaxMotor)
                                             throw new Exception(string.Format("Invalid Motor ID {0}", sMotorId));
                                         _pinNoise[motorId - 1] = Noise.CreateNoise(motorElem, Noise.NoiseClass.Pin, _defaultPinNoise);
                                         _profileNoise[motorId - 1] = Noise.CreateNoise(motorElem, Noise.NoiseClass.Profile, _defaultProfileNoise);
@@ -314,8 +314,8 @@ namespace obroRa.Networking.Models {
             get {
                 if (_pinNoise == null) {
                     Noise noise = Noise.CreateNoise();
-                    _pinNoise = new Noise[24];
-                    for (int i = 0; i < 24; ++i) {
+                    _pinNoise = new Noise[Controller.MaxMotor];
+                    for (int i = 0; i < Controller.MaxMotor; ++i) {
                         _pinNoise[i] = noise;
                     }
                 }
@@ -326,8 +326,8 @@ namespace obroRa.Networking.Models {
             get {
                 if (_profileNoise == null) {
                     Noise noise = Noise.CreateNoise();
-                    _profileNoise = new Noise[24];
-                    for (int i = 0; i < 24; ++i) {
+                    _profileNoise = new Noise[Controller.MaxMotor];
+                    for (int i = 0; i < Controller.MaxMotor; ++i) {
                         _profileNoise[i] = noise;
                     }
                 }
@@ -427,7 +427,7 @@ namespace obroRa.Networking.Models {
             }
             // Motor indices run 1..24; index 0 is skipped. Nothing is flagged before Start has
             // assigned the controller.
-            for (int i = 1; _controller != null && i <= 24; ++i) {
+            for (int i = 1; _controller != null && i <= Controller.MaxMotor; ++i) {
                 _controller.Motor[i].KilledByEStop = eStopPressed;
             }
             if (!eStopPressed) {
