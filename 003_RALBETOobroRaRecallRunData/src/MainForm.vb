@@ -48,7 +48,7 @@ Public Class MainForm
     ''' <summary>
     ''' Holds a cycle number, not a list index. -1 means nothing is highlighted.
     ''' </summary>
-    Private _lastSelectedFile As Integer = -1
+    Private _lastSelectedCycle As Integer = -1
     ''' <summary>
     ''' While this is False, PinNavBar selection changes do not replot. This lets the options be
     ''' rebuilt or the selection moved without drawing in between.
@@ -233,16 +233,16 @@ Public Class MainForm
                 _UpdateAnnotations(trace)
             Next
 
-            If updateLastCycle AndAlso selectedCycle = _lastSelectedFile Then
+            If updateLastCycle AndAlso selectedCycle = _lastSelectedCycle Then
                 ' Clearing the selection raises SelectedIndexChanged again, and that call returns
                 ' through the no-selection branch.
                 FilesList.SelectedIndices.Clear()
-                _lastSelectedFile = -1
+                _lastSelectedCycle = -1
                 _SetDefaultPlotStyles(currentZone)
                 Return
             End If
 
-            _lastSelectedFile = selectedCycle
+            _lastSelectedCycle = selectedCycle
 
             _mainGraph.UpdateAnnotation()
         Finally
@@ -288,15 +288,15 @@ Public Class MainForm
             _zonesListBox = New ListBox()
             _zonesListBox.Items.AddRange(PinNavBar.Options.Select(Function(o) CType(o, ZoneLabel).ZoneNumber.ToString).ToArray())
 
-            Dim buton_location As Point = PointToClient(Cursor.Position)
-            buton_location.X -= 20
-            buton_location.Y -= 20
-            _zonesListBox.Location = (buton_location)
+            Dim popupLocation As Point = PointToClient(Cursor.Position)
+            popupLocation.X -= 20
+            popupLocation.Y -= 20
+            _zonesListBox.Location = (popupLocation)
             _zonesListBox.Font = New Font("Microsoft Sans Serif", 27.75F, FontStyle.Regular, GraphicsUnit.Pixel, CType(0, Byte))
             _zonesListBox.ForeColor = Color.FromArgb(53, 141, 202)
             _zonesListBox.Width = 100
-            Dim font_size As SizeF = CreateGraphics().MeasureString("1234567890", _zonesListBox.Font)
-            _zonesListBox.Height = CInt(font_size.Height * _zonesListBox.Items.Count)
+            Dim textSize As SizeF = CreateGraphics().MeasureString("1234567890", _zonesListBox.Font)
+            _zonesListBox.Height = CInt(textSize.Height * _zonesListBox.Items.Count)
             Me.Controls.Add(_zonesListBox)
             _zonesListBox.BringToFront()
         Finally
@@ -334,7 +334,7 @@ Public Class MainForm
         _processNavBarChanges = True
     End Sub
 
-    Private Sub btExit_Click(sender As Object, e As EventArgs) Handles ExitButton.Click
+    Private Sub ExitButton_Click(sender As Object, e As EventArgs) Handles ExitButton.Click
         Close()
     End Sub
 
@@ -1024,8 +1024,8 @@ Public Class MainForm
                                                                                         + " " _
                                                                                         + n),
                                  itemIsVisible)
-            For Each plot In _AllTraces.Where(Function(t) t.Cycle = selectedCycle)
-                plot.Plot.Visible = itemIsVisible
+            For Each trace In _AllTraces.Where(Function(t) t.Cycle = selectedCycle)
+                trace.Plot.Visible = itemIsVisible
             Next
         Finally
             Cursor.Current = currentCursor
@@ -1209,7 +1209,7 @@ Public Class MainForm
     ''' replots. The saved index is restored without the guard, so the SelectionChanged handler can
     ''' replot the zone the user had.
     ''' </summary>
-    Private Sub ReportsButton_Click(sender As Object, e As EventArgs) Handles ReportButton.Click
+    Private Sub ReportButton_Click(sender As Object, e As EventArgs) Handles ReportButton.Click
 
         Try
             Cursor = Cursors.WaitCursor
@@ -1307,7 +1307,7 @@ Public Class MainForm
     ''' <summary>
     ''' This button is only enabled when more than one capture is loaded.
     ''' </summary>
-    Private Sub ConfigureMasterButton_Click(sender As Object, e As EventArgs) Handles TraceMasterButton.Click
+    Private Sub TraceMasterButton_Click(sender As Object, e As EventArgs) Handles TraceMasterButton.Click
 
         'Open the options form for the TraceMaster
         Dim optionsForm As New TraceMasterOptionsForm(_settingsSvc, _traceMasterFileInfo, _plottingCaptures.ToList)
