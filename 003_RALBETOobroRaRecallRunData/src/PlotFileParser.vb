@@ -6,7 +6,6 @@ Imports RALBETO.Framework.Plotting
 
 
 Public Class PlotFileParser
-    'Phase 1
     Public Shared Function ReadFile(filePath As String) As PlottingCapture
         Dim FileInfo As New IO.FileInfo(filePath)
         ' An empty file is rejected before deserializing, so the caller gets the localized
