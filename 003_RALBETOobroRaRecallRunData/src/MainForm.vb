@@ -989,7 +989,7 @@ Public Class MainForm
     ''' </summary>
     Private Function GetTheCycleFromTheSelectedFile() As Integer
         Dim selectedFile = CStr(FilesList.SelectedItem)
-        Return If(selectedFile Is Nothing, -1, Integer.Parse(Regex.Match(selectedFile.ToString, "\d+").Value))
+        Return If(selectedFile Is Nothing, -1, Integer.Parse(Regex.Match(selectedFile, "\d+").Value))
 
     End Function
 
