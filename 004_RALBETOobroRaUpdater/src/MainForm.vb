@@ -23,7 +23,7 @@ Public Class MainForm
     Protected Overrides Sub OnLoad(e As EventArgs)
         MyBase.OnLoad(e)
         If Not DesignMode Then
-            Dim _bootstrapper As New AppBootstrapper()
+            Dim bootstrapper As New AppBootstrapper()
             _loggingSvc = Splat.Locator.Current.GetService(Of ILoggingSvc)()
             _loggingSvc.LogInfo(LanguageI18N.I18N_StartingUpdater)
             _I18NUpdate()
@@ -62,8 +62,8 @@ Public Class MainForm
 
             ' The storage folder sits beside the caller's executable, e.g. C:\App\caller.exe gives
             ' C:\App\Update.
-            Dim _storageDir As String = IO.Path.Combine(IO.Path.GetDirectoryName(_callerExecutablePath), "Update")
-            _updater = New RALBETO.Updater.UpdateManager(packagePath, _loggingSvc, _storageDir)
+            Dim storageDir As String = IO.Path.Combine(IO.Path.GetDirectoryName(_callerExecutablePath), "Update")
+            _updater = New RALBETO.Updater.UpdateManager(packagePath, _loggingSvc, storageDir)
             _updater.SuppressControllerMessages = True
             _updater.Connect(_controllerIPAddress, _HOST_PORT, username, password)
 
@@ -132,11 +132,11 @@ Public Class MainForm
     End Sub
 
     Private Sub _StartCallerProcess()
-        Dim x As New Process
-        x.StartInfo.FileName = _callerExecutablePath
-        x.StartInfo.UseShellExecute = False
-        x.StartInfo.CreateNoWindow = False
-        x.Start()
+        Dim callerProcess As New Process
+        callerProcess.StartInfo.FileName = _callerExecutablePath
+        callerProcess.StartInfo.UseShellExecute = False
+        callerProcess.StartInfo.CreateNoWindow = False
+        callerProcess.Start()
     End Sub
 
     ''' <summary>
