@@ -464,10 +464,10 @@ namespace obroRa.Networking.Models
       var motor = _controller.Motor[index];
 
       // Get member name.
-      if ( GetMemberName( ref commandLineRemainder, out var var ) == false ) { return ProcessCommandResult.Error; }
+      if ( GetMemberName( ref commandLineRemainder, out var memberName ) == false ) { return ProcessCommandResult.Error; }
 
       // Get type of variable.
-      var fieldInfo = typeof( Motor ).GetField( var, _bindingFlags );
+      var fieldInfo = typeof( Motor ).GetField( memberName, _bindingFlags );
       PropertyInfo propInfo;
       Type type;
       if ( fieldInfo != null )
@@ -477,7 +477,7 @@ namespace obroRa.Networking.Models
       }
       else
       {
-        propInfo = typeof( Motor ).GetProperty( var, _bindingFlags );
+        propInfo = typeof( Motor ).GetProperty( memberName, _bindingFlags );
         if ( propInfo == null ) { return ProcessCommandResult.Error; }
         type = propInfo.PropertyType;
       }
@@ -503,7 +503,7 @@ namespace obroRa.Networking.Models
       else
       {
         var value = fieldInfo != null ? fieldInfo.GetValue( motor ) : propInfo.GetValue( motor );
-        response = $@"MOTOR[{index}].{var}={EncodeValue( type, value )}";
+        response = $@"MOTOR[{index}].{memberName}={EncodeValue( type, value )}";
         return ProcessCommandResult.EchoResponse;
       }
     }
