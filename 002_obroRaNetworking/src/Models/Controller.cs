@@ -74,11 +74,7 @@ namespace obroRa.Networking.Models
         internal bool p_from_obroRa_useAI => BitField.Test(p_bf_from_obroRa, 21);
 
         internal bool p_Imm_Simulation => BitField.Test(p_bf_from_obroRa, 23);
-        /// <summary>
-        /// The bit index here is the constant p_i_life_time_cycles, which is 25, so this tests bit
-        /// 25 of P[15].
-        /// </summary>
-        internal bool p_close_pins_on_gates_opened => BitField.Test(p_bf_from_obroRa, p_i_life_time_cycles);
+        internal bool p_close_pins_on_gates_opened => BitField.Test(p_bf_from_obroRa, 25);
         internal bool p_set_NotReady_On_PmError => BitField.Test(p_bf_from_obroRa, 26);
         internal bool p_set_Error_On_PmError => BitField.Test(p_bf_from_obroRa, 27);
 
@@ -212,9 +208,9 @@ namespace obroRa.Networking.Models
         /// <summary>
         /// The selection mask for all motors is packed into P[24], one bit per motor index.
         /// </summary>
-        internal bool p_selected(int iMotor) { return BitField.Test(P[MaxMotor], iMotor); }
+        internal bool p_selected(int iMotor) { return BitField.Test(P[24], iMotor); }
         internal void p_selected_Value(int iMotor, bool value)
-                                            { BitField.SetTo(ref P[MaxMotor], iMotor, value); }
+                                            { BitField.SetTo(ref P[24], iMotor, value); }
 
         internal double p_SynPID_ff_pos_mm { get { return P[97]; } set { P[97] = value; } }
         internal double p_move_started_delay { get { return P[98]; } set { P[98] = value; } }
