@@ -323,12 +323,12 @@ namespace obroRa.Networking.Firmware
                             if (controller.p_control_mode(iMotor)
                                     == Controller.ControlMode.k_KeepPinClosedControl)
                             {
-                                // A zero controller type is handled like the LeGate types. These
+                                // SeGate is handled like the LeGate types. These
                                 // move by position jog to the closed point, and only after homing.
                                 if (controller.p_Controller_Type == Controller.ControllerType.k_LeGate1
                                         || controller.p_Controller_Type == Controller.ControllerType.k_LeGate2
                                         || controller.p_Controller_Type == Controller.ControllerType.k_LeGate
-                                        || controller.p_Controller_Type == 0
+                                        || controller.p_Controller_Type == Controller.ControllerType.k_SeGate
                                         )
                                 {
                                     MotorNum = iMotor + 1;
@@ -388,7 +388,7 @@ namespace obroRa.Networking.Firmware
                     // is dropped.
                     if (!Timer(5))
                         return step;
-                    if (!BitField.Test(controller.Ecat_IMM_Status, 1))
+                    if (!BitField.Test(controller.Ecat_IMM_Status, Controller.ImmStatusBit_HpuMotorRunning))
                     {
                         Set_HPU_Run_Cmd(controller, false);
                         controller.p_HPU_is_on = false;
@@ -414,7 +414,7 @@ namespace obroRa.Networking.Firmware
                     // the charge. If it is not confirmed, the pump is stopped.
                     if (!Timer(15))
                         return step;
-                    if (BitField.Test(controller.Ecat_IMM_Status, 1))
+                    if (BitField.Test(controller.Ecat_IMM_Status, Controller.ImmStatusBit_HpuMotorRunning))
                     {
                         controller.p_HPU_is_on = true;
                     }
@@ -459,7 +459,7 @@ namespace obroRa.Networking.Firmware
                             continue;
                         }
                         // For these requests, only the selected motors get the preload.
-                        if (controller.preload_use_selection == 0 ||
+                        if (controller.preload_use_selection == Controller.HmiNewParameters.k_HMI_Idle ||
                             controller.preload_use_selection == Controller.HmiNewParameters.k_motor_home)
                         {
                                 if (!controller.p_selected(iMotor))
@@ -477,7 +477,7 @@ namespace obroRa.Networking.Firmware
                         FeLimit[iMotor] = controller.Motor[MotorNum].WarnFeLimit;
                         controller.Motor[MotorNum].WarnFeLimit = 0;
                         controller.Motor[MotorNum].Servo.MaxInt = 0;
-                        controller.Motor[MotorNum].JogSpeed = controller.P[6600 + iMotor] / 1000;
+                        controller.Motor[MotorNum].JogSpeed = controller.P[Controller.p_i_cnts_per_mm + iMotor] / 1000;
                         preload_selected[iMotor] = true;
                     }
 
@@ -527,7 +527,7 @@ namespace obroRa.Networking.Firmware
                     Mark();
                     // Per-motor preload status: 0 means pending, 1 stopped or captured, 2 still
                     // moving after the timeout, 3 push timed out, and 4 reached maximum travel.
-                    controller.P[557 + iMotor] = 0; // preload_nuGate
+                    controller.P[Controller.p_i_preload_status + iMotor] = (int)Controller.PreloadStatus.k_preload_init; // preload_nuGate
                     return (int)TickStep.ApplyPreLoadStopLoopDelay;
 
                 case TickStep.ApplyPreLoadStopLoopDelay:
@@ -536,10 +536,10 @@ namespace obroRa.Networking.Firmware
                     {
                         return step;
                     }
-                    controller.P[557 + iMotor]
+                    controller.P[Controller.p_i_preload_status + iMotor]
                                 = (!controller.Motor[MotorNum].DesVelZero) // preload_nuGate
-                                ? 2 // preload_nuGate
-                                : 1; // preload_nuGate
+                                ? (int)Controller.PreloadStatus.k_preload_failed_to_move_back // preload_nuGate
+                                : (int)Controller.PreloadStatus.k_preload_status_OK; // preload_nuGate
                     return (int)TickStep.ApplyPreLoadStopLoopIter;
 
                 case TickStep.ApplyPreLoadStopLoopIter:
@@ -556,8 +556,8 @@ namespace obroRa.Networking.Firmware
                         return (int)TickStep.ApplyPreLoadFinish;
                     }
                     // Only motors that stopped cleanly (status 1) go on to the push.
-                    if( controller.P[557 + iMotor] 
-                            != 1 ) // preload_nuGate
+                    if( controller.P[Controller.p_i_preload_status + iMotor] 
+                            != (int)Controller.PreloadStatus.k_preload_status_OK ) // preload_nuGate
                     {
                         return (int)TickStep.ApplyPreLoadCaptureMotorLoopIter;
                     }
@@ -578,8 +578,8 @@ namespace obroRa.Networking.Firmware
                     // Keeps pushing while the magnitude of P[120+i] is below the threshold in
                     // P[6961+i], the time limit has not expired and the position is below maximum
                     // travel.
-                    if (Math.Abs(controller.P[120 + iMotor]) 
-                                < controller.P[6961 + iMotor] // preload_nuGate
+                    if (Math.Abs(controller.P[Controller.p_i_motor_current + iMotor]) 
+                                < controller.P[Controller.p_i_pre_load + iMotor] // preload_nuGate
                             && !Timer(timeout_duration_to_limit) 
                             && ActualPosition < MaxTravel)
                     {
@@ -591,24 +591,24 @@ namespace obroRa.Networking.Firmware
                     // is recorded as 4.
                     if (ActualPosition >= MaxTravel)
                     {
-                        controller.P[557 + iMotor] 
-                                = 4; // preload_nuGate
+                        controller.P[Controller.p_i_preload_status + iMotor] 
+                                = (int)Controller.PreloadStatus.k_preload_reached_max_travel; // preload_nuGate
                     }
                     else if (Timer(timeout_duration_to_limit))
                     {
-                        controller.P[557 + iMotor] 
-                                = 3; // preload_nuGate
+                        controller.P[Controller.p_i_preload_status + iMotor] 
+                                = (int)Controller.PreloadStatus.k_preload_failed_to_find_gate; // preload_nuGate
                     }
                     else
                     {
-                        controller.P[557 + iMotor] 
-                                = 1; // preload_nuGate
+                        controller.P[Controller.p_i_preload_status + iMotor] 
+                                = (int)Controller.PreloadStatus.k_preload_status_OK; // preload_nuGate
                     }
-                    if (controller.P[557 + iMotor] == 1) // preload_nuGate
+                    if (controller.P[Controller.p_i_preload_status + iMotor] == (int)Controller.PreloadStatus.k_preload_status_OK) // preload_nuGate
                     {
                         // Only a successful capture records the position, in millimetres from
                         // home.
-                        controller.P[6864 + iMotor]
+                        controller.P[Controller.p_i_closed_pos + iMotor]
                                 = (controller.Motor[MotorNum].ActPos 
                                 - controller.Motor[MotorNum].HomePos) / controller.p_cnts_per_mm(iMotor); // preload_nuGate
                     }

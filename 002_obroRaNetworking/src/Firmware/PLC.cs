@@ -84,12 +84,12 @@ namespace obroRa.Networking.Firmware
         {
             for (int iMotor = 0; iMotor < controller.p_num_motors; iMotor++)
             {
-                controller.P[8136 + iMotor] = 0;
-                controller.P[73 + iMotor] = 0.0;
-                controller.P[7768 + iMotor] = 0;
-                controller.P[7792 + iMotor] = 0;
-                controller.P[7720 + iMotor] = 0;
-                controller.P[7744 + iMotor] = 0;
+                controller.P[Networking.Models.Controller.p_i_ss_notdone_counter + iMotor] = 0;
+                controller.P[Networking.Models.Controller.p_i_pin_opened_counter + iMotor] = 0.0;
+                controller.P[Networking.Models.Controller.p_i_forced_closed_counter + iMotor] = 0;
+                controller.P[Networking.Models.Controller.p_i_fe_total_counter + iMotor] = 0;
+                controller.P[Networking.Models.Controller.p_i_fe_recovery_ok_counter + iMotor] = 0;
+                controller.P[Networking.Models.Controller.p_i_fe_recovery_notok_counter + iMotor] = 0;
             }
             controller.p_turned_on_counter = 0;
             controller.p_mold_closed_counter = 0;
@@ -102,9 +102,8 @@ namespace obroRa.Networking.Firmware
         {
             for (int iMotor = 0; iMotor < controller.p_num_motors; iMotor++)
             {
-                // An assignment whose numeric value is 0 matches every motor regardless of its
-                // injection number.
-                if (controller.p_injection_number(iMotor) == iInj || (int)iInj == 0)
+                // k_InjAll matches every motor regardless of its injection number.
+                if (controller.p_injection_number(iMotor) == iInj || iInj == Networking.Models.Controller.InjectionAssignment.k_InjAll)
                 {
                     controller.p_close_pin_latch[iMotor] = false;
                 }
@@ -159,12 +158,12 @@ namespace obroRa.Networking.Firmware
         {
             for (int iMotor = 0; iMotor < controller.p_num_motors; iMotor++)
             {
-                if (controller.p_injection_number(iMotor) == iInj || (int)iInj == 0)
+                if (controller.p_injection_number(iMotor) == iInj || iInj == Networking.Models.Controller.InjectionAssignment.k_InjAll)
                 {
                     // Toggles P[14] only for motors whose start bit and exec bit differ.
                     if (BitField.XorTest(controller.p_bf_start_synpid_from_fw, controller.p_bf_exec_synpid_from_synpid, iMotor))
                     {
-                        BitField.Toggle(ref controller.P[14], iMotor);
+                        BitField.Toggle(ref controller.P[Networking.Models.Controller.p_i_bf_start_synpid_from_fw], iMotor);
                     }
                 }
             }
@@ -292,14 +291,14 @@ namespace obroRa.Networking.Firmware
                         {
                             return Finish();
                         }
-                        if (controller.p_injection_number(iMotor) == _inj || _inj == 0)
+                        if (controller.p_injection_number(iMotor) == _inj || _inj == Networking.Models.Controller.InjectionAssignment.k_InjAll)
                         {
                             controller.p_bf_ss_notdone_error = BitField.SetTo(controller.p_bf_ss_notdone_error, iMotor, false);
                             controller.p_bf_pin_opened_error = BitField.SetTo(controller.p_bf_pin_opened_error, iMotor, false);
                             controller.p_bf_pin_fe_recover_failed = BitField.SetTo(controller.p_bf_pin_fe_recover_failed, iMotor, false);
                             controller.p_bf_pin_fe_recover_ok = BitField.SetTo(controller.p_bf_pin_fe_recover_ok, iMotor, false);
                             controller.p_fe_error[iMotor] = false;
-                            controller.P[557 + iMotor] = 0.0;
+                            controller.P[Networking.Models.Controller.p_i_preload_status + iMotor] = 0.0;
                             if (controller.p_enabled(iMotor) && controller.Motor[iMotor + 1].FeWarn)
                             {
                                 controller.Cmd("#" + (iMotor + 1) + "k");
