@@ -7,7 +7,7 @@ namespace RALBETO.Framework.WiFi.Tests
 {
     public class WiFiTests
     {
-        // D4: the plug-in, loaded the way the main program loads it, reports no Wi-Fi on a machine without an adapter.
+        // The plug-in, loaded the way the main program loads it, reports no Wi-Fi on a machine without an adapter.
         [Fact]
         public void PluginLoadedByNameReportsNoWiFiWithoutAdapter()
         {
