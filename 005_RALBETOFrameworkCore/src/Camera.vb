@@ -454,14 +454,14 @@ Public Class Camera
         ' The frame is scaled by height if the scaled width still fits, else by width. A 1280×720
         ' frame in a 500×700 box gives 700/720 × 1280 ≈ 1244 > 500, so the width branch gives a
         ' factor of 0.390625 and a height of 281.
-        Dim heightPBoxToImage = CDbl(pboxImage.Height) / maxResolution.Height
+        Dim heightPBoxToImage = pboxImage.Height / maxResolution.Height
         If (maxResolution.Width * heightPBoxToImage) <= pboxImage.Width Then
             Me._imageToPictureBoxFactor = heightPBoxToImage
 
             _imageRectangle.Height = pboxImage.Height
             _imageRectangle.Width = CInt(heightPBoxToImage * maxResolution.Width)
         Else
-            Me._imageToPictureBoxFactor = CDbl(pboxImage.Width) / maxResolution.Width
+            Me._imageToPictureBoxFactor = pboxImage.Width / maxResolution.Width
 
             _imageRectangle.Width = pboxImage.Width
             _imageRectangle.Height = CInt(maxResolution.Height * _imageToPictureBoxFactor)

@@ -63,7 +63,7 @@ Public Class KeyBoardForm
     Private Function _ValidateText() As Boolean
         ' A rejected value is undone to the previous text; if nothing can be undone, the rejected
         ' text stays.
-        If _Validator IsNot Nothing AndAlso Not _Validator.Invoke(CType(ValueTextBox.Text, String)) Then
+        If _Validator IsNot Nothing AndAlso Not _Validator.Invoke(ValueTextBox.Text) Then
             _ValueTextBoxUndo()
             Return False
         End If
@@ -123,7 +123,7 @@ Public Class KeyBoardForm
                 .ValueTextBoxFlowLayoutPanel.Controls.Clear()
                 ' Empty pieces are dropped, so "10--30" with "-" yields two parts, and later parts
                 ' shift against disableParts.
-                ._ValueParts = CType(initialValue.Split({._PartsSeparator}, StringSplitOptions.RemoveEmptyEntries), String()).ToList
+                ._ValueParts = initialValue.Split({._PartsSeparator}, StringSplitOptions.RemoveEmptyEntries).ToList
                 Dim EnumDisablePart As IEnumerator(Of Boolean) = ._DisableParts.AsEnumerable.GetEnumerator
                 Dim EnumValuePart As IEnumerator(Of String) = ._ValueParts.GetEnumerator
                 Dim TBC As TextBox
