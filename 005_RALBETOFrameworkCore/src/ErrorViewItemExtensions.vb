@@ -18,8 +18,7 @@ Friend Class ErrorViewItemEqualityComparer
 
         ' Timestamps are compared by their string form, so two values that format the same count
         ' as equal.
-        Dim result As Boolean = ((errorItem1.Text = errorItem2.Text) And (errorItem1.User.Name = errorItem2.User.Name) And (errorItem1.TimeStamp.ToString = errorItem2.TimeStamp.ToString))
-        Return result
+        Return ((errorItem1.Text = errorItem2.Text) And (errorItem1.User.Name = errorItem2.User.Name) And (errorItem1.TimeStamp.ToString = errorItem2.TimeStamp.ToString))
 
     End Function
 

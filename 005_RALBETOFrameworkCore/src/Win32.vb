@@ -17,19 +17,16 @@ Module Win32
     ''' flags.
     ''' </summary>
     Public Function GET_POINTERID_WPARAM(wParam As IntPtr) As Integer
-        Dim lowValue = LOWORD(wParam)
-        Return lowValue
+        Return LOWORD(wParam)
     End Function
 
     Public Function GET_X_LPARAM(lParam As IntPtr) As Short
-        Dim lowValue = LOWORD(lParam)
-        Return CShort(lowValue)
+        Return CShort(LOWORD(lParam))
     End Function
 
 
     Public Function GET_Y_LPARAM(lParam As IntPtr) As Short
-        Dim highValue = HIWORD(lParam)
-        Return CShort(highValue)
+        Return CShort(HIWORD(lParam))
     End Function
 
     Public Function HIWORD(value As IntPtr) As Integer

@@ -679,8 +679,7 @@ Public Class BaseWorkspaceForm
 			' "Settings".
 			Dim prop As PropertyInfo = LanguageModule.GetProperty(entryName)
 			If prop Is Nothing Then Return entryName
-			Dim txt As String = CStr(prop.GetValue(Nothing))
-			Return txt
+			Return CStr(prop.GetValue(Nothing))
 		Catch e As Exception
 			Return entryName
 		End Try
