@@ -51,11 +51,10 @@ Public Class FileOpenFilterSettings
 
         AddHandler ByDateOptionButton.CheckedChanged, Sub(s As Object, ev As EventArgs)
                                                           _SetState("FilterByDate", ByDateOptionButton.Checked)
-                                                          ' These literals are read back in _UpdateUiValues
-                                                          ' against FileOpenFilter members, so they must match
-                                                          ' those enum values. CheckedChanged also fires on
-                                                          ' uncheck, so this value is written either way.
-                                                          _settingsSvc("FilterBySelection") = 1
+                                                          ' Read back in _UpdateUiValues against FileOpenFilter
+                                                          ' members. CheckedChanged also fires on uncheck, so
+                                                          ' this value is written either way.
+                                                          _settingsSvc("FilterBySelection") = CInt(FileOpenFilter.ByDate)
 
                                                           ' The handlers only ever enable Apply. It starts
                                                           ' disabled and is recalculated only in
@@ -67,7 +66,7 @@ Public Class FileOpenFilterSettings
 
         AddHandler FilesCreatedTodayOnlyOptionButton.CheckedChanged, Sub(s As Object, ev As EventArgs)
                                                                          _SetState("FilterByDate", FilesCreatedTodayOnlyOptionButton.Checked)
-                                                                         _settingsSvc("FilterBySelection") = 4
+                                                                         _settingsSvc("FilterBySelection") = CInt(FileOpenFilter.FilesCreatedTodayOnly)
 
                                                                          ' Today-only spans midnight to 23:59:59 of the
                                                                          ' current day in "G" format. For example, From is
@@ -87,7 +86,7 @@ Public Class FileOpenFilterSettings
 
         AddHandler ByFileNameOptionButton.CheckedChanged, Sub(s As Object, ev As EventArgs)
                                                               _SetState("FilterByFileName", ByFileNameOptionButton.Checked)
-                                                              _settingsSvc("FilterBySelection") = 2
+                                                              _settingsSvc("FilterBySelection") = CInt(FileOpenFilter.ByFileName)
                                                               If ByFileNameOptionButton.Checked Then
                                                                   ApplyFilterButton.Enabled = True
                                                               End If
@@ -95,7 +94,7 @@ Public Class FileOpenFilterSettings
 
         AddHandler ByCycleNumberOptionButton.CheckedChanged, Sub(s As Object, ev As EventArgs)
                                                                  _SetState("FilterByCycleNumber", ByCycleNumberOptionButton.Checked)
-                                                                 _settingsSvc("FilterBySelection") = 3
+                                                                 _settingsSvc("FilterBySelection") = CInt(FileOpenFilter.ByCycleNumber)
                                                                  If ByCycleNumberOptionButton.Checked Then
                                                                      ApplyFilterButton.Enabled = True
                                                                  End If
@@ -272,7 +271,7 @@ Public Class FileOpenFilterSettings
         ByCycleNumberOptionButton.Checked = False
         FilesCreatedTodayOnlyOptionButton.Checked = False
 
-        _settingsSvc("FilterBySelection") = 0
+        _settingsSvc("FilterBySelection") = CInt(FileOpenFilter.None)
     End Sub
 
     Private Sub _I18NUpdate()
