@@ -935,7 +935,7 @@ Public Class MoldMap
                 ' This is cleared before DoDragDrop, which does not return until the drag ends, so
                 ' later move events cannot start a second drag.
                 _nozzleDragTest = False
-                DirectCast(Me, Control).DoDragDrop(New DragDropContainer(Of MoldMapNozzle)(sender), DragDropEffects.Move)
+                DoDragDrop(New DragDropContainer(Of MoldMapNozzle)(sender), DragDropEffects.Move)
             End If
         End If
     End Sub
