@@ -51,7 +51,7 @@ Public Class ControllerStandInTests
         Return result
     End Function
 
-    ' A38: ucIMMSimulation's commands start, find and stop the controller-side machine simulation.
+    ' ucIMMSimulation's commands start, find and stop the controller-side machine simulation.
     <Fact>
     Public Sub MachineSimulationRunsOnTheControllerThroughRemoteCommand()
         Using command As New RemoteCommand(_logger, "127.0.0.1", ControllerStandInFixture.User, ControllerStandInFixture.Password)
@@ -67,7 +67,7 @@ Public Class ControllerStandInTests
         End Using
     End Sub
 
-    ' C1-C2: the shipped package is uploaded, unpacked and its script run on the controller, step by step.
+    ' The shipped package is uploaded, unpacked and its script run on the controller, step by step.
     <Fact>
     Public Sub PackageUpdateRunsOnTheController()
         Dim storage = _Storage()
@@ -86,7 +86,7 @@ Public Class ControllerStandInTests
         Directory.Delete(storage, True)
     End Sub
 
-    ' C2: a package whose files don't match its checksums fails on the controller, and says so.
+    ' A package whose files don't match its checksums fails on the controller, and says so.
     <Fact>
     Public Sub DamagedPackageUpdateFails()
         Dim storage = _Storage()

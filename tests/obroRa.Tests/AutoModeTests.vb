@@ -5,7 +5,7 @@ Imports Splat
 Imports Xunit
 
 ''' <summary>
-''' Jobs A12–A16 of the main program (automatic mode), one test each, on the simulated controller
+''' The main program's automatic mode, one test a job, on the simulated controller
 ''' the start connects to. The machine cycles once the system is homed, which the first test that
 ''' needs it does.
 ''' </summary>
@@ -43,9 +43,9 @@ Public Class AutoModeTests
         End If
     End Sub
 
-    ' A12: a recipe loaded from the list is committed to the controller, which then holds its values.
+    ' A recipe loaded from the list is committed to the controller, which then holds its values.
     <Fact>
-    Public Sub A12_LoadedRecipeReachesTheController()
+    Public Sub LoadedRecipeReachesTheController()
         Dim recipe = XDocument.Load(IO.Path.Combine(Globals.sSoftwareSetupPath, "_DefaultSimulation.xml"))
         recipe.Root.Element("SetupOption").Element("_open_close_speed").Value = "7.5"
         Dim file = IO.Path.Combine(Globals.sSoftwareSetupPath, "A12 recipe.xml")
@@ -63,10 +63,10 @@ Public Class AutoModeTests
         End Try
     End Sub
 
-    ' A13: once homed the simulated machine cycles and the poll that feeds the I/O view sees each
+    ' Once homed the simulated machine cycles and the poll that feeds the I/O view sees each
     ' start of injection.
     <Fact>
-    Public Sub A13_HomedMachineCyclesAndThePollSeesItsInjections()
+    Public Sub HomedMachineCyclesAndThePollSeesItsInjections()
         HomeAndWaitForCycle()
         Dim injections As New List(Of Globals.InjectionState)
         Dim handler As PMAC.StartOfInjectionOccurredEventHandler = Sub(inj) injections.Add(inj)
@@ -81,10 +81,10 @@ Public Class AutoModeTests
         Assert.Equal(PMAC_Commands.ActiveState.automatic, Globals._pmac.SystemState)
     End Sub
 
-    ' A14: each gathered cycle is written by the trace storage as a run-data file that the run-data
+    ' Each gathered cycle is written by the trace storage as a run-data file that the run-data
     ' model reads back, one zone per pin with its position trace.
     <Fact>
-    Public Sub A14_EachGatheredCycleIsWrittenAsARunDataFile()
+    Public Sub EachGatheredCycleIsWrittenAsARunDataFile()
         Dim motors = CInt(Globals.giNumMotors)
         Dim data As New PMAC.GatheredData With {.iNumSamples = 3, .CycleNumber = 4242, .InjectionSignals = Globals.InjectionState.Inj1}
         data.SOI1.AddRange({0, 1, 1})
@@ -115,9 +115,9 @@ Public Class AutoModeTests
         IO.File.Delete(file)
     End Sub
 
-    ' A15: the plot configuration keeps at least one zone and one signal on and saves the choices.
+    ' The plot configuration keeps at least one zone and one signal on and saves the choices.
     <Fact>
-    Public Sub A15_PlotConfigurationKeepsAZoneAndASignal()
+    Public Sub PlotConfigurationKeepsAZoneAndASignal()
         Dim settings = obroRa.My.MySettings.Default
         Using form As New Form(), config As New ucProductionRunModePlotConfig()
             form.Controls.Add(config)
@@ -139,10 +139,10 @@ Public Class AutoModeTests
         Assert.False(settings.bPltActualVelocity)
     End Sub
 
-    ' A16: an alarm the controller raises shows among the active alarms, in the status bar's error
+    ' An alarm the controller raises shows among the active alarms, in the status bar's error
     ' bar and in the error log, and goes when the controller clears it.
     <Fact>
-    Public Sub A16_ControllerAlarmIsShownLoggedAndCleared()
+    Public Sub ControllerAlarmIsShownLoggedAndCleared()
         Dim alarms = HardwareAlarmManager.Current
         Dim log = Locator.Current.GetService(Of ErrorLoggingSvc)()
         Dim logged = log.GetErrorLog().Count()
@@ -166,10 +166,10 @@ Public Class AutoModeTests
         End Using
     End Sub
 
-    ' A16: Clear errors after a viewer opened from the main menu's error bar was closed: the closed
+    ' Clear errors after a viewer opened from the main menu's error bar was closed: the closed
     ' viewer no longer reacts to the alarms, and the open one's list is cleared.
     <Fact>
-    Public Sub A16_ClearErrorsAfterAClosedViewer()
+    Public Sub ClearErrorsAfterAClosedViewer()
         Dim alarms = HardwareAlarmManager.Current
         Using menu As New Form With {.StartPosition = FormStartPosition.Manual}, bar As New ucStatusBar()
             menu.Controls.Add(bar)

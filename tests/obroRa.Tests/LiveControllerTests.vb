@@ -5,7 +5,7 @@ Imports Splat
 Imports Xunit
 
 ''' <summary>
-''' A39: the main program's live controller link (PowerPMacDeviceServer over SSH) against the
+''' The main program's live controller link (PowerPMacDeviceServer over SSH) against the
 ''' controller stand-in on 127.0.0.1:22, with the controller address set to 127.0.0.1.
 ''' </summary>
 Public Class LiveControllerTests

@@ -2,7 +2,7 @@ Imports System.Threading
 Imports Xunit
 
 ''' <summary>
-''' Jobs A6–A11 of the main program (manual mode), one test each, through the classes the manual-mode
+''' The main program's manual mode, one test a job, through the classes the manual-mode
 ''' screens call, against the in-process simulated controller on 127.0.0.1. The simulated machine
 ''' is kept from injecting, as the purge wizards do, so no cycle refuses a pin move.
 ''' </summary>
@@ -42,7 +42,7 @@ Public Class ManualModeTests
     End Function
 
     <Fact>
-    Public Sub A6_PinCheckMovesOnlyTheSelectedPins()
+    Public Sub PinCheckMovesOnlyTheSelectedPins()
         Dim c = Globals.Controller
         c.SelectAllNozzles(True)
         c.CloseGate()
@@ -65,7 +65,7 @@ Public Class ManualModeTests
     End Sub
 
     <Fact>
-    Public Sub A7_PurgeBarrelWizardTurnsMotorControlOffAndBackOn()
+    Public Sub PurgeBarrelWizardTurnsMotorControlOffAndBackOn()
         Dim start As New wizPurgeBarrelStart()
         start.PerformAction(New WizardForm.CompletedEventArgs(WizardForm.Action.NextStep))
         Assert.True(WaitFor(Function() Read("p117") = 0 AndAlso Globals.Controller.HmiChanged.IoValue = 0))
@@ -76,7 +76,7 @@ Public Class ManualModeTests
     End Sub
 
     <Fact>
-    Public Sub A8_PurgeNozzleWizardOpensTheSelectedPinAndClosesAllAtTheEnd()
+    Public Sub PurgeNozzleWizardOpensTheSelectedPinAndClosesAllAtTheEnd()
         Dim c = Globals.Controller
         c.SelectAllNozzles(True)
         c.CloseGate()
@@ -96,7 +96,7 @@ Public Class ManualModeTests
     End Sub
 
     <Fact>
-    Public Sub A9_ActuatorCalibrationCalibratesEveryPinAndScrewStepsRunInOrder()
+    Public Sub ActuatorCalibrationCalibratesEveryPinAndScrewStepsRunInOrder()
         ' Without an HPU the hydraulic run goes from max travel to the calibration, then the summary.
         Globals.Controller.HPU_available.PendingUserValue = False
         CommittableVarBase.Commit()
@@ -129,7 +129,7 @@ Public Class ManualModeTests
     End Sub
 
     <Fact>
-    Public Sub A10_ClosePositionAndStrokeReachTheController()
+    Public Sub ClosePositionAndStrokeReachTheController()
         Dim c = Globals.Controller
         Dim closed = c._closed_pos(0).IoValue, stroke = c._stroke(0).IoValue
         Try
@@ -146,7 +146,7 @@ Public Class ManualModeTests
     End Sub
 
     <Fact>
-    Public Sub A11_HpuSwitchRunsThePumpAndTheMotorAlarmFollows()
+    Public Sub HpuSwitchRunsThePumpAndTheMotorAlarmFollows()
         Dim c = Globals.Controller
         c.HPU_available.PendingUserValue = True
         CommittableVarBase.Commit()
@@ -165,7 +165,7 @@ Public Class ManualModeTests
     End Sub
 
     <Fact>
-    Public Sub A11_HpuSwitchTakesAnOnRightAfterAnOffAndTheFilterSignalRaisesOnlyItsAlarm()
+    Public Sub HpuSwitchTakesAnOnRightAfterAnOffAndTheFilterSignalRaisesOnlyItsAlarm()
         Dim c = Globals.Controller
         Dim hpu = _server.Simulator.Controller.HPU
         c.HPU_available.PendingUserValue = True
@@ -209,7 +209,7 @@ Public Class ManualModeTests
     End Sub
 End Class
 
-''' <summary>A10's preload on a motor-driven controller: the simulator is started again on a SeGate setup (README).</summary>
+''' <summary>Preload on a motor-driven controller: the simulator is started again on a SeGate setup (README).</summary>
 <Collection("Program")>
 Public Class PreloadTests
     ''' <summary>Writes the SeGate setup A10.xml; restart then starts the simulator again on a setup.</summary>
@@ -247,11 +247,11 @@ Public Class PreloadTests
         Assert.InRange(c._closed_pos(0).IoValue, 9.4F, 9.6F) ' the seat, 0.5 mm before 10 as the pin homes 0.5 mm in
     End Sub
 
-    ' A10: a pin set to tapered in the pin type popup shows preload; the preload wizard sends the value
+    ' A pin set to tapered in the pin type popup shows preload; the preload wizard sends the value
     ' with its homing request, and the value reaches the controller and the recipe; the calibration then
     ' pushes the pin onto its seat, whose closed position the program reads back.
     <Fact>
-    Public Sub A10_TaperedPinIsPreloadedOnAMotorDrivenController()
+    Public Sub TaperedPinIsPreloadedOnAMotorDrivenController()
         Dim settings = obroRa.My.MySettings.Default, previous = settings.SimulatorRecipe
         Dim restart = SeGate()
         SimulatedProgram.Start()
@@ -292,9 +292,9 @@ Public Class PreloadTests
         End Try
     End Sub
 
-    ' A6: once homed, the map reads a tapered pin from its seat as it reads a straight pin: 0 closed, minus its stroke open.
+    ' Once homed, the map reads a tapered pin from its seat as it reads a straight pin: 0 closed, minus its stroke open.
     <Fact>
-    Public Sub A6_TaperedPinReadsFromItsSeatInTheMap()
+    Public Sub TaperedPinReadsFromItsSeatInTheMap()
         Dim previous = obroRa.My.MySettings.Default.SimulatorRecipe
         Dim restart = SeGate()
         SimulatedProgram.Start()

@@ -2,7 +2,7 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' A1: the menu file the program ships names, for every main menu, tab classes the workspace can
+''' The menu file the program ships names, for every main menu, tab classes the workspace can
 ''' create (the program's own and the core library's error viewers).
 ''' </summary>
 Public Class MenuFileTests
@@ -64,10 +64,10 @@ Public Class MenuTabTests
         End Function
     End Class
 
-    ' A1: every tab of every menu lies on the tab bar (a tab that wraps goes under the workspace),
+    ' Every tab of every menu lies on the tab bar (a tab that wraps goes under the workspace),
     ' on the screen the program is laid out for.
     <Fact>
-    Public Sub A1_EveryTabOfEveryMenuLiesOnTheTabBar()
+    Public Sub EveryTabOfEveryMenuLiesOnTheTabBar()
         Dim folder = RALBETO.Framework.Core.Language.LanguagePath
         RALBETO.Framework.Core.Language.LanguagePath = AppDomain.CurrentDomain.BaseDirectory
         Try
@@ -92,11 +92,11 @@ Public Class MenuTabTests
         End Try
     End Sub
 
-    ' A13: on the dynamic-feed controller (its type's name is the workspace's first restriction)
+    ' On the dynamic-feed controller (its type's name is the workspace's first restriction)
     ' the automatic-mode menu holds the interface-signal monitors beside the IMM signals, and each
     ' shows the controller's values of its signals.
     <Fact>
-    Public Sub A13_InterfaceSignalMonitorsAreTabsOfTheDynamicFeedController()
+    Public Sub InterfaceSignalMonitorsAreTabsOfTheDynamicFeedController()
         Dim menu = RALBETO.Framework.Core.UI.UserFunction.GetMenu("Production User", "automaticMode", {PMAC_Commands.ControllerType.hGateDF.ToString})
         Dim monitors = menu.Tabs.Single(Function(t) t.UIElement = "ucProductionRunModeIo").Children.Where(Function(t) t.UIElement.StartsWith("ucInterfaceSignals")).ToList()
         Dim otherType = RALBETO.Framework.Core.UI.UserFunction.GetMenu("Production User", "automaticMode", {PMAC_Commands.ControllerType.hGate.ToString})

@@ -43,7 +43,7 @@ Public Class RecipeStart
     End Function
 End Class
 
-''' <summary>Jobs A17–A23 and A36 of the main program (the setup user's recipes tile), one test each.</summary>
+''' <summary>The main program's recipes tile for the setup user, and the camera picture, one test a job.</summary>
 <Collection("Program")>
 Public Class RecipeTests
     Implements IClassFixture(Of RecipeStart)
@@ -67,9 +67,9 @@ Public Class RecipeTests
         Return xml
     End Function
 
-    ' A17: the new-recipe step refuses an empty name and saves a recipe under a new one.
+    ' The new-recipe step refuses an empty name and saves a recipe under a new one.
     <Fact>
-    Public Sub A17_NewRecipeRefusesAnEmptyNameAndSavesANamedOne()
+    Public Sub NewRecipeRefusesAnEmptyNameAndSavesANamedOne()
         Dim page As New ucSetupRecipesNew With {.isWizard = True}
         Dim messages = RecipeStart.AnswerMessages(Sub() page.OnCreate(""))
         Assert.False(page.success)
@@ -83,9 +83,9 @@ Public Class RecipeTests
         ConnectionMgr.Current.DeviceServer.WriteRecipeName(loaded)
     End Sub
 
-    ' A18: a recipe copied to the stick's folder, renamed and deleted there, and copied back.
+    ' A recipe copied to the stick's folder, renamed and deleted there, and copied back.
     <Fact>
-    Public Sub A18_RecipeGoesToTheStickAndBack()
+    Public Sub RecipeGoesToTheStickAndBack()
         ' The stick is put in: its stand-in folder (App.config RemovableMediaFolder) now exists.
         Directory.CreateDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UsbStick"))
         Locator.CurrentMutable.RegisterConstant(New UsbDetect())
@@ -108,10 +108,10 @@ Public Class RecipeTests
         Assert.True(tops.Count > 1 AndAlso tops.Distinct().Count() = tops.Count)
     End Sub
 
-    ' A18: the older manager's Active box dragged onto the stick's list saves the active recipe there, the
+    ' The older manager's Active box dragged onto the stick's list saves the active recipe there, the
     ' drag made with the pointer of the tests' X display (xdotool), so the label gets its moves during the drag.
     <Fact>
-    Public Sub A18_ActiveBoxDroppedOnTheStickSavesTheActiveRecipe()
+    Public Sub ActiveBoxDroppedOnTheStickSavesTheActiveRecipe()
         Dim stick = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UsbStick")
         Directory.CreateDirectory(stick)
         Locator.CurrentMutable.RegisterConstant(New UsbDetect())
@@ -128,9 +128,9 @@ Public Class RecipeTests
         SimulatedProgram.Close(manager)
     End Sub
 
-    ' A19: a PID gain changed on a step of the sequence reaches the controller and the recipe.
+    ' A PID gain changed on a step of the sequence reaches the controller and the recipe.
     <Fact>
-    Public Sub A19_StepPidChangeReachesControllerAndRecipe()
+    Public Sub StepPidChangeReachesControllerAndRecipe()
         Dim steps = ucSetupRecipesDDSequenceStep.CreateSequenceSteps(Of ucSetupRecipesDDSequenceStep)(0, Nothing)
         Assert.NotEmpty(steps)
         Dim pid As New SensitivityData(steps(0).PidData)
@@ -142,10 +142,10 @@ Public Class RecipeTests
         Assert.Matches(">4.5</_ss_P_Start>", SavedRecipeXml(">4.5</_ss_P_Start>"))
     End Sub
 
-    ' A19: an item dragged between two steps of the step editor's list is a new step there, and
+    ' An item dragged between two steps of the step editor's list is a new step there, and
     ' Apply takes the steps to the controller and the recipe.
     <Fact>
-    Public Sub A19_StepsDroppedInTheEditorReachControllerAndRecipe()
+    Public Sub StepsDroppedInTheEditorReachControllerAndRecipe()
         Dim c = Globals.Controller
         ucSetupRecipesDDEditor.CurrentZone = 0
         Dim count = c._ss_num_steps(0).UserValue
@@ -172,9 +172,9 @@ Public Class RecipeTests
         Assert.Contains(steps, SavedRecipeXml(steps))
     End Sub
 
-    ' A20: a nozzle placed on the mold map is saved with the recipe.
+    ' A nozzle placed on the mold map is saved with the recipe.
     <Fact>
-    Public Sub A20_NozzlePlacedOnTheMapIsSaved()
+    Public Sub NozzlePlacedOnTheMapIsSaved()
         Globals.gActiveSetup.MoldSetup(1).NozzleLocation = New Point(321, 654)
         Globals.MustSaveActiveRecipe()
         CommittableVarBase.Commit()
@@ -182,10 +182,10 @@ Public Class RecipeTests
         Assert.Matches("321[\s\S]*654", SavedRecipeXml("321[\s\S]*654"))
     End Sub
 
-    ' A20: a picture picked from a file shows on the recipe's mold map, whose nozzles can be dragged,
+    ' A picture picked from a file shows on the recipe's mold map, whose nozzles can be dragged,
     ' and resetting the pins puts every nozzle on the picture.
     <Fact>
-    Public Sub A20_PictureFromAFileShowsOnTheMapAndResetPinsLieOnIt()
+    Public Sub PictureFromAFileShowsOnTheMapAndResetPinsLieOnIt()
         Dim file = Path.Combine(Globals.sMoldSetupPath, "A20.png")
         Using picture As New Bitmap(1200, 800), g = Graphics.FromImage(picture)
             g.Clear(Color.Red)
@@ -205,19 +205,19 @@ Public Class RecipeTests
         SimulatedProgram.Close(screen)
     End Sub
 
-    ' A22: in simulator mode the mold manager's files lie on the simulator's stand-in.
+    ' In simulator mode the mold manager's files lie on the simulator's stand-in.
     <Fact>
-    Public Sub A22_MoldManagerReadsItsSettingsAndRecipesOnTheSimulator()
+    Public Sub MoldManagerReadsItsSettingsAndRecipesOnTheSimulator()
         Assert.Equal("1", CK3FileSystem.ReadIniFile("synmoldmgr/synmoldmgr.ini").GetValue("General", "Mode"))
         Dim mold As New CK3RecipeFileSystem()
         mold.Save("A22", New obroRaRecipeFileSystem().GetDocument(RecipeStart.Recipe))
         Assert.Contains(mold.GetItems(), Function(i) i.Name = "A22")
     End Sub
 
-    ' A23: the report screen's second report (the mold report, after the process report it opens
+    ' The report screen's second report (the mold report, after the process report it opens
     ' with) names the recipe's nozzles, and the viewer writes it as HTML.
     <Fact>
-    Public Sub A23_MoldReportIsWrittenAsHtml()
+    Public Sub MoldReportIsWrittenAsHtml()
         Globals.gSelectedRecipeContent = New MemoryStream(New obroRaRecipeFileSystem().GetDocument(RecipeStart.Recipe).Document.GetBytes())
         Dim report As ReportWriter
         Try
@@ -234,10 +234,10 @@ Public Class RecipeTests
         Assert.Contains(RecipeStart.Recipe, File.ReadAllText(html))
     End Sub
 
-    ' A36: with the camera setting on, the mold map's Take picture shows the camera's live frames;
+    ' With the camera setting on, the mold map's Take picture shows the camera's live frames;
     ' the picture taken (its crop the whole frame) becomes the recipe's mold picture on the map.
     <Fact>
-    Public Sub A36_CameraPictureBecomesTheMoldPicture()
+    Public Sub CameraPictureBecomesTheMoldPicture()
         obroRa.My.MySettings.Default.CameraAvailable = True
         Dim screen = SimulatedProgram.Show(DirectCast(Activator.CreateInstance(GetType(Setup).Assembly.GetType("obroRa.ucSetupRecipesMoldMap")), Control))
         Dim take = SimulatedProgram.Part(Of Button)(screen, "btTakePicture")

@@ -136,7 +136,7 @@ Public Class SimulatedProgram
 End Class
 
 ''' <summary>
-''' A24-A35: the system-settings tile, the system setup wizard and the AI calibration wizard, on the
+''' The system-settings tile, the system setup wizard and the AI calibration wizard, on the
 ''' simulated controller.
 ''' </summary>
 <Collection("Program")>
@@ -164,7 +164,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A24_CycleDataReachesTheControllerAndTheFileCountsAreKept()
+    Public Sub CycleDataReachesTheControllerAndTheFileCountsAreKept()
         Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsCycleData)
         Dim extend = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "sngExtendDataCollection")
         Dim activeFiles = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "iMaxActiveFiles")
@@ -182,7 +182,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A25_ScrewConfigurationIsKeptInTheSettings()
+    Public Sub ScrewConfigurationIsKeptInTheSettings()
         Dim panel = SimulatedProgram.Show(New ucSetupScrewConfiguration)
         Dim shotSize = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "tboxShotSize")
         Assert.True(SimulatedProgram.Refuses(shotSize, 150))
@@ -198,7 +198,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A26_ExtraInputsShowTheControllerSignals()
+    Public Sub ExtraInputsShowTheControllerSignals()
         ' The machine's E-stop released and its gate closed, so the simulated controller updates
         ' its analog inputs; digital inputs 1 and 3 on.
         Dim simulator = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator
@@ -222,7 +222,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A27_ControllerSettingsReachTheControllerAndSurviveAReload()
+    Public Sub ControllerSettingsReachTheControllerAndSurviveAReload()
         Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsController)
         Dim velocity = SimulatedProgram.Part(Of ucSTDNumericInput)(panel, "sngOpenCloseVel")
         Assert.True(SimulatedProgram.Refuses(velocity, 99))
@@ -237,7 +237,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A28_ErrorDetectionReachesTheControllerAndSurvivesAReload()
+    Public Sub ErrorDetectionReachesTheControllerAndSurvivesAReload()
         Dim panel = SimulatedProgram.Show(New ucSetupSettingsSysOpsErrDetection)
         Dim sequenceCheck = SimulatedProgram.Part(Of RALBETO.Framework.Core.UI.CheckBox)(panel, "chkSsNotDoneEnabled")
         If Not sequenceCheck.IsSelected Then sequenceCheck.PerformClick()
@@ -256,7 +256,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A29_PressureUnitsSwitchTheValuesAndRemoteSupportJoinsAListedWiFi()
+    Public Sub PressureUnitsSwitchTheValuesAndRemoteSupportJoinsAListedWiFi()
         ' The Wi-Fi plug-in, loaded as the program loads it; its adapter is there while the networks file is.
         Dim wiFi = TryCast(Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RALBETO.Framework.WiFi.dll")).CreateInstance("RALBETO.Framework.WiFi.WiFi"), IwiFi)
         Locator.CurrentMutable.RegisterConstant(wiFi)
@@ -310,7 +310,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A30_ANewPasswordIsRequiredAtLoginAndTheOldOneRefused()
+    Public Sub ANewPasswordIsRequiredAtLoginAndTheOldOneRefused()
         Dim settings = obroRa.My.MySettings.Default
         Dim users = SimulatedProgram.Show(New ucSetupSettingsUsersGlobal)
         SimulatedProgram.Part(Of OptionButton)(users, "btnPasswordYes").Checked = True
@@ -344,7 +344,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A31_TheChosenLanguageIsAppliedAndRemembered()
+    Public Sub TheChosenLanguageIsAppliedAndRemembered()
         Dim panel = SimulatedProgram.Show(New ucSettingsLanguage)
         Dim choices = ControlsHelpers.GetChildren(panel).OfType(Of OptionButton).ToList
         Dim german = choices.First(Function(b) b.Text = LanguageObject.GetLanguageObject(LangIndex.German).Name)
@@ -365,7 +365,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A32_TheServiceOptionsStayClosedBehindAWrongCode()
+    Public Sub TheServiceOptionsStayClosedBehindAWrongCode()
         Globals.JaldenexLogin = False
         Dim panel = SimulatedProgram.Show(New ucJaldenexOption)
         Dim codePrompt = ControlsHelpers.GetChildren(panel).OfType(Of KeyPad).First
@@ -378,7 +378,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A33_TheSimulatorPanelDrivesTheMachineAndTheProgramReacts()
+    Public Sub TheSimulatorPanelDrivesTheMachineAndTheProgramReacts()
         Dim imm = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm
         imm.SafetyGate = obroRa.Networking.Models.Imm.SafetyGateCondition.Closed
         imm.EStop = obroRa.Networking.Models.Imm.EStopCondition.NotPressed
@@ -402,7 +402,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A35_AppliedAnalogInputsGoOnToTheCalibrationWizard()
+    Public Sub AppliedAnalogInputsGoOnToTheCalibrationWizard()
         Dim panel = SimulatedProgram.Show(New ucAISetup)
         panel.UpdateLanguage()
         Dim inputs = SimulatedProgram.Part(Of DataGridView)(panel, "dgvInputs")
@@ -436,7 +436,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A34_SystemSetupWizardLinksItsStepsAndWantsARecipeName()
+    Public Sub SystemSetupWizardLinksItsStepsAndWantsARecipeName()
         SimulatedProgram.ClearMessages()
         Dim wizard As New frmMainWizard
         wizard.Show()
@@ -483,7 +483,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub A34_SystemSetupWizardLinksItsStepsOnAMotorDrivenController()
+    Public Sub SystemSetupWizardLinksItsStepsOnAMotorDrivenController()
         ' The simulator started again on a SeGate setup (README), which senses no current.
         Dim settings = obroRa.My.MySettings.Default, previous = settings.SimulatorRecipe
         File.WriteAllText(Path.Combine(Globals.sSoftwareSetupPath, "A34SeGate.xml"),

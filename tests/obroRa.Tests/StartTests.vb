@@ -87,7 +87,7 @@ Public Class ProgramCollection
     Implements ICollectionFixture(Of SimulatorStart)
 End Class
 
-''' <summary>Jobs A1–A5 of the main program, one test each.</summary>
+''' <summary>The main program's start, login, lost connection and exit, one test a job.</summary>
 <Collection("Program")>
 Public Class StartTests
     Implements IClassFixture(Of StartTests.JustStarted)
@@ -113,7 +113,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub A1_ConnectsToSimulatedControllerThatIsReadyWithMotors()
+    Public Sub ConnectsToSimulatedControllerThatIsReadyWithMotors()
         Dim mgr = ConnectionMgr.Current
         Assert.True(mgr.IsConnected)
         Assert.False(mgr.SevereFailure)
@@ -128,7 +128,7 @@ Public Class StartTests
     ' The main menu's tiles take their texts from the language files shipped beside the program.
     ' The tiles are the menu's shared controls; no menu form is made.
     <Fact>
-    Public Sub A1_MainMenuTilesShowTextsOfTheLanguageFiles()
+    Public Sub MainMenuTilesShowTextsOfTheLanguageFiles()
         Dim folder = Language.LanguagePath
         Language.LanguagePath = AppDomain.CurrentDomain.BaseDirectory
         Try
@@ -146,7 +146,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub A2_AddressCheckAcceptsLoopbackAndRefusesAnOctetOver255()
+    Public Sub AddressCheckAcceptsLoopbackAndRefusesAnOctetOver255()
         Dim octets = Enumerable.Range(0, 4).Select(Function(i) New ucSTDNumericInput()).ToArray()
         Dim address As New IPAddress("127.0.0.1", octets)
         Assert.True(address.validateIP())
@@ -156,7 +156,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub A3_LoginChecksThePasswordWhenRequired()
+    Public Sub LoginChecksThePasswordWhenRequired()
         Dim anchor As New Button, password As New ucSTDNumericInput With {.iUnits = CoreEnum.StdUnitsEnum.Password}
         Dim login As New Form ' the login screen's password input, as frmLogin holds it
         login.Controls.AddRange({anchor, password})
@@ -180,7 +180,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub A4_LostConnectionIsReportedAndReconnects()
+    Public Sub LostConnectionIsReportedAndReconnects()
         ' A Log Out first: the menu's version header goes with its closed form.
         Using menu As New Form
             menu.Controls.Add(New ucProductInfo)
@@ -196,7 +196,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub A5_ExitAsksFirstThenClosesTheFormToTheDesktop()
+    Public Sub ExitAsksFirstThenClosesTheFormToTheDesktop()
         Using form As New Form
             Dim helper As New StandardFormHelper(form, False)
             form.Show()
