@@ -166,11 +166,11 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
     ''' ClearCounters.
     ''' </summary>
     Public Sub OpenGate()
-        Controller.HmiChanged.PendingIoValue = 7
+        Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_gate_open
     End Sub
 
     Public Sub CloseGate()
-        Controller.HmiChanged.PendingIoValue = 8
+        Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_gate_close
     End Sub
 
     ''' <summary>
@@ -425,7 +425,7 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
         If InActiveCycle() Then
             Return False
         Else
-            Controller.HmiChanged.PendingIoValue = 13
+            Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_clear_counters
             CommittableVarBase.Commit()
             Return True
         End If
@@ -438,7 +438,7 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
         If InActiveCycle() Then
             Return False
         Else
-            Controller.HmiChanged.PendingIoValue = 14
+            Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_clear_Cycle_Counter
             CommittableVarBase.Commit()
             Return True
         End If
@@ -527,7 +527,7 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
                 If IsDifferent(MyBase.PendingIoValue, value) Then
                     MyBase.PendingIoValue = value
                     If IsDifferent(MyBase.IoValue, value) Then
-                        Controller.HmiChanged.PendingIoValue = 23
+                        Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_New_ControllerType
                     End If
                 End If
             End Set
@@ -552,7 +552,7 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
                 If IsDifferent(MyBase.PendingIoValue, value) Then
                     MyBase.PendingIoValue = value
                     If IsDifferent(MyBase.IoValue, value) Then
-                        Controller.HmiChanged.PendingIoValue = 2
+                        Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_New_Setup_Parameters
                     End If
                 End If
             End Set
@@ -577,7 +577,7 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
                 If IsDifferent(MyBase.PendingIoValue, value) Then
                     MyBase.PendingIoValue = value
                     If IsDifferent(MyBase.IoValue, value) Then
-                        Controller.HmiChanged.PendingIoValue = 12
+                        Controller.HmiChanged.PendingIoValue = k_HMI_New_Parameters.k_set_Ix69
                     End If
                 End If
             End Set
@@ -947,21 +947,21 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
     Public Class RecipeLoadConditionVar : Inherits AlarmValueIoVar
         Protected Overrides Function GetAlarmType(value As Integer) As HardwareAlarm.AlarmType
             Select Case value
-                Case 0, 1
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_ok, PMAC_Commands.RecipeLoadCondition.k_rlc_running
                     Return HardwareAlarm.AlarmType.Unknown
-                Case 7
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_bad_recipe
                     Return HardwareAlarm.AlarmType.MoldManagerBadRecipe
-                Case 2
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_comm_fail
                     Return HardwareAlarm.AlarmType.MoldManagerCommFail
-                Case 4
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_imm_active
                     Return HardwareAlarm.AlarmType.MoldManagerImmActive
-                Case 5
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_invalid_id
                     Return HardwareAlarm.AlarmType.MoldManagerInvalidId
-                Case 3
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_missing_recipe
                     Return HardwareAlarm.AlarmType.MoldManagerMissingRecipe
-                Case 8
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_terminated
                     Return HardwareAlarm.AlarmType.MoldManagerTerminated
-                Case 9
+                Case PMAC_Commands.RecipeLoadCondition.k_rlc_missing_map
                     Return HardwareAlarm.AlarmType.MoldManagerMissingMap
                 Case Else
                     Throw New NotImplementedException()
@@ -1058,11 +1058,11 @@ Partial Public Class ControllerParameters : Inherits MotorParameters : Implement
                 WriteLabeledValue(I18N_EnableFeDetection, TrueOrFalseToUser(setup._FE_Auto_Recovery_Enabled.PendingUserValue))
                 ' Codes other than 1, 2 and 3 leave the cell blank.
                 Select Case setup._SetFESignalTrigger.PendingUserValue
-                    Case 2
+                    Case eFESignalTrigger.EOI
                         lblText = I18N_EOI
-                    Case 3
+                    Case eFESignalTrigger.MOLD_OPEN
                         lblText = I18N_gssMoldOpened
-                    Case 1
+                    Case eFESignalTrigger.IMMEDIATE
                         lblText = I18N_zImmediately
                     Case Else
                         lblText = "&nbsp;"

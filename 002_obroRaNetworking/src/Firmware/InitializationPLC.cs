@@ -211,11 +211,11 @@ namespace obroRa.Networking.Firmware
                             {
                                 // Per-motor value in P[6600+i], chosen by controller type and
                                 // motor; only motors below p_num_motors are set.
-                                controller.P[6600 + i] = 2531.646;
+                                controller.P[Controller.p_i_cnts_per_mm + i] = 2531.646;
                             }
                             else
                             {
-                                controller.P[6600 + i] = controller.UseParkerMotor ? 10000 : 3276.8;
+                                controller.P[Controller.p_i_cnts_per_mm + i] = controller.UseParkerMotor ? 10000 : 3276.8;
                             }
 
                             controller.Motor[motorNum].InvAmax = 0.2;
@@ -243,7 +243,7 @@ namespace obroRa.Networking.Firmware
 
                         // HPU counts as on only if it is available and bit 1 of the machine status
                         // is set.
-                        controller.p_HPU_is_on = (BitField.Test(controller.Ecat_IMM_Status, 1) && controller.p_HPU_available);
+                        controller.p_HPU_is_on = (BitField.Test(controller.Ecat_IMM_Status, Controller.ImmStatusBit_HpuMotorRunning) && controller.p_HPU_available);
                     }
 
                     controller.p_active_state = Controller.ActiveState.k_as_waiting_to_home;

@@ -74,11 +74,7 @@ namespace obroRa.Networking.Models
         internal bool p_from_obroRa_useAI => BitField.Test(p_bf_from_obroRa, 21);
 
         internal bool p_Imm_Simulation => BitField.Test(p_bf_from_obroRa, 23);
-        /// <summary>
-        /// The bit index here is the constant p_i_life_time_cycles, which is 25, so this tests bit
-        /// 25 of P[15].
-        /// </summary>
-        internal bool p_close_pins_on_gates_opened => BitField.Test(p_bf_from_obroRa, p_i_life_time_cycles);
+        internal bool p_close_pins_on_gates_opened => BitField.Test(p_bf_from_obroRa, 25);
         internal bool p_set_NotReady_On_PmError => BitField.Test(p_bf_from_obroRa, 26);
         internal bool p_set_Error_On_PmError => BitField.Test(p_bf_from_obroRa, 27);
 
@@ -212,9 +208,9 @@ namespace obroRa.Networking.Models
         /// <summary>
         /// The selection mask for all motors is packed into P[24], one bit per motor index.
         /// </summary>
-        internal bool p_selected(int iMotor) { return BitField.Test(P[MaxMotor], iMotor); }
+        internal bool p_selected(int iMotor) { return BitField.Test(P[24], iMotor); }
         internal void p_selected_Value(int iMotor, bool value)
-                                            { BitField.SetTo(ref P[MaxMotor], iMotor, value); }
+                                            { BitField.SetTo(ref P[24], iMotor, value); }
 
         internal double p_SynPID_ff_pos_mm { get { return P[97]; } set { P[97] = value; } }
         internal double p_move_started_delay { get { return P[98]; } set { P[98] = value; } }
@@ -375,8 +371,8 @@ namespace obroRa.Networking.Models
         internal double p_ffe { get { return P[1130]; } }
         internal double p_slow_jog_inc { get { return P[1131]; } }
 
-        internal PinType p_pin_type(int motor) { return (PinType) P[1157 + motor]; }
-        internal double p_SynPID_Jog_Speed(int motor) { return P[1181 + motor]; }
+        internal PinType p_pin_type(int motor) { return (PinType) P[p_i_p_pin_type + motor]; }
+        internal double p_SynPID_Jog_Speed(int motor) { return P[p_i_p_SynPID_Jog_Speed + motor]; }
 
 
         internal const int sequence_steps = 1530;
@@ -567,18 +563,18 @@ namespace obroRa.Networking.Models
         }
         internal double ecatValue(int index) { return ECAT[0].IO[index].Data; }
 
-        internal bool Ecat_MC(double imm_status) { return BitField.Test(imm_status, 3); }
-        internal bool Ecat_SOI1(double imm_status) { return BitField.Test(imm_status, 4); }
-        internal bool Ecat_SOI2(double imm_status) { return BitField.Test(imm_status, 6); }
-        internal bool Ecat_Safety_Gates(double imm_status) { return BitField.Test(imm_status, 5); }
-        internal bool Ecat_Mold_Temp(double imm_status) { return BitField.Test(imm_status, 2); }
+        internal bool Ecat_MC(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_MoldClosed); }
+        internal bool Ecat_SOI1(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_StartOfInjection1); }
+        internal bool Ecat_SOI2(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_StartOfInjection2); }
+        internal bool Ecat_Safety_Gates(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_SafetyGate); }
+        internal bool Ecat_Mold_Temp(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_MoldTemperature); }
         internal bool Ecat_eStop(double imm_status) { return BitField.Test(imm_status, eStop_bit); }
-        internal bool Ecat_Extra_Inj(double imm_status) { return BitField.Test(imm_status, 8); }
-        internal bool Ecat_HPU_oil_level(double imm_status) { return BitField.Test(imm_status, 14); }
-        internal bool Ecat_HPU_oil_temp(double imm_status) { return BitField.Test(imm_status, 12); }
-        internal bool Ecat_HPU_oil_filter(double imm_status) { return BitField.Test(imm_status, 8); }
-        internal bool Ecat_HPU_acc_charged(double imm_status) { return BitField.Test(imm_status, 10); }
-        internal bool Ecat_HPU_motor_running(double imm_status) { return BitField.Test(imm_status, 1); }
+        internal bool Ecat_Extra_Inj(double imm_status) { return BitField.Test(imm_status, extra_inj_bit); }
+        internal bool Ecat_HPU_oil_level(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_HpuOilLevel); }
+        internal bool Ecat_HPU_oil_temp(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_HpuOilTemperature); }
+        internal bool Ecat_HPU_oil_filter(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_HpuOilFilter); }
+        internal bool Ecat_HPU_acc_charged(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_HpuAccumulatorCharged); }
+        internal bool Ecat_HPU_motor_running(double imm_status) { return BitField.Test(imm_status, ImmStatusBit_HpuMotorRunning); }
 
         public HPU HPU { get; private set; } = new HPU();
 
@@ -597,7 +593,7 @@ namespace obroRa.Networking.Models
             get
             {
                 var setupName = new double[_maxSetupNameLength];
-                Array.Copy(Q, 2001, setupName, 0, _maxSetupNameLength);
+                Array.Copy(Q, QVariables.SetupNameIndex, setupName, 0, _maxSetupNameLength);
                 return QVariables.ToSetupName(setupName, 0);
             }
         }
@@ -653,7 +649,7 @@ namespace obroRa.Networking.Models
                 var setupLoader = new SetupLoader();
                 setupLoader.Load(this, name);
                 _useSynpid = setupLoader.UseSynpid;
-                Q[2000] = 1;
+                Q[QVariables.VersionNumberIndex] = 1;
                 WriteSetupName(name);
                 foreach (var motor in Motor)
                     motor.Initialize();
@@ -672,7 +668,7 @@ namespace obroRa.Networking.Models
         private void WriteSetupName(string setupName)
         {
             var setupNameDigits = QVariables.FromSetupName(Path.GetFileNameWithoutExtension(setupName));
-            Array.Copy(setupNameDigits, 0, Q, 2001, setupNameDigits.Length);
+            Array.Copy(setupNameDigits, 0, Q, QVariables.SetupNameIndex, setupNameDigits.Length);
         }
 
         public void Save(string path)
@@ -705,12 +701,12 @@ namespace obroRa.Networking.Models
         {
             var status = GetCommonImmStatus();
             // The pump motor runs while its run command output is on.
-            BitField.SetTo(ref status, 1, !HPU.MotorNotRunning && p_a_hpu_control >= 0 && ECAT[0].IO[p_a_hpu_control].Data != 0);
+            BitField.SetTo(ref status, ImmStatusBit_HpuMotorRunning, !HPU.MotorNotRunning && p_a_hpu_control >= 0 && ECAT[0].IO[p_a_hpu_control].Data != 0);
             if (p_HPU_oil_filter_enabled)
-                BitField.SetTo(ref status, 8, !HPU.FilterClogged);
-            BitField.SetTo(ref status, 10, !HPU.AccumulatorNotCharged);
-            BitField.SetTo(ref status, 12, !HPU.OilTemperatureHigh);
-            BitField.SetTo(ref status, 14, !HPU.OilLevelLow);
+                BitField.SetTo(ref status, ImmStatusBit_HpuOilFilter, !HPU.FilterClogged);
+            BitField.SetTo(ref status, ImmStatusBit_HpuAccumulatorCharged, !HPU.AccumulatorNotCharged);
+            BitField.SetTo(ref status, ImmStatusBit_HpuOilTemperature, !HPU.OilTemperatureHigh);
+            BitField.SetTo(ref status, ImmStatusBit_HpuOilLevel, !HPU.OilLevelLow);
             return status;
         }
 
@@ -721,13 +717,13 @@ namespace obroRa.Networking.Models
         private long GetCommonImmStatus()
         {
             var status = (long)0;
-            BitField.SetTo(ref status, 2, !IMM.TemperatureSpReached);
-            BitField.SetTo(ref status, 3, IMM.MoldClosed);
-            BitField.SetTo(ref status, 4, IMM.Screws[0].IsInjecting);
-            BitField.SetTo(ref status, 5, IMM.SafetyGate == Imm.SafetyGateCondition.Closed);
+            BitField.SetTo(ref status, ImmStatusBit_MoldTemperature, !IMM.TemperatureSpReached);
+            BitField.SetTo(ref status, ImmStatusBit_MoldClosed, IMM.MoldClosed);
+            BitField.SetTo(ref status, ImmStatusBit_StartOfInjection1, IMM.Screws[0].IsInjecting);
+            BitField.SetTo(ref status, ImmStatusBit_SafetyGate, IMM.SafetyGate == Imm.SafetyGateCondition.Closed);
             // Bit 6 stays 0 unless the second injection unit is enabled.
             if (p_inj_2_enabled)
-                BitField.SetTo(ref status, 6, IMM.Screws[1].IsInjecting);
+                BitField.SetTo(ref status, ImmStatusBit_StartOfInjection2, IMM.Screws[1].IsInjecting);
             BitField.SetTo(ref status, eStop_bit, IMM.EStop == Imm.EStopCondition.NotPressed);
             // Only the SOP choice drives the extra bit. SOP2 and any unlisted value leave it
             // clear.
@@ -1134,25 +1130,25 @@ namespace obroRa.Networking.Models
         }
         #endregion
 
-        public double[] PressureUpdateValue = new double[24];
+        public double[] PressureUpdateValue = new double[MaxMotor];
         internal double[] move_started_check = new double[3];
         internal double[] startTriggerTimes = new double[3];
         internal double[] InjectionActive = new double[3];
-        internal bool[] p_close_pin_latch = new bool[24];
-        internal bool[] p_cycle_active = new bool[24];
-        internal double[] p_cycle_status = new double[24];
-        internal double[] p_cycle_timer = new double[24];
-        internal bool[] p_fe_error = new bool[24];
-        internal int[] p_fe_ith_recovery = new int[24];
-        internal double[] p_home_status = new double[24];
-        internal double[] p_move_to_pos = new double[24];
-        internal bool[] p_enabled_latch = new bool[24];
-        internal bool[] p_ok_to_move_me = new bool[24];
+        internal bool[] p_close_pin_latch = new bool[MaxMotor];
+        internal bool[] p_cycle_active = new bool[MaxMotor];
+        internal double[] p_cycle_status = new double[MaxMotor];
+        internal double[] p_cycle_timer = new double[MaxMotor];
+        internal bool[] p_fe_error = new bool[MaxMotor];
+        internal int[] p_fe_ith_recovery = new int[MaxMotor];
+        internal double[] p_home_status = new double[MaxMotor];
+        internal double[] p_move_to_pos = new double[MaxMotor];
+        internal bool[] p_enabled_latch = new bool[MaxMotor];
+        internal bool[] p_ok_to_move_me = new bool[MaxMotor];
         internal bool[] p_soi_latch = new bool[3];
         internal double[] p_synclosepins_status_arr = new double[32];
         internal bool[] p_soi_PT = new bool[3];
         internal bool[] p_soi_NT = new bool[3];
-        internal int[] ZoneStepIndex = new int[24];
+        internal int[] ZoneStepIndex = new int[MaxMotor];
         /// <summary>
         /// The servo counter starts at 40000 rather than 0 and goes up once per tick.
         /// </summary>

@@ -52,7 +52,7 @@ namespace obroRa.Networking.Models
     private void InitializeCommandLookup()
     {
       _commandLookup.Add( @"&", ProcessAmpersand );
-      _commandLookup.Add( @"#", ProcessScore );
+      _commandLookup.Add( @"#", ProcessHash );
       _commandLookup.Add( @"$$$", ProcessReset );
       _commandLookup.Add( @"CMD", ProcessCmd );
       _commandLookup.Add( @"DIS", ProcessDisable );
@@ -388,7 +388,7 @@ namespace obroRa.Networking.Models
       return ProcessCommandResult.EchoCommand;
     }
 
-    ProcessCommandResult ProcessFload( ref string resposne, ref string commandLineRemainder, object arg )
+    ProcessCommandResult ProcessFload( ref string response, ref string commandLineRemainder, object arg )
     {
       Oops( @"FLOAD" );
       return ProcessCommandResult.EchoCommand;
@@ -464,10 +464,10 @@ namespace obroRa.Networking.Models
       var motor = _controller.Motor[index];
 
       // Get member name.
-      if ( GetMemberName( ref commandLineRemainder, out var var ) == false ) { return ProcessCommandResult.Error; }
+      if ( GetMemberName( ref commandLineRemainder, out var memberName ) == false ) { return ProcessCommandResult.Error; }
 
       // Get type of variable.
-      var fieldInfo = typeof( Motor ).GetField( var, _bindingFlags );
+      var fieldInfo = typeof( Motor ).GetField( memberName, _bindingFlags );
       PropertyInfo propInfo;
       Type type;
       if ( fieldInfo != null )
@@ -477,7 +477,7 @@ namespace obroRa.Networking.Models
       }
       else
       {
-        propInfo = typeof( Motor ).GetProperty( var, _bindingFlags );
+        propInfo = typeof( Motor ).GetProperty( memberName, _bindingFlags );
         if ( propInfo == null ) { return ProcessCommandResult.Error; }
         type = propInfo.PropertyType;
       }
@@ -503,7 +503,7 @@ namespace obroRa.Networking.Models
       else
       {
         var value = fieldInfo != null ? fieldInfo.GetValue( motor ) : propInfo.GetValue( motor );
-        response = $@"MOTOR[{index}].{var}={EncodeValue( type, value )}";
+        response = $@"MOTOR[{index}].{memberName}={EncodeValue( type, value )}";
         return ProcessCommandResult.EchoResponse;
       }
     }
@@ -632,7 +632,7 @@ namespace obroRa.Networking.Models
       return ProcessCommandResult.EchoCommand;
     }
 
-    ProcessCommandResult ProcessScore( ref string response, ref string commandLineRemainder, object arg )
+    ProcessCommandResult ProcessHash( ref string response, ref string commandLineRemainder, object arg )
     {
       if ( GetInteger( ref commandLineRemainder, out int motor ) == false ) { return ProcessCommandResult.Error; }
       if ( motor >= _controller.Motor.Length ) { return ProcessCommandResult.Error; }
