@@ -56,8 +56,8 @@ namespace obroRa.Networking.Firmware
         }
 
 
-        private double p_closed_pos { get { return _controller.P[6864 + iMotor]; } }
-        private double p_cnts_per_mm { get { return _controller.P[6600 + iMotor]; } }
+        private double p_closed_pos { get { return _controller.P[Controller.p_i_closed_pos + iMotor]; } }
+        private double p_cnts_per_mm { get { return _controller.P[Controller.p_i_cnts_per_mm + iMotor]; } }
         private ControlMode p_control_mode { get { return (ControlMode)_controller.P[6696 + iMotor]; } }
 
         private bool p_enabled { get { return _controller.p_enabled(iMotor); } }     
@@ -90,11 +90,11 @@ namespace obroRa.Networking.Firmware
         private int p_ss_xio_trigger_id { get { return (int)_controller.P[ZoneStepIndex + 14]; } }
         private double p_ss_xio_trigger_val { get { return _controller.P[ZoneStepIndex + 15]; } }
 
-        private double p_fe_total_counter { get { return _controller.P[7792 + iMotor]; } set { _controller.P[7792 + iMotor] = value; } }
+        private double p_fe_total_counter { get { return _controller.P[Controller.p_i_fe_total_counter + iMotor]; } set { _controller.P[Controller.p_i_fe_total_counter + iMotor] = value; } }
         private bool p_pin_fe_recover_failed { get { return Models.BitField.Test(_controller.p_bf_pin_fe_recover_failed, iMotor); } set { _controller.p_bf_pin_fe_recover_failed = Models.BitField.SetTo(_controller.p_bf_pin_fe_recover_failed, iMotor, value); } }
         private bool p_pin_fe_recover_ok { get { return Models.BitField.Test(_controller.p_bf_pin_fe_recover_ok, iMotor); } set { _controller.p_bf_pin_fe_recover_ok = Models.BitField.SetTo(_controller.p_bf_pin_fe_recover_ok, iMotor, value); } }
-        private double p_fe_recovery_notok_counter { get { return _controller.P[7744 + iMotor]; } set { _controller.P[7744 + iMotor] = value; } }
-        private double p_fe_recovery_ok_counter { get { return _controller.P[7720 + iMotor]; } set { _controller.P[7720 + iMotor] = value; } }
+        private double p_fe_recovery_notok_counter { get { return _controller.P[Controller.p_i_fe_recovery_notok_counter + iMotor]; } set { _controller.P[Controller.p_i_fe_recovery_notok_counter + iMotor] = value; } }
+        private double p_fe_recovery_ok_counter { get { return _controller.P[Controller.p_i_fe_recovery_ok_counter + iMotor]; } set { _controller.P[Controller.p_i_fe_recovery_ok_counter + iMotor] = value; } }
         /// <summary>
         /// Boost and boost delay are indexed from p_ss_ith_step, so they follow the current
         /// step number directly rather than ZoneStepIndex.
@@ -639,7 +639,7 @@ namespace obroRa.Networking.Firmware
                         // Toggling this motor's bit in P[14] requests the profile. WaitForSynPID
                         // below holds while XorTest reports a mismatch between P[144] and P[14] at
                         // this bit.
-                        Models.BitField.Toggle(ref controller.P[14], iMotor);
+                        Models.BitField.Toggle(ref controller.P[Controller.p_i_bf_start_synpid_from_fw], iMotor);
                         Mark();
                         return (int)TickSteps.PauseForSynPID;
                     }
@@ -654,7 +654,7 @@ namespace obroRa.Networking.Firmware
 
                 case TickSteps.WaitForSynPID:
                     {
-                        if (Models.BitField.XorTest(controller.P[144], controller.P[14], iMotor))
+                        if (Models.BitField.XorTest(controller.P[Controller.p_i_bf_exec_synpid_from_synpid], controller.P[Controller.p_i_bf_start_synpid_from_fw], iMotor))
                             return step;
                         controller.Motor[MotorNum].JogSpeed = controller.p_open_close_speed * controller.p_cnts_per_mm(iMotor) / 1000.0;
 

@@ -143,7 +143,7 @@ namespace obroRa.Networking.Models {
             if (resolution <= 0) {
                 // A missing or non-positive resolution is replaced with 300 counts per mm in the
                 // parameter table.
-                _controller.P[6600 + _iMotor] = 300;
+                _controller.P[Controller.p_i_cnts_per_mm + _iMotor] = 300;
             }
         }
 

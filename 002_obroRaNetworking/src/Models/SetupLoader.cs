@@ -627,7 +627,7 @@ namespace obroRa.Networking.Models
             // reads P[6600].
             for (int n = 1; n < controller.Motor.Length; n++)
             {
-                controller.Cmd(string.Format("&{0}#{1}->{2}X", n, n, controller.P[6600+n-1]));
+                controller.Cmd(string.Format("&{0}#{1}->{2}X", n, n, controller.P[Controller.p_i_cnts_per_mm+n-1]));
             }
         }
         /// <summary>

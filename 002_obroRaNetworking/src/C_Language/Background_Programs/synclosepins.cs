@@ -346,7 +346,7 @@ namespace obroRa.Networking.C_Language.Background_Programs
                     lock (this._bitFieldLock) { this.theController.p_bf_pin_opened_error = BitField.SetTo(this.theController.p_bf_pin_opened_error, iMotor, true); }
 
                     // Open Pin Error!
-                    this.theController.P[73 + iMotor]++;
+                    this.theController.P[Controller.p_i_pin_opened_counter + iMotor]++;
 
                     bool abortSuccess = this.Abort_motion(iMotor);
 
@@ -373,7 +373,7 @@ namespace obroRa.Networking.C_Language.Background_Programs
                 {
                     if (this.theController.p_close_pins_on_SS_notdone)
                     {
-                        this.theController.P[7768 + iMotor]++; // counter counters synchstep_loops
+                        this.theController.P[Controller.p_i_forced_closed_counter + iMotor]++; // counter counters synchstep_loops
 
                         // Converts mm/s to counts per millisecond, e.g. 10 mm/s at 1000 counts/mm
                         // gives 10.
