@@ -47,7 +47,7 @@ Public Class AutoModeTests
     <Fact>
     Public Sub LoadedRecipeReachesTheController()
         Dim recipe = XDocument.Load(IO.Path.Combine(Globals.sSoftwareSetupPath, "_DefaultSimulation.xml"))
-        recipe.Root.Element("SetupOption").Element("_open_close_speed").Value = "7.5"
+        recipe.Root.Descendants("SetupOption").Single().Element("_open_close_speed").Value = "7.5" ' as shipped or as the program saves it
         Dim file = IO.Path.Combine(Globals.sSoftwareSetupPath, "A12 recipe.xml")
         recipe.Save(file)
         Try
@@ -186,8 +186,11 @@ Public Class AutoModeTests
             menu.Controls.Add(viewer)
             Dim list = SimulatedProgram.Part(Of ErrorViewerErrors)(viewer, "ErrorViewer")
             Assert.True(WaitFor(Function() list.Items.Any(), 5))
-            SimulatedProgram.Part(Of Button)(viewer, "ClearErrorsButton").PerformClick()
-            Assert.Empty(list.Items)
+            ' The machine may be injecting (earlier tests leave it cycling): the refusal is answered and the clear tried again.
+            Assert.True(WaitFor(Function()
+                                    RecipeStart.AnswerMessages(Sub() SimulatedProgram.Part(Of Button)(viewer, "ClearErrorsButton").PerformClick())
+                                    Return Not list.Items.Any()
+                                End Function, 30))
 
             ConnectionMgr.Current.DeviceServer.SendCommand("p18=0", 1000)
             Assert.True(WaitFor(Function() Not alarms.IsInAlarm(HardwareAlarm.AlarmType.NozzleIncompleteSequence, 1), 5))
