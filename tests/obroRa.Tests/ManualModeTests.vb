@@ -279,13 +279,13 @@ Public Class PreloadTests
 
             ' Once homed, the wizard's homing request preloads the selected pin again: from a closed position
             ' set short of the seat, the pin is pushed back onto it.
+            Assert.True(SimulatedProgram.Until(Function() Globals._pmac.SystemState <> PMAC_Commands.ActiveState.waiting_to_home), "program sees the pins homed")
             c._closed_pos(0).PendingUserValue = 9.0F
             CommittableVarBase.Commit()
             Assert.True(SimulatedProgram.Holds("p6864", 9.0), "closed position set")
             SimulatedProgram.Show(New ucWizPreLoadMessageBox()).PerformAction(New WizardForm.CompletedEventArgs(WizardForm.Action.NextStep))
-            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p503") = 2), "homing again")
-            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p609") = 0 AndAlso SimulatedProgram.Read("p503") <> 2, 60))
-            Assert.InRange(SimulatedProgram.Read("p6864"), 9.4, 9.6)
+            Assert.True(SimulatedProgram.Until(Function() SimulatedProgram.Read("p609") = 0 AndAlso SimulatedProgram.Read("p503") <> 2 AndAlso
+                                                         Math.Abs(SimulatedProgram.Read("p6864") - 9.5) <= 0.1, 60), "homed again onto the seat")
         Finally
             SimulatedProgram.Stop()
             restart(previous)

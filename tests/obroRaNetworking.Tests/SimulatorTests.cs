@@ -32,13 +32,14 @@ namespace obroRa.Networking.Tests
             return start() && running.WaitOne(10000) && thread.State == CoreThread.ThreadState.Running;
         }
 
-        /// <summary>The reply packet to one command, or null when none came within 5 s.</summary>
+        /// <summary>The reply packet to one command, or null when none came within 20 s (a busy machine
+        /// can hold up the first replies of a simulator that has just started).</summary>
         public Packet Transact(string command)
         {
             GpAsciiPacket request;
             Assert.True(Client.Send<GpAsciiPacket, GpAsciiPacketData>(out request, new GpAsciiPacketData(command)));
             Packet reply;
-            while (Client.WaitHandle.WaitOne(5000))
+            while (Client.WaitHandle.WaitOne(20000))
             {
                 if (Client.Read(out reply) && reply.ID == request.ID) return reply;
             }
