@@ -157,10 +157,16 @@ Public Class RecipeManagementFileList
                     Me.tlpNavigation.Visible = False
                 End If
                 ' The worker's first step sees InvokeRequired and posts back, so GetItems and
-                ' LoadTable run on the UI thread after the current message finishes.
-                Task.Run(Sub()
-                             Me._RefreshRecipesWorker()
-                         End Sub)
+                ' LoadTable run on the UI thread after the current message finishes. Without a
+                ' handle there is nothing to post back to: a list not shown yet is loaded at once,
+                ' and a closed one (it still hears language changes) is left as it is.
+                If Not Me.IsHandleCreated Then
+                    If Not Me.IsDisposed Then Me._RefreshRecipesWorker()
+                Else
+                    Task.Run(Sub()
+                                 Me._RefreshRecipesWorker()
+                             End Sub)
+                End If
             End If
         End If
     End Sub

@@ -382,7 +382,11 @@ Public Class SettingsTests
         Dim imm = CType(ConnectionMgr.Current.DeviceServer, NetworkDeviceServer).Simulator.Imm
         imm.SafetyGate = obroRa.Networking.Models.Imm.SafetyGateCondition.Closed
         imm.EStop = obroRa.Networking.Models.Imm.EStopCondition.NotPressed
-        Dim panel = SimulatedProgram.Show(New ucSimulator)
+        Dim simulator As New ucSimulator
+        ' Its recipe list is filled at once, before the panel has a window: no worker thread builds the
+        ' rows (libgdiplus fonts made there beside this thread's corrupt each other).
+        Assert.NotEmpty(SimulatedProgram.Part(Of RecipeManagementFileList)(simulator, "RecipeList").Items)
+        Dim panel = SimulatedProgram.Show(simulator)
         Dim estop = SimulatedProgram.Part(Of ucSwitch)(panel, "switchEstop")
         Dim click = GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic)
 
