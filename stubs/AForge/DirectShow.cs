@@ -1,7 +1,8 @@
 // Stand-in for AForge.Video.DirectShow (not served by any package registry; DirectShow is Windows-only):
 // one attached camera. The device list holds it, it offers two frame sizes, and once started it raises
-// NewFrame five times a second with a generated picture (a plate with eight nozzles, a moving mark,
-// the frame size, number and time) until it is signalled to stop.
+// NewFrame five times a second with a generated picture (a plate with eight nozzles and a moving mark)
+// until it is signalled to stop. The picture holds no text: libgdiplus fonts used on this thread beside
+// the user interface's corrupt each other.
 using System;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
@@ -120,7 +121,6 @@ namespace AForge.Video.DirectShow
         {
             var frame = new Bitmap(size.Width, size.Height);
             using (var g = Graphics.FromImage(frame))
-            using (var font = new Font(FontFamily.GenericSansSerif, size.Height / 30f))
             {
                 g.Clear(Color.FromArgb(60, 64, 72));
                 var plate = new Rectangle(size.Width / 8, size.Height / 8, size.Width * 3 / 4, size.Height * 3 / 4);
@@ -133,8 +133,6 @@ namespace AForge.Video.DirectShow
                             plate.Top + plate.Height * (2 * row + 1) / 4 - diameter / 2, diameter, diameter);
                 var mark = number % 40 * size.Width / 40;
                 g.FillRectangle(Brushes.LimeGreen, mark, size.Height - size.Height / 16, size.Width / 40, size.Height / 16);
-                g.DrawString(string.Format("{0} {1}x{2} #{3} {4:HH:mm:ss}", FilterInfoCollection.CameraName, size.Width, size.Height, number, DateTime.Now),
-                    font, Brushes.White, 4, 4);
             }
             return frame;
         }
