@@ -613,7 +613,9 @@ Public Class AiObject
         Try
             Dim ds As DataSet = New DataSet
             ds.ReadXml(stringReader)
-            Me.ReadFileProcessData(ds, pressureUnits)
+            If Not Me.ReadFileProcessData(ds, pressureUnits) Then
+                Throw New InvalidDataException(SetupName)
+            End If
         Catch ex As Exception
             Globals.DebugItNow(ex)
             ' When suppressPrompt is set, errors are only logged.
