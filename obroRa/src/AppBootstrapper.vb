@@ -59,9 +59,8 @@ Public Class AppBootstrapper
         ' The cast throws InvalidCastException if the log manager hands out a logger of
         ' another type.
         DirectCast(localLogger, NLogLogger).User = eventUser
-        resolver.RegisterConstant(Of ILoggingSvc)(New LoggingSvc(localLogger, eventUser))
-
-        Dim eventLogger As ILoggingSvc = Locator.Current.GetService(Of ILoggingSvc)()
+        Dim eventLogger As ILoggingSvc = New LoggingSvc(localLogger, eventUser)
+        resolver.RegisterConstant(Of ILoggingSvc)(eventLogger)
 
         Me.Log.Info(String.Format("===== Starting {0} v{1} =====",
                                   System.Reflection.Assembly.GetEntryAssembly.GetName,
@@ -69,7 +68,8 @@ Public Class AppBootstrapper
 
         resolver.RegisterConstant(Of ISettingsSvc)(New SettingsSvc(isOffline, offlineSettings, onlineSettings))
 
-        resolver.RegisterLazySingleton(Function() New UsbDetect(), Nothing)
+        Dim stick As New UsbDetect()
+        resolver.RegisterConstant(stick)
 
         Dim recipeSvc As New RecipeSvc()
         ' One RecipeSvc instance answers for both interfaces.
@@ -77,7 +77,8 @@ Public Class AppBootstrapper
         resolver.RegisterConstant(Of IRecipeFileSchema)(recipeSvc)
 
         ' Environment info
-        resolver.RegisterLazySingleton(Of IAppEnv)(Function() New AppEnv(), Nothing)
+        Dim env As IAppEnv = New AppEnv()
+        resolver.RegisterConstant(Of IAppEnv)(env)
 
         ' Standard actuator definitions
         resolver.RegisterLazySingleton(Of IStandardActuatorDefinitionsSvc)(Function() New StandardActuatorDefinitionsSvc(IO.Path.Combine(sSystem, "StandardActuatorDefinitions")))
@@ -97,13 +98,11 @@ Public Class AppBootstrapper
             resolver.RegisterConstant(wifi)
         End If
 
-        ' Resolving these lazy singletons creates them here, so the paths are set and the USB
+        ' These services were created above, so the paths are set and the USB
         ' check runs during startup.
-        Dim env = Locator.Current.GetService(Of IAppEnv)()
         env.ReportsPath = Globals.sSystemActiveReports
         env.TracesPath = Globals.sTracePath
 
-        Dim stick As UsbDetect = Locator.Current.GetService(Of UsbDetect)()
         stick.CheckUsb()
 
         Dim errLogSvc = New ErrorLoggingSvc()
@@ -119,7 +118,7 @@ Public Class AppBootstrapper
         Dim updateMgr As New UpdateManager(ralbetoPackageArray, eventLogger, location)
         resolver.RegisterConstant(Of Core.IUpdateManager)(updateMgr)
 
-        Dim svc = Locator.Current.GetService(Of Core.IUpdateManager)()
+        Dim svc As Core.IUpdateManager = updateMgr
         svc.LogDirectory = sLogPath
 
         Dim version = svc.PackageVersionString
