@@ -29,7 +29,7 @@ Namespace Bitmask
                         End If
                         mask = mask - bit
                     Catch
-                        Exit While
+                        Throw
                     End Try
                 End While
 
