@@ -126,6 +126,9 @@ Public MustInherit Class CardDisplay
         _cardRows = New List(Of CardInfo)()
 
         ' clear them out core or nothing will be cleaned up
+        For Each oldRow As Control In CardRowsContentPanel.Controls.Cast(Of Control)().ToList()
+            oldRow.Dispose()
+        Next
         CardRowsContentPanel.Controls.Clear()
         Dim sizeF As New SizeF
         Dim g = CreateGraphics()
@@ -157,6 +160,7 @@ Public MustInherit Class CardDisplay
                 CardRowsContentPanel.Controls.Add(row)
             Next
         Next
+        g.Dispose()
     End Sub
 
     Protected Sub HideCountsColumn()
