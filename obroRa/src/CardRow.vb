@@ -140,7 +140,7 @@ Public Class CardRow
          If value Then
             CardName.Font = new Font(CardName.Font, CardName.Font.Style Or FontStyle.Bold)
          Else
-            CardName.Font = new Font(CardName.Font, CardName.Font.Style)
+            CardName.Font = new Font(CardName.Font, CardName.Font.Style And Not FontStyle.Bold)
          End If
       End Set
    End Property
