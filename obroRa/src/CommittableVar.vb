@@ -190,8 +190,10 @@ Public MustInherit Class CommittableVarBase
 	''' </summary>
 	Public Shared Sub Commit()
 		SyncLock _committableVarLock
-			For Each cv In _committableVarList
-				cv.CommitValue()
+			For Each cv In New List(Of CommittableVarBase)(_committableVarList)
+				If _committableVarList.Contains(cv) Then
+					cv.CommitValue()
+				End If
 			Next
 		End SyncLock
 	End Sub
