@@ -109,13 +109,19 @@ Public Class ArrowButton
                 pointList = _CreatePointList(halfWidth, head1, tail2, head2, tail1, head2)
         End Select
 
-        g.DrawPolygon(New Pen(Me.ForeColor, 1.0F), pointList)
-        g.FillPolygon(New SolidBrush(Me.ForeColor), pointList)
+        Using p As New Pen(Me.ForeColor, 1.0F)
+            g.DrawPolygon(p, pointList)
+        End Using
+        Using br As New SolidBrush(Me.ForeColor)
+            g.FillPolygon(br, pointList)
+        End Using
         g.Dispose()
         b.MakeTransparent()
         ' Inside this class Image refers to the private property, so the button image must be set
         ' through MyBase.
+        Dim oldImage = MyBase.Image
         MyBase.Image = b
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
     Private Function _CreatePointList(ByVal a As Double, ByVal b As Double, ByVal c As Double, _
