@@ -299,9 +299,9 @@ Partial Public Class UpDownList
 
         ' The first step happens at once on press. The timer only starts if more scrolling is
         ' possible.
+        ' These are screen coordinates, because MousePosition is tested against them.
+        _repeatControl = button.RectangleToScreen(button.ClientRectangle)
         If _DoRepeat() Then
-            ' These are screen coordinates, because MousePosition is tested against them.
-            _repeatControl = button.RectangleToScreen(button.ClientRectangle)
             ' Each new press restarts the slow initial delay.
             _repeatTimer.Interval = _repeatTimer_StartInterval
             _repeatTimer.Enabled = True
@@ -346,7 +346,7 @@ Partial Public Class UpDownList
         ' repeating resumes when the pointer comes back.
         If _repeatControl.Contains(MousePosition) Then
             Dim newIndex As Integer = ItemBox.TopIndex + _repeatAmount
-            If newIndex < 0 AndAlso newIndex + VisibleItemCount >= ItemBox.Items.Count Then
+            If newIndex < 0 OrElse newIndex + VisibleItemCount > ItemBox.Items.Count Then
                 Return False
             Else
                 ItemBox.TopIndex = newIndex
