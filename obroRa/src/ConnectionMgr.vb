@@ -650,7 +650,10 @@ Public Class ConnectionMgr
 
         PMAC.CheckMoldMgrState()
 
-        ReadController()
+        If Not ReadController() Then
+            _sw.Stop()
+            Return
+        End If
         _CheckMotorResolution()
         ' This is the second ConnectionStarted of a connection; the first is raised in
         ' RunConnectionTask before any parameters are read.
