@@ -23,7 +23,7 @@ Public Class ConvertToFromUS
         textToChange = textToChange.Replace(".", _CurrentDecimalSeparator)
         textToChange = textToChange.Trim
         ' A lone dot becomes empty.
-        If textToChange = "." Then textToChange = ""
+        If Trim(text) = "." Then textToChange = ""
         Return Trim(textToChange)
     End Function
 
