@@ -48,6 +48,11 @@ Public Class FleauxLayoutPanel
         AddHandler e.Control.SizeChanged, AddressOf child_SizeChanged
     End Sub
 
+    Protected Overrides Sub OnControlRemoved(e As ControlEventArgs)
+        MyBase.OnControlRemoved(e)
+        RemoveHandler e.Control.SizeChanged, AddressOf child_SizeChanged
+    End Sub
+
     ''' <summary>
     ''' Returns the size of the panel.
     ''' </summary>
@@ -97,7 +102,7 @@ Public Class FleauxLayoutPanel
                     Continue For
                 End If
                 ' Start a new row if control will extend past right edge.
-                If position.X + child.Margin.Horizontal + child.Width >= displayRect.Width Then
+                If position.X + child.Margin.Horizontal + child.Width >= displayRect.Right Then
                     position.X = displayRect.Location.X
                     ' The new row starts below the lowest bottom edge seen so far, including
                     ' bottom margins.
@@ -135,8 +140,8 @@ Public Class FleauxLayoutPanel
 
             ' The height changes by however much the content overflows or underfills the display
             ' rectangle; the width is kept. Example: with Height 200, DisplayRectangle Y=10 and
-            ' Height 180, and content ending at 250, the preferred height is 200+250-180 = 270.
-            panel._preferredSize = New Size(panel.Width, panel.Height + maxHeightY - displayRect.Height)
+            ' Height 180, and content ending at 250, the preferred height is 200+(250-10)-180 = 260.
+            panel._preferredSize = New Size(panel.Width, panel.Height + (maxHeightY - displayRect.Y) - displayRect.Height)
 
             ' True asks the parent to lay out again, so an AutoSize panel picks up its new
             ' preferred size.
