@@ -852,7 +852,7 @@ Public Module Globals
     Public Function gZoneLabel(ByVal ZoneID As Integer, Optional ByVal withCycleNumber As Boolean = False, Optional ByVal cycleNumber As Integer = -1) As String
 
         If withCycleNumber Then
-            Return String.Format(" {0}, {1}: {2}", gZoneLabel(ZoneID, False), LanguageI18N.I18N_cycle, IIf(cycleNumber = -1, _pmac.LastGatheredData.CycleNumber, cycleNumber))
+            Return String.Format(" {0}, {1}: {2}", gZoneLabel(ZoneID, False), LanguageI18N.I18N_cycle, If(cycleNumber = -1, CObj(_pmac.LastGatheredData.CycleNumber), CObj(cycleNumber)))
 
         End If
 
