@@ -27,7 +27,7 @@ Public Class IniFile
   End Sub
 
   Public Sub New(path As String)
-    Me.New(New StreamReader(path), "String")
+    Me.New(New MemoryStream(File.ReadAllBytes(path)), "String")
   End Sub
 
   Public Sub New(reader As StreamReader, Optional desc As String = "StreamReader")
@@ -98,11 +98,12 @@ Public Class IniFile
   End Function
 
   Public Shared Operator =(a As IniFile, b As IniFile) As Boolean
+    If a Is Nothing OrElse b Is Nothing Then Return a Is b
     Return a.IsSameAs(b)
   End Operator
 
   Public Shared Operator <>(a As IniFile, b As IniFile) As Boolean
-    Return Not a.IsSameAs(b)
+    Return Not (a = b)
   End Operator
 
   ''' <summary>
@@ -323,12 +324,14 @@ Public Class IniFile
       If test(0) = "'" OrElse test(0) = """" Then
         Dim delim = test(0)
         _value = String.Empty
+        Dim first = True
         While test.Length > 0 AndAlso test(0) = delim
           test = test.Substring(1)
           Dim ldel = test.IndexOf(delim)
           If ldel = -1 Then Oops("setting", lineNumber)
           ' Strip dups
-          If _value.Length > 0 Then _value &= delim
+          If Not first Then _value &= delim
+          first = False
           If ldel > 0 Then _value &= test.Substring(0, ldel)
           test = test.Substring(ldel + 1)
         End While
@@ -379,9 +382,10 @@ Public Class IniFile
 
     Private Function BuildLine() As String
       Dim reply = Name & "="
-      ' A value holding a space or tab is written in double quotes with any inner " doubled. Other
-      ' values are written bare.
-      If Value.IndexOfAny(_whiteSpace) = -1 Then
+      ' A value holding a space, tab or "#", or starting with a quote, is written in double quotes
+      ' with any inner " doubled. Other values are written bare.
+      If Value.IndexOfAny(_whiteSpace) = -1 AndAlso Value.IndexOf("#"c) = -1 AndAlso
+         (Value.Length = 0 OrElse (Value(0) <> """"c AndAlso Value(0) <> "'"c)) Then
         reply &= Value
       Else
         ' Delimit it
