@@ -903,7 +903,7 @@ Partial Public Class MotorParameters
             ' motor numbers. With last = 21 it sends p6839 and cmd'#24k', then p6838 and
             ' cmd'#23k'. Each p address matches _enabled of zero-based motor indx - 1.
             For indx = MaxMotors To last + 2 Step -1
-                ' A missing device server here is the only path that makes this function return
+                ' A missing device server here, or an exception, makes this function return
                 ' False; the results of the reads above are not checked.
                 If ConnectionMgr.Current.DeviceServer Is Nothing Then
                     Return False
@@ -921,8 +921,9 @@ Partial Public Class MotorParameters
         Catch ex As Exception
             DebugItNow(ex)
             RALBETO.Framework.Core.UI.MessageBox.Show(I18N_msgErrReadingMotorParms & Environment.NewLine & ex.Message)
+            Return False
         End Try
-        ' Also reached after an exception has been shown to the user.
+        ' Reached only when no exception was thrown.
         Return True
     End Function
 
@@ -1687,10 +1688,10 @@ Partial Public Class MotorParameters
         Private ReadOnly ss_cavityPressureID As Integer
         Private ReadOnly ss_cavityPressureValue As Single
 
-        Private ReadOnly ss_D_End As Integer
-        Private ReadOnly ss_D_Start As Integer
-        Private ReadOnly ss_I_End As Integer
-        Private ReadOnly ss_I_Start As Integer
+        Private ReadOnly ss_D_End As Single
+        Private ReadOnly ss_D_Start As Single
+        Private ReadOnly ss_I_End As Single
+        Private ReadOnly ss_I_Start As Single
         Private ReadOnly ss_Ix68a As Integer
         Private ReadOnly ss_Ix68Boost As Integer
         Private ReadOnly ss_Ix68BoostDistance As Single
@@ -1698,8 +1699,8 @@ Partial Public Class MotorParameters
         Private ReadOnly ss_move_type As Integer
         Private ReadOnly ss_num_oscillations As Integer
         Private ReadOnly ss_oscillation_distance As Single
-        Private ReadOnly ss_P_End As Integer
-        Private ReadOnly ss_P_Start As Integer
+        Private ReadOnly ss_P_End As Single
+        Private ReadOnly ss_P_Start As Single
         Private ReadOnly ss_stage1_acc As Single
         Private ReadOnly ss_stage1_sop As Single
         Private ReadOnly ss_stage1_vel As Single
