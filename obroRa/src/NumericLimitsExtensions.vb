@@ -60,7 +60,7 @@ Public Module NumericLimitsExtensions
             ' An empty Tag or an unknown name leaves the control's current limits unchanged.
             If lim Is Nothing Then Continue For
             Dim source = TryCast(c, INumericSource)
-            If source Is Nothing Then Return
+            If source Is Nothing Then Continue For
             Dim ni = TryCast(c, INumericInput2)
             If ni Is Nothing Then Return
             ' The control is set as its own numeric source before the limits are written through
