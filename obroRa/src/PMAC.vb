@@ -251,7 +251,7 @@ Public Class PMAC : Implements Splat.IEnableLogger
 				samples = ConnectionMgr.Current.DeviceServer.GetGatherSamples(_gatherList, gatherSample, GatherVariableType.ExtraAnalogInput, aiIndex)
 				If samples IsNot Nothing Then
 					Dim conversion As New Globals.PressureConversion(Globals.GlobalAiObj._offset(aiPos).IoValue, Globals.GlobalAiObj._span(aiPos).IoValue, 15000, Globals.PressureUnitsType.PSI)
-					For sample = 0 To lastSample - 1
+					For sample = 0 To lastSample
 						data.ActualExtraAi.Item(aiIndex, sample) = Globals.ConvertPressureUnits(CSng(samples(sample)), Globals.PressureUnitsType.RawCounts, CType(My.Settings.PressureUnits, Globals.PressureUnitsType), conversion)
 					Next
 				End If
@@ -304,10 +304,10 @@ Public Class PMAC : Implements Splat.IEnableLogger
 			Return
 		End If
 		For motor As Integer = 0 To CInt(giNumMotorsMinusOne)
-			If PmShare.MonitorIsEnabled(motor, RALBETO.Framework.Core.PM_MotorParam.PinPosition) Then
-				CalcPMTolForPinPosition(motor, LastGatheredData, False)
-			ElseIf PmShare.MonitorIsEnabled(motor, RALBETO.Framework.Core.PM_MotorParam.PressureControl) Then
+			If PmShare.MonitorIsEnabled(motor, RALBETO.Framework.Core.PM_MotorParam.PressureControl) AndAlso Not IsNothing(PmShare.MasterTrace(motor, RALBETO.Framework.Core.PM_MonitorType.PressureControl)) Then
 				CalcPMTolForPressureControl(motor, LastGatheredData, False)
+			ElseIf PmShare.MonitorIsEnabled(motor, RALBETO.Framework.Core.PM_MotorParam.PinPosition) AndAlso Not IsNothing(PmShare.MasterTrace(motor, RALBETO.Framework.Core.PM_MonitorType.PinPosition)) Then
+				CalcPMTolForPinPosition(motor, LastGatheredData, False)
 			End If
 		Next
 	End Sub
@@ -512,6 +512,7 @@ Public Class PMAC : Implements Splat.IEnableLogger
 
 		Dim previousMoldClosed As Boolean = False
 		Dim lastBitmaskValue As Integer() = Enumerable.Repeat(-1, 3).ToArray()
+		Dim countersSeeded As Boolean = False
 
 		Dim [handles](0) As Threading.WaitHandle
 		[handles](0) = _bigSystemPollingThreadCancel
@@ -530,6 +531,7 @@ Public Class PMAC : Implements Splat.IEnableLogger
 		StartDataGathering()
 		gatherTracker.Reset()
 		If ConnectionMgr.Current.DeviceServer Is Nothing Then
+			events(1).Set()
 			Return
 		End If
 		If ConnectionMgr.Current.DeviceServer.IsGatherDataAvailable Then
@@ -646,12 +648,15 @@ Public Class PMAC : Implements Splat.IEnableLogger
 				' counter that changed stays unmatched and is picked up on the next poll.
 				For i As Integer = 0 To 2
 					Dim counter As Integer = countersAndRecipe(i).IoValue
-					If counter <> lastBitmaskValue(i) Then
+					If Not countersSeeded Then
+						lastBitmaskValue(i) = counter
+					ElseIf counter <> lastBitmaskValue(i) Then
 						lastBitmaskValue(i) = counter
 						newTrigger = newTrigger Or Globals.ZeroBasedScrewInjectionSignals(i)
 						Exit For
 					End If
 				Next
+				countersSeeded = True
 				If newTrigger <> Globals.InjectionState.None Then
 					If OnStartOfInjection(newTrigger) Then
 						If ConnectionMgr.Current.DeviceServer.GetType Is GetType(NetworkDeviceServer) Then
