@@ -45,6 +45,16 @@ Public Class PleaseWaitPopup
         BaseWorkspaceForm.ClosePopup(DialogResult.Cancel)
     End Sub
 
+    Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
+        ' The timer is released with the popup so it cannot close another popup later.
+        If Not RecreatingHandle AndAlso _delayTimer IsNot Nothing Then
+            _delayTimer.Stop()
+            _delayTimer.Dispose()
+            _delayTimer = Nothing
+        End If
+        MyBase.OnHandleDestroyed(e)
+    End Sub
+
 #End Region
 
 End Class
