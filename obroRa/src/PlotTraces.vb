@@ -185,7 +185,7 @@ Public Class PmRmsFile
     Sub New(filePath As String, createNew As Boolean, targetCycleCount As Integer)
         _filePath = filePath
         _targetCycleCount = targetCycleCount
-        SetupFile(createNew, targetCycleCount)
+        _isOk = SetupFile(createNew, targetCycleCount)
     End Sub
 
     ReadOnly Property TargetCycleCount As Integer
