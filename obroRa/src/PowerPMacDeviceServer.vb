@@ -519,7 +519,7 @@ Partial Public Class PowerPMacDeviceServer
                     _gatherDataSshClient = New SshClient(SshConnectionInfo)
                     _gatherDataSshClient.Connect()
 
-                    Dim loggerCommand = _gatherDataSshClient.CreateCommand("logger -i -p auto.info obroRa gather")
+                    Dim loggerCommand = _gatherDataSshClient.CreateCommand("logger -i -p auth.info obroRa gather")
                     loggerCommand.Execute()
 
                 ElseIf Not (_gatherDataSshClient.IsConnected) Then
@@ -548,7 +548,7 @@ Partial Public Class PowerPMacDeviceServer
                 _gatherDataFtpClient.DownloadFile(filename, stream)
 
                 ' A copy of the downloaded buffer goes to the trace folder before parsing.
-                IO.File.WriteAllBytes(IO.Path.Combine(Globals.sTracePath, "lastDataGathered.xml"), stream.GetBuffer())
+                IO.File.WriteAllBytes(IO.Path.Combine(Globals.sTracePath, "lastDataGathered.xml"), stream.ToArray())
 
                 ' The remote file is removed only after the download has finished.
                 gatherCommand = _gatherDataSshClient.CreateCommand($"rm {filename}")
@@ -896,11 +896,12 @@ Partial Public Class PowerPMacDeviceServer
     End Sub
 
     Public Overrides Function GetValue(ByVal command As String, ByVal responseType As ResponseType) As Double()
-        If (_device Is Nothing) Then
+        Dim device = _device
+        If (device Is Nothing) Then
             Return Nothing
         End If
 
-        Return ParseResponse(_device.GetValue(command), responseType)
+        Return ParseResponse(device.GetValue(command), responseType)
     End Function
 
     Public Overrides Sub SendCommand(ByVal command As String, ByVal timeout As Integer)
