@@ -74,7 +74,8 @@ Public Class PressureProfileCollection : Implements IRecallSave
 
         Dim elapsedTime As Single = ppp.OffsetElapsedTime
         Dim OffsetAdjCusion As Single = 0
-        ' Needs at least one point; an empty profile throws here.
+        ' Needs at least one point; an empty profile draws nothing.
+        If ppp.Pressures.Count = 0 Then Exit Sub
         Dim sampleStart As Double = ppp.Pressures.Item(0).Y
         Dim startIndex As Integer = 1
 
@@ -89,14 +90,14 @@ Public Class PressureProfileCollection : Implements IRecallSave
                 startIndex += 1
             Loop
 
-            ' Adding 0.01 to the denominator keeps it from reaching zero when both X values
-            ' are equal.
-            slope = (ppp.Pressures(startIndex).Y - ppp.Pressures(startIndex - 1).Y) / (ppp.Pressures(startIndex).X + 0.01F - ppp.Pressures(startIndex - 1).X)
+            ' Adding 0.01 to the denominator keeps it from reaching zero when the gap is
+            ' zero.
+            slope = (ppp.Pressures(startIndex).Y - ppp.Pressures(startIndex - 1).Y) / (ppp.Pressures(startIndex).X + 0.01F)
             yPoint = ppp.Pressures(startIndex).Y
             If slope < 0 Then
                 yPoint = ppp.Pressures(startIndex - 1).Y + slope * -ppp.OffsetElapsedTime
             Else
-                yPoint = slope * -ppp.OffsetElapsedTime
+                yPoint = ppp.Pressures(startIndex - 1).Y + slope * -ppp.OffsetElapsedTime
             End If
             cwPlot.PlotY(New Double() {yPoint}, 0, 0)
             ' The offset shift applies only to the first appended point and is reset after it.
@@ -112,7 +113,7 @@ Public Class PressureProfileCollection : Implements IRecallSave
             ' normalize x axis
             If elapsedTime > cwPlot.XAxis.Range.Maximum Then
 
-                slope = (ppp.Pressures(index).Y - ppp.Pressures(index - 1).Y) / (ppp.Pressures(index).X + 0.01F - ppp.Pressures(index - 1).X)
+                slope = (ppp.Pressures(index).Y - ppp.Pressures(index - 1).Y) / (ppp.Pressures(index).X + 0.01F)
                 Dim tmpTime As Single = elapsedTime - ppp.Pressures(index).X + 0.4F
                 yPoint = (slope * (cwPlot.XAxis.Range.Maximum - tmpTime)) + ppp.Pressures(index - 1).Y
                 cwPlot.PlotYAppend(yPoint, cwPlot.XAxis.Range.Maximum - tmpTime)
