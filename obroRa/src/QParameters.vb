@@ -53,6 +53,9 @@ Public Class QParameters
         Dim terminator As Char = ChrW(&H0)
         For iQPar As Integer = _firstSetupNameQParameter To _lastSetupNameQParameter Step _quantumSetupNameIo
             Dim values() As Double = ConnectionMgr.Current.DeviceServer.GetValue("&0Q", iQPar, _quantumSetupNameIo)
+            If values Is Nothing Then
+                Return setupName
+            End If
             For Each value As Double In values
                 ' The value goes through CInt and then into little-endian bytes. Bytes 0-1 give
                 ' the first character and bytes 2-3 the second. Example: 4325441 (&H420041) yields
@@ -309,9 +312,9 @@ Public Class QParameters
             ' ConstructString reads as the end.
             For i As Integer = 0 To 19
                 If i < chars.Count Then
-                    ' Asc gives the character's code in the current code page, while
-                    ' ConstructString decodes with ChrW. The two agree for ASCII.
-                    chars2(i) = Asc(chars(i)).ToString()
+                    ' AscW gives the character's UTF-16 code, which ConstructString
+                    ' decodes with ChrW.
+                    chars2(i) = AscW(chars(i)).ToString()
                 Else
                     chars2(i) = "0"
                 End If
