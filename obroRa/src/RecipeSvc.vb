@@ -259,7 +259,7 @@ Public Class RecipeSvc
         File.Delete(Path.Combine(destinationRecipesPath, String.Format("{0}.temp.xml", newRecipeName)))
 
         ' With deleteOriginal False the whole operation is a copy under the new name.
-        If deleteOriginal Then
+        If deleteOriginal AndAlso Not String.Equals(Path.GetFullPath(Path.Combine(sourceRecipesPath, String.Format("{0}.xml", recipeName))), Path.GetFullPath(Path.Combine(destinationRecipesPath, String.Format("{0}.xml", newRecipeName))), StringComparison.OrdinalIgnoreCase) Then
             File.Delete(Path.Combine(sourceRecipesPath, String.Format("{0}.xml", recipeName)))
         End If
     End Sub
@@ -418,7 +418,7 @@ Public Class RecipeSvc
     Public Function GetDirectories(currentDirectoryPath As String) As IEnumerable(Of FileExplorerItem) Implements IRecipeSvc2.GetDirectories
         Dim directoriesItems As IEnumerable(Of FileExplorerItem) =
             (From di As DirectoryInfo In New DirectoryInfo(currentDirectoryPath).GetDirectories()
-             Where di.Attributes = FileAttributes.Directory
+             Where di.Attributes.HasFlag(FileAttributes.Directory)
              Select New FileExplorerItem(di.Name, di.LastWriteTime.ToString(), di.FullName, FileExplorerItemType.Directory))
 
         Return directoriesItems
@@ -446,11 +446,17 @@ Public Class RecipeSvc
 
         recipesList.AddRange(From filepath As String In recipes
                              Let fi As FileInfo = New FileInfo(filepath)
-                             Let errorMessage As String = ""
-                             Let valid As Boolean = Not ValidateSchema(filepath, errorMessage)
+                             Let errorMessage As String = _GetSchemaMessage(filepath)
+                             Let valid As Boolean = Not String.IsNullOrEmpty(errorMessage)
                              Select New FileExplorerItem(fi.Name, fi.LastWriteTime.ToString(), fi.DirectoryName, FileExplorerItemType.File) With {.IsInvalid = valid, .InvalidMessage = errorMessage})
 
         Return recipesList
+    End Function
+
+    Private Shared Function _GetSchemaMessage(filePath As String) As String
+        Dim msg As String = ""
+        ValidateSchema(filePath, msg)
+        Return msg
     End Function
 
     Private _schemas As XmlSchemaSet = Nothing
@@ -537,8 +543,8 @@ Public Class RecipeSvc
 
             Me.Log().ErrorException(msg, ex)
 
-            ' On failure the error text is returned in place of the setting value, not Nothing.
-            Return msg
+            ' On failure Nothing is returned; the error text is only logged.
+            Return Nothing
         End Try
     End Function
 End Class
