@@ -79,7 +79,7 @@ Public Class SequenceStepItem
                 If GetType(Double).IsAssignableFrom(shownValue.GetType) Then
                     startvalues(i) = CDbl(shownValue).ToString(String.Format("F{0}", GetDecimalPlaces(item, i)))
                 Else
-                    startvalues(i) = values(i).ToString
+                    startvalues(i) = shownValue.ToString
                 End If
             Else
                 startvalues(i) = ""
