@@ -511,7 +511,7 @@ Public Class UpdaterHelpers
         ' If the resource is absent, GetObject returns Nothing and the Write below throws
         ' before the updater is started.
         Dim packageBytes As Byte() = CType(rm.GetObject("ralbeto_package"), Byte())
-        Using writer As New IO.BinaryWriter(IO.File.Open(filepath, IO.FileMode.OpenOrCreate))
+        Using writer As New IO.BinaryWriter(IO.File.Open(filepath, IO.FileMode.Create))
             writer.Write(packageBytes)
         End Using
 
