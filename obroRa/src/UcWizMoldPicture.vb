@@ -9,6 +9,7 @@ Public Class ucWizMoldPicture
     Inherits WizardForm.WizardStepControl
 
     Private WithEvents _recipeSvc As IRecipeSvc
+    Private _optionHandlersAdded As Boolean
 
     Public Overrides ReadOnly Property Title As String
         Get
@@ -32,11 +33,12 @@ Public Class ucWizMoldPicture
         Dim bmpClearImage = New Bitmap(MoldMap.StdSize.Width, MoldMap.StdSize.Height)
 
         Dim sMoldImagePath = Path.Combine(sMoldSetupPath, "clearImage")
-        bmpClearImage.Save(sMoldImagePath)
 
         Dim gPnt As Graphics = Graphics.FromImage(bmpClearImage)
         gPnt.Clear(Color.White)
         gPnt.Dispose()
+        bmpClearImage.Save(sMoldImagePath)
+        bmpClearImage.Dispose()
 
         Return sMoldImagePath
     End Function
@@ -81,9 +83,12 @@ Public Class ucWizMoldPicture
 
             ' Each click stores the choice on the wizard, which PerformAction and later visits to
             ' this step read.
-            AddHandler WizMoldPictureOptionCamera.Click, Sub(s, ev) frmMainWizard.PicSource = frmMainWizard.PicSourceType.Camera
-            AddHandler WizMoldPictureOptionFromFile.Click, Sub(s, ev) frmMainWizard.PicSource = frmMainWizard.PicSourceType.FromFile
-            AddHandler WizMoldPictureOptionBlank.Click, Sub(s, ev) frmMainWizard.PicSource = frmMainWizard.PicSourceType.Blank
+            If Not _optionHandlersAdded Then
+                AddHandler WizMoldPictureOptionCamera.Click, Sub(s, ev) frmMainWizard.PicSource = frmMainWizard.PicSourceType.Camera
+                AddHandler WizMoldPictureOptionFromFile.Click, Sub(s, ev) frmMainWizard.PicSource = frmMainWizard.PicSourceType.FromFile
+                AddHandler WizMoldPictureOptionBlank.Click, Sub(s, ev) frmMainWizard.PicSource = frmMainWizard.PicSourceType.Blank
+                _optionHandlersAdded = True
+            End If
 
             pnlMain.CenterInParent()
         End If
