@@ -259,7 +259,7 @@ Partial Public MustInherit Class WizardForm
             ' Must run before UpdateUI, which reads CurrentStep from the stack.
             LoadNetwork()
 
-            UpdateUI()
+            If _depth > 0 Then UpdateUI()
         End If
     End Sub
 
@@ -299,6 +299,7 @@ Partial Public MustInherit Class WizardForm
         Catch ex As Exception
             Globals.DebugItNow(ex)
             MessageBox.Show(("You did not properly set the wizard steps" & Environment.NewLine & ex.StackTrace.ToString()))
+            SetDialogResult(DialogResult.Cancel)
         End Try
 
     End Sub
@@ -534,8 +535,10 @@ Partial Public MustInherit Class WizardForm
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
         PerformAction(Action.Cancel)
-        CurrentStep.StepControl.OnCancel()
-        SetDialogResult(DialogResult.Cancel)
+        If Me.DialogResult <> DialogResult.Cancel Then
+            CurrentStep.StepControl.OnCancel()
+            SetDialogResult(DialogResult.Cancel)
+        End If
     End Sub
 
     Private Sub btnNext_Click(sender As Object, e As EventArgs) Handles btnNext.Click
@@ -598,6 +601,7 @@ Partial Public MustInherit Class WizardForm
                         ' NextSteps.
                         If (stepIndex = -1) Then
                             GoToStep(Nothing)
+                            Return
                         Else
                             GoToStep(step_.NextSteps(stepIndex))
                         End If
@@ -610,6 +614,7 @@ Partial Public MustInherit Class WizardForm
                 End If
                 If (stepIndex = -1) Then
                     GoToStep(step_.SkipStep)
+                    If step_.SkipStep Is Nothing Then Return
                 Else
                     GoToStep(step_.SkipSteps(stepIndex))
                 End If
