@@ -277,7 +277,10 @@ Namespace XML
         End Property
 
         Public Overrides Function GetValue(obj As Object) As String
-            Return _fieldInfo.GetValue(obj).ToString
+            Dim value As Object = _fieldInfo.GetValue(obj)
+            If value Is Nothing Then Return ""
+
+            Return value.ToString
         End Function
 
         Public Overrides Function GetObject(obj As Object) As Object
