@@ -221,7 +221,7 @@ Public Module Reader
                 ' Save the inner text to the class value. 
                 If objInfo.ObjClass.ClassValue IsNot Nothing Then
                     objInfo.ObjClass.ClassValue.SafeSetValue(objInfo.Obj, CType(n, XmlText).Value)
-                    objInfo.Member.Visited = True
+                    If objInfo.Member IsNot Nothing Then objInfo.Member.Visited = True
                 End If
 
             ElseIf n.NodeType = XmlNodeType.Element Then
