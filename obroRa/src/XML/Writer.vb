@@ -81,7 +81,10 @@ Public Class Writer
                                 Next
                             End If
                         ElseIf member.IsClass Then
-                            WriteProperties(member.GetObject(obj), obj, sectionName)
+                            Dim classObject = member.GetObject(obj)
+                            If classObject IsNot Nothing Then
+                                WriteProperties(classObject, obj, sectionName)
+                            End If
                         Else
                             _xmlWriter.WriteString(member.GetValue(obj))
                         End If
