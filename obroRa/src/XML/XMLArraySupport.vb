@@ -29,7 +29,7 @@ Namespace XML
         End Function
 
         Public Sub ArrayNotSupport(ByVal parentObject As Object, ByVal memberInfo As MemberInfo)
-            Throw New System.NotImplementedException()
+            Throw New ArrayNotSupportedException(parentObject, memberInfo)
         End Sub
     End Module
 
