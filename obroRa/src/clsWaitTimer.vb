@@ -7,6 +7,7 @@ Public Class clsWaitTimer
 
     Public Sub StartSampling(ByVal getSample As Func(Of Integer))
         Me.Text = String.Empty
+        _samples.Clear()
         _getSample = getSample
         _tickTimer.Start()
     End Sub
