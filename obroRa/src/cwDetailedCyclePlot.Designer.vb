@@ -6,12 +6,12 @@ Partial Class cwDetailedCyclePlot
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso components IsNot Nothing Then
+            If disposing Then
                 'detach from all events
                 RemoveHandler RALBETO.Framework.Core.Language.LanguageChanged, AddressOf _UpdateLanguage
                 RemoveHandler PMAC.DataGatheringFinished, AddressOf _DataGatheringChangedHandler
 
-                components.Dispose()
+                If components IsNot Nothing Then components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
