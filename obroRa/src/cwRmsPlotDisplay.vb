@@ -93,7 +93,7 @@ Public Class cwRmsPlotDisplay
         If xCycleAxis.Range.Maximum <> PmShare.PmRmsFile.TargetCycleCount + 1 Then
             xCycleAxis.Range = New Range(0, PmShare.PmRmsFile.TargetCycleCount + 1)
         End If
-        Dim threeSigmaMax As Double = _monitorTypes.Select(Function(mt As PM_MonitorType) PmShare.MaxTolerance(MotorIndex, mt)).Max() * 4
+        Dim threeSigmaMax As Double = MaxAxisValue(MotorIndex, _monitorTypes)
         If yRmsAxis.Range.Minimum <> 1 Or yRmsAxis.Range.Maximum <> threeSigmaMax Then
             yRmsAxis.Range = New Range(0, MaxAxisValue(MotorIndex, _monitorTypes))
         End If
