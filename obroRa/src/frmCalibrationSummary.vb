@@ -3,7 +3,7 @@ Imports RALBETO.Framework.Core.UI
 Public Class frmCalibrationSummary
 
     Public Sub New()
-
+        InitializeComponent()
     End Sub
 
     ''' <summary>
