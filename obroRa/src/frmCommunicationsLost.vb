@@ -184,7 +184,7 @@ Public Class frmCommunicationsLost
         If Not CheckControllerReady.CheckMotors(
             Sub()
                 ' Check that the controller is reboot at least one time
-                _timeoutTimer.Interval = My.Settings.CheckMotorsRebootSleepSec
+                _timeoutTimer.Interval = My.Settings.CheckMotorsRebootSleepSec * 1000
                 StartSearch()
                 ' stop the waiting dots on the wait message
                 DotAppender.StopWaitDisplay()
@@ -251,8 +251,11 @@ Public Class frmCommunicationsLost
         End If
         Dim f As New frmConnectionWizard
         Dim diaRes = f.ShowDialog()
+        f.Dispose()
         If diaRes = Windows.Forms.DialogResult.OK Then
-            Me.DialogResult = diaRes
+            _rescheduleTimer.Stop()
+            _timeoutTimer.Stop()
+            _CleanUpAndExit()
         End If
     End Sub
 
