@@ -211,6 +211,7 @@ Public Class frmMainMenu
         Dim workspace As New frmMainWizard
 
         Dim result = workspace.ShowDialog()
+        workspace.Dispose()
 
         If (result = DialogResult.OK) Then
             ' The recipes workspace must be shown before LoadTab selects its tab.
