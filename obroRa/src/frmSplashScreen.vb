@@ -472,7 +472,7 @@ Public Class frmSplashScreen
 
         Task.Delay(_RESCHEDULE_TIME_DELAY_MS, _rescheduleTaskCancellationTokenSource.Token).ContinueWith(
             Sub()
-                StartSearch()
+                BeginInvoke(Sub() StartSearch())
             End Sub,
             TaskContinuationOptions.NotOnCanceled)
     End Sub
@@ -703,8 +703,9 @@ Public Class frmSplashScreen
             ' This runs on a thread-pool continuation, so Close is posted to the UI thread.
             BeginInvoke(Sub() Close())
         Catch ex As Exception
-            ' On an error only a log line is written and the form is not closed here.
+            ' On an error a log line is written and the form is still closed.
             DebugItNow($"====== Application exit error {ex.Message} ===== ")
+            BeginInvoke(Sub() Close())
         End Try
     End Sub
     Private Sub SetKeptNotificationText(text As String)
@@ -712,17 +713,24 @@ Public Class frmSplashScreen
         _StartKeepNotificationTask()
     End Sub
     Private Sub SetNotificationText(text As String)
-        ' Text is deferred only while the keep task reports Running. Only the last deferred text
+        ' Text is deferred only while the keep task has not completed. Only the last deferred text
         ' is kept and shown afterwards.
-        If _keepNotificationTask IsNot Nothing AndAlso _keepNotificationTask.Status = TaskStatus.Running Then
+        If _keepNotificationTask IsNot Nothing AndAlso Not _keepNotificationTask.IsCompleted Then
             _pendingNotificationText = text
         Else
             DotAppender.StartWaitDisplay(lblNotification, text)
         End If
     End Sub
     Private Sub _SetKeepNotification()
+        If InvokeRequired Then
+            BeginInvoke(
+                Sub()
+                    _SetKeepNotification()
+                End Sub)
+            Return
+        End If
         If _pendingNotificationText IsNot Nothing Then
-            SetNotificationText(_pendingNotificationText)
+            DotAppender.StartWaitDisplay(lblNotification, _pendingNotificationText)
             _pendingNotificationText = Nothing
         End If
     End Sub
