@@ -21,6 +21,9 @@ Public Class frmWizSPCalibration
 
     Public Sub New(SPID As Integer)
 
+        ' This call is required by the designer.
+        InitializeComponent()
+
         ' SPID is one-based, while the steps take a zero-based index, so SPID 1 maps to index 0.
         ' MaxPosition reads from these steps.
         _steps = New ScrewCalibrationWizardSteps(SPID - 1)
