@@ -120,7 +120,7 @@ Public Class frmWorkspace
         FooterControl.Size = New Size(Me.Width, 45)
         FooterControl.Dock = DockStyle.Bottom
         ' Only the first content control is centered.
-        If MainPanel.Controls(0) IsNot Nothing Then RALBETO.Framework.Core.UI.Helper.CenterInParent(MainPanel.Controls(0))
+        If MainPanel.Controls.Count > 0 AndAlso MainPanel.Controls(0) IsNot Nothing Then RALBETO.Framework.Core.UI.Helper.CenterInParent(MainPanel.Controls(0))
     End Sub
 
 End Class
