@@ -82,6 +82,7 @@ Public Class ucChangePinCount
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
         If _currentPinCount = giNumMotors Then
             BaseWorkspaceForm.ClosePopup(DialogResult.Cancel)
+            Return
         End If
 
         BaseWorkspaceForm.ClosePopup(DialogResult.OK)
