@@ -149,7 +149,7 @@ Public Class ucCloseAndStrokePosition
         RemoveHandler PMAC.PollCompleted, AddressOf _CheckIfAllPinInClosePosition
         RemoveHandler ConnectionMgr.Current.ConnectionFinished, AddressOf OnConnectionFinished
 
-        For Each vc As ucCloseAndStrokeValue In ucVerticalScroll.Controls.OfType(Of ucCloseAndStrokeValue)()
+        For Each vc As ucCloseAndStrokeValue In ucVerticalScroll.Controls.OfType(Of ucCloseAndStrokeValue)().ToList()
             vc.KillMe()
             vc.Dispose()
         Next
@@ -550,6 +550,7 @@ Public Class ucCloseAndStrokePosition
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, MessageBoxButtons.OK, Me)
+            If Not _SelectedNumSource Is Nothing Then _SelectedNumSource.sValue = _originalValue
             ClearAllSelection()
         End Try
     End Sub
@@ -578,8 +579,9 @@ Public Class ucCloseAndStrokePosition
                     ClearAllSelection()
                     EnableDisableEditAllValue(True)
                     finishUpdateANDClosedPin = False
+                Else
+                    finishUpdateANDClosedPin = True
                 End If
-                finishUpdateANDClosedPin = True
             End If
 
         Else
@@ -604,14 +606,15 @@ Public Class ucCloseAndStrokePosition
                     ClearAllSelection()
                     EnableDisableEditAllValue(True)
                     finishUpdateANDClosedPin = False
+                Else
+                    finishUpdateANDClosedPin = True
                 End If
-                finishUpdateANDClosedPin = True
+
+                ' applyAll is cleared on the first tick that finds no pending values, so only that
+                ' tick closes every pin. Later ticks close only SelectedZoneID.
+                applyAll = False
             End If
         End If
-
-        ' applyAll is cleared on every tick, so only the first tick after apply-to-all closes
-        ' every pin. Later ticks close only SelectedZoneID.
-        applyAll = False
     End Sub
 
     Private Sub _UpdateAllCloseAndStrokeValues()
@@ -678,7 +681,7 @@ Public Class ucCloseAndStrokePosition
     Private Sub inputButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn0.Click, btn2.Click, btn4.Click, btn6.Click, btn8.Click, btn1.Click, btn3.Click, btn5.Click, btn7.Click, btn9.Click, btnDot.Click, btnMinus.Click
 
         If sender Is btnMinus Then
-            txtDisplay.Text = CSng(txtDisplay.Text) * -1
+            If IsNumeric(txtDisplay.Text) Then txtDisplay.Text = CSng(txtDisplay.Text) * -1
         Else
             UpdateDisplay(Trim(CType(sender, System.Windows.Forms.Button).Text))
 
