@@ -121,7 +121,7 @@ Public Class ucCloseAndStrokeValue
                     Controller(myiMotor) = True
                 End If
 
-                Dim frm = New frmWizPreLoad
+                Using frm = New frmWizPreLoad
 
                 frm.value = PreLoadval
                 If frm.ShowDialog() = DialogResult.OK Then
@@ -131,6 +131,7 @@ Public Class ucCloseAndStrokeValue
                     ' updateUI below then reloads the fields.
                     CommittableVarBase.ResetPendingUserValues()
                 End If
+                End Using
                 updateUI()
             End If
 
