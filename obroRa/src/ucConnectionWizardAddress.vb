@@ -83,6 +83,8 @@ Public Class ucConnectionWizardAddress
                 result = (reply.Status = System.Net.NetworkInformation.IPStatus.Success)
             Catch
                 result = False
+            Finally
+                ping.Dispose()
             End Try
         Else
             result = True
