@@ -17,6 +17,7 @@ Public Class ucConnectionWizardSummary : Inherits frmConnectionWizard.WizardPane
     Public Overrides Sub Initialize()
         StatusLabel.Text = ""
         _setupMsg = False
+        _isConnected = False
         If IsInWizard Then
             ConnectionWizardForm.DisableButtons(WizardForm.ButtonFlags.NextButton Or WizardForm.ButtonFlags.BackButton Or WizardForm.ButtonFlags.CancelButton)
             ConnectionWizardForm.RelabelButton(WizardForm.ButtonFlags.BackButton, I18N_Retry)
@@ -108,7 +109,7 @@ Public Class ucConnectionWizardSummary : Inherits frmConnectionWizard.WizardPane
             BeginInvoke(Sub() connectionMgr_Finished(sender, e))
             Return
         End If
-        If Not _isConnected Then
+        If Not _isConnected OrElse Not _connectionMgr.IsConnected Then
             StatusLabel.Text = I18N_ConnectionFailed
         Else
             If Not _setupMsg Then
