@@ -58,7 +58,6 @@ Public Class ucHPUController
 		End If
 	End Sub
 	Private Sub UpdateUI()
-		Application.DoEvents()
 		If Globals.HPU.MotorRunning Then
 			lblMotorRunningState.Text = LanguageI18N.I18N_On
 		Else
