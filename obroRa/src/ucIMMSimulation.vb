@@ -106,9 +106,10 @@ Public Class ucIMMSimulation
                                                                                     ' process; any text counts as running.
                                                                                     Dim HasProcess = Not String.IsNullOrEmpty(response.ControllerMessage)
                                                                                     _HasProcess(HasProcess)
-                                                                                    _Enable(True)
-                                                                                    synSimCheckCommand.Dispose()
-                                                                                End Sub)
+                                                                                End Sub).Finally(Sub()
+                                                                                                     _Enable(True)
+                                                                                                     synSimCheckCommand.Dispose()
+                                                                                                 End Sub)
     End Sub
 
     Private Sub _Enable(enable As Boolean)
@@ -138,6 +139,7 @@ Public Class ucIMMSimulation
     End Sub
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
+        KillMe()
         Me.Parent.Controls.Remove(Me)
         Me.Visible = False
         MyBase.Dispose()
