@@ -60,10 +60,9 @@ Public Class ucJaldenexOption
             ElseIf (ucSource Is sngFatalFE) Then
                 Globals.Controller._ffe.PendingUserValue = Single.Parse(ucSource.Text)
             ElseIf (ucSource Is intIx69) Then
-                ' Integer.Parse rejects text with a decimal point, such as "12.5", even though
-                ' LoadValue allows three decimal places on this input; that text ends up in the
-                ' catch below.
-                Globals.Controller._Ix69.PendingUserValue = Integer.Parse(ucSource.Text)
+                ' Text with a decimal point, such as "12.5", is accepted because LoadValue allows
+                ' three decimal places on this input; CInt rounds it half to even.
+                Globals.Controller._Ix69.PendingUserValue = CInt(Single.Parse(ucSource.Text))
             ElseIf (ucSource Is sngDebounceTime) Then
                 Globals.Controller._Debounce_time.PendingUserValue = Single.Parse(ucSource.Text)
             ElseIf (ucSource Is sngSPFilterTime) Then
