@@ -161,6 +161,7 @@ Partial Public Class ucMoldEditor
 #End Region
 
     Protected Overrides Sub OnControlRemoved(e As System.Windows.Forms.ControlEventArgs)
+        MyBase.OnControlRemoved(e)
         ' Reload the children
         ucMoldMap.ReloadChildren(False)
     End Sub
@@ -237,8 +238,7 @@ Partial Public Class ucMoldEditor
                 End If
             End If
 
-            ' The scan stops as soon as all three flags are true.
-            If hasOneSelectedNozzle AndAlso hasOneOpenableNozzle = True AndAlso hasOneEnableableNozzle Then Exit For
+            ' The scan covers every nozzle, so all selected nozzles are listed for validation.
         Next
 
         btClearAll.Enabled = hasOneSelectedNozzle
