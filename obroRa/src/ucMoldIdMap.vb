@@ -386,7 +386,7 @@ Public Class ucMoldIdMap
     End Function
 
     Private Sub _currentIdDragManager_StartDrag(sender As Object, e As EventArgs) Handles _currentIdDragManager.StartDrag
-        If _currentId.Length = 0 OrElse _IsIdMapped(_currentId) Then
+        If _currentId.Length = 0 Then
             Return
         End If
         _dragAndDropCursor = New RALBETO.Framework.Core.CustomDragCursor(_currentId)
