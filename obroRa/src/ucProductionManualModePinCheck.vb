@@ -34,7 +34,7 @@ Public Class ucProductionManualModePinCheck
             Next
 
             ' Clearing and then selecting leaves every enabled pin selected, every disabled pin
-            ' unselected and the nozzle purge button enabled.
+            ' unselected and the nozzle purge button enabled when any pin is selected.
             SetAllPinStates(False)
             SetAllPinStates(True)
 
@@ -72,13 +72,15 @@ Public Class ucProductionManualModePinCheck
 
         Controller.SelectAllNozzles(state)
 
+        Dim anySelected As Boolean = False
         For Each item As PinCheckNozzle In ucMoldMap.Nozzles
             ' Disabled pins stay unselected whatever state is requested.
             item.Selected = If(item.Enabled, state, False)
+            If item.Enabled AndAlso state Then anySelected = True
         Next
 
         ' Mirror button to selection state of pins.
-        btPurgeNozzle.Enabled = state
+        btPurgeNozzle.Enabled = anySelected
 
     End Sub
 
