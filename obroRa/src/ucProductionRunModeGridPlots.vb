@@ -43,12 +43,12 @@ Public Class ucProductionRunModeGridPlots
                 End If
             Next
             ' If no motor is both selected and enabled, the selection is reset to 64 "1" flags and
-            ' saved. The count becomes giNumMotors without re-reading the enabled flags, and the
-            ' loop below still skips disabled motors.
+            ' saved. The count then becomes the number of enabled motors (at least 1), matching the
+            ' loop below, which still skips disabled motors.
             If iNumberOfMotorsToPlot = 0 Then
                 My.Settings.sSelectedMotors = StrDup(64, "1")
                 My.Settings.Save()
-                iNumberOfMotorsToPlot = Globals.giNumMotors
+                iNumberOfMotorsToPlot = Math.Max(1, Enumerable.Range(0, Globals.giNumMotors).Count(Function(i) Globals.Controller._enabled(i).UserValue))
             End If
             ' --- Determine how many plots will be displayed in each column -------------------------------------------------------------------------------------------------------
             If My.Settings.NumberOfPlotsPerRow < 1 Then
@@ -228,6 +228,8 @@ Public Class ucProductionRunModeGridPlots
             RemoveHandler PMAC.StartOfInjectionOccurred, AddressOf _StartOfInjectionOccuredHandler
             RemoveHandler PMAC.PollCompleted, AddressOf _PollCompletedHandler
             RemoveHandler PlotInspectHelpers.DisplayPlotCommonCursorChanged, AddressOf _SubscribePlots
+            RemoveHandler PlotInspectHelpers.PlotsResetInteraction, AddressOf _PlotsResetInteraction
+            RemoveHandler PlotInspectHelpers.PlotsInteractionChanged, AddressOf _PlotsInteractionHandler
 
         End If
     End Sub
