@@ -46,6 +46,8 @@ Partial Public Class ucProductionRunModeIo
         Dim template As New ContentTemplate(tlpContent)
         ' The template must be built before this clear, because it reads the designer rows as the
         ' prototypes for every signal row.
+        Dim designControls(tlpContent.Controls.Count - 1) As Control
+        tlpContent.Controls.CopyTo(designControls, 0)
         tlpContent.Controls.Clear()
         tlpContent.RowStyles.Clear()
         ' RowCount is reset so AllocateRow numbers the new rows from 0.
@@ -98,6 +100,10 @@ Partial Public Class ucProductionRunModeIo
         r = New AlarmSignal(template, HardwareAlarm.AlarmType.SystemOutputError, LanguageI18N.I18N_eGateControllerError, Color.Green, Color.Red)
 
 #End Region
+
+        For Each c As Control In designControls
+            c.Dispose()
+        Next
 
         lblHdrSignalName.Text = LanguageI18N.I18N_SignalName
         lblHdrValue.Text = LanguageI18N.I18N_Value
@@ -235,8 +241,16 @@ Partial Public Class ucProductionRunModeIo
                 br = _offBrush
             End If
 
-            pe.Graphics.FillEllipse(br, pe.ClipRectangle)
+            pe.Graphics.FillEllipse(br, Me.ClientRectangle)
 
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then
+                If _onBrush IsNot Nothing Then _onBrush.Dispose()
+                If _offBrush IsNot Nothing Then _offBrush.Dispose()
+            End If
+            MyBase.Dispose(disposing)
         End Sub
     End Class
 
@@ -741,7 +755,7 @@ Partial Public Class ucProductionRunModeIo
 
         Private ReadOnly _screwIndex As Integer
         Private ReadOnly _controls As Control()
-        Private _lastValue As Single
+        Private _lastValue As Single = Single.NaN
         Private WithEvents _calibratedValue As RALBETO.Framework.Core.UI.CheckBox
 
         Public Sub New(ByVal template As ContentTemplate, ByVal screwIndex As Integer, ByVal label As String)
@@ -787,8 +801,8 @@ Partial Public Class ucProductionRunModeIo
             Dim sp As Single = CType(_controls(0).Parent.Parent, ucProductionRunModeIo).ScrewPositions(_screwIndex)
 
             ' Identical positions skip the redraw. Toggling the checkbox forces one so the unit
-            ' change shows at once. _lastValue starts at 0, so a first reading of exactly 0 leaves
-            ' the template text "Value" until the position moves or the box is toggled.
+            ' change shows at once. _lastValue starts at NaN, which equals no reading, so the first
+            ' reading is always shown.
             If force = False AndAlso sp = _lastValue Then Exit Sub
 
             If _calibratedValue.Checked Then
