@@ -70,7 +70,7 @@ Public Class ucPwdManager
     Private Sub KeyPadValueChanged(ByRef ucSource As INumericInput)
         Try
             Dim V As Single = Single.Parse(ucSource.Text)
-            Dim rValue As String = V.ToString
+            Dim rValue As String = ucSource.Text
             If ucSource Is intMasterPwd Then My.Settings.MasterPwd = rValue
             If ucSource Is intProductionPwd Then My.Settings.ProductionPwd = rValue
             If ucSource Is intSetupPwd Then My.Settings.SetupPwd = rValue
