@@ -35,6 +35,7 @@ Public Class ucSetZoneTypeAssignmentsHelper
     Private _TabletView As Boolean = True
     Private _IsPinType As Boolean = True
     Private _IsWizard As Boolean = False
+    Private _LanguageHooked As Boolean = False
     Public Property MultipleSelection As Boolean = True
 
     Public Property IsWizard() As Boolean
@@ -92,7 +93,10 @@ Public Class ucSetZoneTypeAssignmentsHelper
     Private Sub ucSetPinType_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Try
-            AddHandler Language.LanguageChanged, Sub() UpdateLanguage()
+            If Not _LanguageHooked Then
+                AddHandler Language.LanguageChanged, Sub() UpdateLanguage()
+                _LanguageHooked = True
+            End If
             UpdateLanguage()
 
             ucMoldMap.NozzleType = GetType(EditorNozzle)
@@ -111,7 +115,12 @@ Public Class ucSetZoneTypeAssignmentsHelper
         ' Detach the old rows before clearing them so that discarded rows stop reaching
         ' ucZonePinType_NozzleClicked.
         RemoveHandeler()
+        Dim oldRows(FlowLayoutPanel1.Controls.Count - 1) As Control
+        FlowLayoutPanel1.Controls.CopyTo(oldRows, 0)
         FlowLayoutPanel1.Controls.Clear()
+        For Each oldRow As Control In oldRows
+            oldRow.Dispose()
+        Next
         ' Row i is added at position i, and the map click handler relies on this when it looks up
         ' Controls.Item(nozzle ID).
         For i As Integer = 0 To giNumMotorsMinusOne
