@@ -20,7 +20,7 @@ Public Class ucSettingsLanguage
 			' bottom.
 			Array.Sort(l, Function(a As LanguageObject, b As LanguageObject) a.Name.CompareTo(b.Name))
 			
-			Dim rowCount As Integer = (l.Count - 1) \ 3
+			Dim rowCount As Integer = (l.Count - 1) \ 3 + 1
 
 			For i As Integer = 1 To rowCount - 1
 				LanguageTable.RowStyles.Add(New RowStyle(SizeType.AutoSize))
