@@ -166,12 +166,13 @@ Public Class ucSetupRecipesDDOverview
 
             ' Reset the UI values and errors so that invalid values don't show up
             For n As Integer = 0 To item.Values.Count() - 1
-                ' Fields are rewritten from the snapshot taken in AddSequenceSteps, not from the
-                ' last committed value.
+                ' Fields are rewritten from the snapshot taken in AddSequenceSteps and refreshed
+                ' after each successful commit.
                 item.InputFields(n).Text = _originalValues(item)(n)
             Next
         Else
             CommittableVarBase.Commit()
+            _originalValues(item) = CType(item.Values.Clone(), String())
         End If
     End Sub
 
