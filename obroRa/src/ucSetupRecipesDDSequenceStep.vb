@@ -11,6 +11,7 @@
 	Private _pidData As SensitivityData
 	Private _userStepNumber As Integer
 	Private _motorNumber As Integer
+	Private _layoutParent As Control
 
 	Protected WithEvents lblUserStepNumber As Label
 
@@ -198,7 +199,9 @@
 	Protected Overrides Sub OnParentChanged(ByVal e As System.EventArgs)
 		MyBase.OnParentChanged(e)
 
-		If Me.Parent IsNot Nothing Then AddHandler Parent.SizeChanged, AddressOf LayoutPanel
+		If _layoutParent IsNot Nothing Then RemoveHandler _layoutParent.SizeChanged, AddressOf child_SizeChanged
+		_layoutParent = Me.Parent
+		If _layoutParent IsNot Nothing Then AddHandler _layoutParent.SizeChanged, AddressOf child_SizeChanged
 	End Sub
 
 	Private Sub LayoutPanel()
@@ -367,6 +370,8 @@
 		' fields already updated above.
 		Me.Controls.Add(itemControl)
 
+		RemoveHandler itemControl.Click, AddressOf child_Click
+		RemoveHandler itemControl.SizeChanged, AddressOf child_SizeChanged
 		AddHandler itemControl.Click, AddressOf child_Click
 		AddHandler itemControl.SizeChanged, AddressOf child_SizeChanged
 
