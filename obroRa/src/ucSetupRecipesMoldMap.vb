@@ -113,7 +113,7 @@ Partial Class ucSetupRecipesMoldMap
                 _SetupChanged(Me, EventArgs.Empty)
                 ' Until an import stores a folder, browsing starts in the mold setup folder.
                 Me.SettingsSetDefault(_MOLD_MAPS_PATH_SETTING, Globals.sMoldSetupPath)
-                btTakePicture.Visible = My.Settings.CameraAvailable
+                btTakePicture.Visible = My.Settings.CameraAvailable AndAlso Not _isWizard
             End If
         Catch ex As Exception
             MessageBox.WillContinue(ex)
@@ -409,12 +409,14 @@ Partial Class ucSetupRecipesMoldMap
                 _SuppressDisconnect(False, "2")
                 Return
             End If
-            Dim popup As New frmCamera
-            Dim dr = popup.ShowDialog
-            If dr = Windows.Forms.DialogResult.OK Then
-                Dim resultImage = popup.CapturedImage
-                _SavePicture(resultImage)
-            End If
+            Using popup As New frmCamera
+                Dim dr = popup.ShowDialog
+                If dr = Windows.Forms.DialogResult.OK Then
+                    Using resultImage = popup.CapturedImage
+                        _SavePicture(resultImage)
+                    End Using
+                End If
+            End Using
 
             If Not ConnectionMgr.Current.IsConnected Then
                 Dim reconnectPopup As New frmReconnectPopup
@@ -425,6 +427,7 @@ Partial Class ucSetupRecipesMoldMap
 
         Catch ex As Exception
             Me.Log.ErrorException("Setup Recipes Mold Map: error taking picture!", ex)
+            MessageBox.Show(String.Format("{0} {1}", LanguageI18N.I18N_ErrorMessage, ex.Message))
             _SuppressDisconnect(False, "7")
         End Try
     End Sub
