@@ -15,6 +15,8 @@ Public Class ucSetupRecipesReports
         End Get
     End Property
     '
+    Private _finalDirectoryHooked As Boolean = False
+    '
     Public Sub New()
         InitializeComponent()
     End Sub
@@ -41,11 +43,11 @@ Public Class ucSetupRecipesReports
             ' values are cleared whichever way it closes.
             AddHandler Me.ReportViewer1.CloseDialog, AddressOf _Close
             '
-            'Initialize States
-            btProcessSettings_Click(Nothing, Nothing)
-            '
             'Setting Default Path for Reports Directory
             Me.SettingsSetDefault("ReportPath", sSystemActiveReports)
+            '
+            'Initialize States
+            btProcessSettings_Click(Nothing, Nothing)
         End If
     End Sub
     '
@@ -130,6 +132,7 @@ Public Class ucSetupRecipesReports
             End If
             '
             'Handling FinalDirectory
+            If Not _finalDirectoryHooked Then
             AddHandler ReportViewer1.FinalDirectory, Sub(path As String)
                                                          '
                                                          'Updating LK With New Path to Reports
@@ -139,6 +142,8 @@ Public Class ucSetupRecipesReports
                                                          Me.SettingsSave()
                                                          '
                                                      End Sub
+                _finalDirectoryHooked = True
+            End If
             '
             'Handling InitialDirectory
             ReportViewer1.InitialDirectory = CStr(Me.SettingsGet("ReportPath"))
