@@ -102,7 +102,10 @@ Public Class ucSetupRecipesSeqOverview
         g.DrawImage(bmp, New Point(0, widthPlus + 4 + 1))
         g.DrawImage(bmp, New Point(0, 2 * (widthPlus + 4 + 1)))
         g.Dispose()
+        bmp.Dispose()
+        Dim oldImage As Image = picExpand.Image
         picExpand.Image = bigBMP
+        If oldImage IsNot Nothing Then oldImage.Dispose()
 
 
         ' Only Operator users see the clear button, and only while the map is shown. This runs
