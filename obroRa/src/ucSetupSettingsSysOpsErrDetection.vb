@@ -259,7 +259,7 @@ Public Class ucSetupSettingsSysOpsErrDetection
             'Hide the fe button if the fe feature is disabled
             If Globals.Controller.Capabilities.SupportsFollowingErrorRecovery(ValueSelector.PendingValue) Then
                 chkFEEnabled.Enabled = True
-                gbFFE.Enabled = True
+                gbFFE.Enabled = chkFEEnabled.IsSelected
                 SplitContainer1.Panel2Collapsed = False
             Else
                 chkFEEnabled.Enabled = False
