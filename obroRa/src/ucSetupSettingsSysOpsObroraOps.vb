@@ -14,6 +14,8 @@ Partial Public Class ucSetupSettingsSysOpsObroraOps
     Private _isWizard As Boolean
     Private WithEvents _wiFi As RALBETO.Framework.Core.IwiFi
     Private _supportsWiFi As Boolean
+    Private _processExitedHandler As IwiFi.ProcessExitedEventHandler
+    Private _connectionChangedHandler As IwiFi.ConnectionChangedEventHandler
 
 #Region "Construction and Destruction"
 
@@ -154,13 +156,15 @@ Partial Public Class ucSetupSettingsSysOpsObroraOps
                     If _supportsWiFi Then
                         ' These handlers can run off the UI thread, so button changes go through
                         ' the marshalling helpers below.
-                        AddHandler _wiFi.ProcessExited, New IwiFi.ProcessExitedEventHandler(Sub(name)
+                        _processExitedHandler = New IwiFi.ProcessExitedEventHandler(Sub(name)
                                                                                                 _DisconnectWifi()
                                                                                                 _SetRequestRemoteSupportButtonText(I18N_RequestRemoteSupport)
                                                                                             End Sub)
-                        AddHandler _wiFi.ConnectionChanged, New IwiFi.ConnectionChangedEventHandler(Sub(connected)
+                        AddHandler _wiFi.ProcessExited, _processExitedHandler
+                        _connectionChangedHandler = New IwiFi.ConnectionChangedEventHandler(Sub(connected)
                                                                                                         _SetRequestRemoteSupportButtonText(If(connected, I18N_EndRemoteSession, I18N_RequestRemoteSupport))
                                                                                                     End Sub)
+                        AddHandler _wiFi.ConnectionChanged, _connectionChangedHandler
                         ' This is the only place the button becomes visible, and only once _wiFi
                         ' is resolved and supports WiFi.
                         _SetRequestRemoteSupportButtonVisibility(Not _isWizard)
@@ -214,6 +218,15 @@ Partial Public Class ucSetupSettingsSysOpsObroraOps
         Catch ex As Exception
             Me.Log.Error($"WiFi error! {ex.Message}")
         End Try
+    End Sub
+
+    Private Sub ucSetupSettingsSysOpsObroraOps_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If _wiFi IsNot Nothing Then
+            If _processExitedHandler IsNot Nothing Then RemoveHandler _wiFi.ProcessExited, _processExitedHandler
+            If _connectionChangedHandler IsNot Nothing Then RemoveHandler _wiFi.ConnectionChanged, _connectionChangedHandler
+        End If
+        _processExitedHandler = Nothing
+        _connectionChangedHandler = Nothing
     End Sub
 #End Region
 
