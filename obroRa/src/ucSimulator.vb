@@ -241,8 +241,8 @@ Public Class ucSimulator
         switchSafetyGate.CustomRightText = LanguageI18N.I18N_SafetyGateClosed
         switchEstop.CustomLeftText = LanguageI18N.I18N_EStopPressed
         switchEstop.CustomRightText = LanguageI18N.I18N_EStopReleased
-        switchAutoManual.CustomLeftText = LanguageI18N.I18N_AutomaticMode
-        switchAutoManual.CustomRightText = LanguageI18N.I18N_ManualMode
+        switchAutoManual.CustomLeftText = LanguageI18N.I18N_ManualMode
+        switchAutoManual.CustomRightText = LanguageI18N.I18N_AutomaticMode
 
         lblRecipeTitle.Text = LanguageI18N.I18N_ResetTheControllerType
         obRecipeDefaults.Text = LanguageI18N.I18N_ShowSimulationRecipes
@@ -810,7 +810,7 @@ Public Class ucSimulator
 
         Public ReadOnly Property UtcModifyTime As DateTime Implements IRecipeContent.UtcModifyTime
             Get
-                Return DateTime.Now
+                Return DateTime.UtcNow
             End Get
         End Property
 
