@@ -26,7 +26,7 @@ Public Class ucSwitch
             If _switchType <> value Then
                 _switchType = value
                 _I18NUpdate()
-                RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs("SwitchType"))
+                RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs("Type"))
             End If
         End Set
     End Property
