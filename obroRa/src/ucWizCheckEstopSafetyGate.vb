@@ -10,6 +10,7 @@ Public Class ucWizCheckEstopSafetyGate
 
     Private stepPanel As New Panel
     Private lblmessage As New Label
+    Private messageFont As New Font("Source Sans Pro", 25)
     Private Const height1 As Integer = 700
 
     Public Overrides ReadOnly Property Title As String
@@ -67,7 +68,7 @@ Public Class ucWizCheckEstopSafetyGate
         stepPanel.Controls.Add(lblmessage)
         lblmessage.BackColor = UiStyles.PaleBackgroundColor
         lblmessage.ForeColor = Color.Black
-        lblmessage.Font = New Font("Source Sans Pro", 25)
+        lblmessage.Font = messageFont
         lblmessage.TextAlign = ContentAlignment.MiddleCenter
         lblmessage.AutoSize = True
         ' Centered after font and AutoSize are set so it uses the label's final size.
