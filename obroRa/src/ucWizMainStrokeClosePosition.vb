@@ -24,6 +24,10 @@ Public Class ucWizMainStrokeClosePosition
         End If
         ' A new child is built each time the step gets a parent, and it is killed in PerformAction
         ' whatever the action.
+        If UcCloseAndStrokePosition1 IsNot Nothing Then
+            Me.Controls.Remove(UcCloseAndStrokePosition1)
+            UcCloseAndStrokePosition1.Dispose()
+        End If
         UcCloseAndStrokePosition1 = New ucCloseAndStrokePosition()
         Me.UcCloseAndStrokePosition1.Anchor = System.Windows.Forms.AnchorStyles.None
         Me.UcCloseAndStrokePosition1.Location = New System.Drawing.Point(4, 0)
