@@ -291,6 +291,11 @@ Public Class ucWizardhGateCalibrationSummary
             lblmessage.Text = I18N_msgHomeCompleted
         End If
 
+        If dgHes IsNot Nothing Then
+            ScrollPanel.Controls.Remove(dgHes)
+            dgHes.Dispose()
+        End If
+
         dgHes = New Windows.Forms.DataGridView
         dgHes.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         dgHes.Font = New Font("Source Sans Pro", 20, FontStyle.Regular, GraphicsUnit.Pixel, CType(1, Byte))
