@@ -66,6 +66,7 @@ Public Class wizSPCalEnterExtended
                 _simulationDelay.Start()
             Else
                 buttonsToDisable = WizardForm.ButtonFlags.BackButton
+                If CSng(tboxScrewPosition.sValue) >= _MaxPosition Then buttonsToDisable = buttonsToDisable Or WizardForm.ButtonFlags.NextButton
 
                 ' Listen for change of value from the keypad.
                 AddHandler KeyPadForm.KeyPadValueChanged, AddressOf KeyPadValueChanged
@@ -92,6 +93,7 @@ Public Class wizSPCalEnterExtended
         ' keypad reopens without storing anything.
         If newScrewPosition >= _MaxPosition Then
             MessageBox.Show(String.Format(LanguageI18N.I18N_ValueMustBeLessThan, _MaxPosition.ToString))
+            CType(Me.TopLevelControl, WizardForm).DisableButtons(WizardForm.ButtonFlags.NextButton Or WizardForm.ButtonFlags.BackButton)
             KeyPadForm.ShowKeypad(tboxScrewPosition)
             Return
         End If
