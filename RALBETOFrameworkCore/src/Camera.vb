@@ -127,7 +127,9 @@ Public Class Camera
     End Sub
 
     Private Sub ClearSnapButton(snapButton As Control, g As Graphics)
-        g.FillRectangle(New SolidBrush(snapButton.BackColor), snapButton.ClientRectangle)
+        Using fillBrush As New SolidBrush(snapButton.BackColor)
+            g.FillRectangle(fillBrush, snapButton.ClientRectangle)
+        End Using
 
         Dim clrBorder = If(snapButton.Enabled, UiStyles.ActionButtonColor, UiStyles.DisabledForeColor)
         ControlPaint.DrawBorder(g, snapButton.ClientRectangle, clrBorder, ButtonBorderStyle.Solid)
@@ -149,7 +151,9 @@ Public Class Camera
         ' text size centres the caption. -90 reads upward and 90 reads downward.
         g.TranslateTransform(snapButton.Width \ 2, snapButton.Height \ 2)
         g.RotateTransform(angle)
-        g.DrawString(text, _buttonFont, New SolidBrush(snapButton.ForeColor), -textSize.Width / 2, -textSize.Height / 2)
+        Using textBrush As New SolidBrush(snapButton.ForeColor)
+            g.DrawString(text, _buttonFont, textBrush, -textSize.Width / 2, -textSize.Height / 2)
+        End Using
 
         g.Restore(gState)
     End Sub
@@ -183,7 +187,10 @@ Public Class Camera
 
         Dim resizedImage = ImageHelpers.ResizeAndPreserveAspectRatio(croppedBitmap, 1000, 1000, Color.White)
 
-        Return New Bitmap(resizedImage)
+        Dim result = New Bitmap(resizedImage)
+        resizedImage.Dispose()
+        croppedBitmap.Dispose()
+        Return result
     End Function
 
 #Region "Crop Thumbnails"
@@ -496,7 +503,12 @@ Public Class Camera
             ' This runs on the capture thread, and the frame is only valid during the handler, so
             ' a clone is passed to the UI thread. Without a window handle BeginInvoke cannot be
             ' used, so frames are dropped.
-            Me.BeginInvoke(New Action(Of Bitmap)(AddressOf UpdateImage), e.Frame.Clone())
+            Dim frame = DirectCast(e.Frame.Clone(), Bitmap)
+            Try
+                Me.BeginInvoke(New Action(Of Bitmap)(AddressOf UpdateImage), frame)
+            Catch ex As InvalidOperationException
+                frame.Dispose()
+            End Try
         End If
     End Sub
 
@@ -619,9 +631,11 @@ Public Class Camera
                     Return
             End Select
 
-            pe.Graphics.FillRectangle(New SolidBrush(Color.Transparent), ClientRectangle)
-            pe.Graphics.DrawPolygon(New Pen(UiStyles.ActionButtonColor), points)
-            pe.Graphics.FillPolygon(New SolidBrush(UiStyles.ActionButtonColor), points)
+            Using clearBrush As New SolidBrush(Color.Transparent), arrowPen As New Pen(UiStyles.ActionButtonColor), arrowBrush As New SolidBrush(UiStyles.ActionButtonColor)
+                pe.Graphics.FillRectangle(clearBrush, ClientRectangle)
+                pe.Graphics.DrawPolygon(arrowPen, points)
+                pe.Graphics.FillPolygon(arrowBrush, points)
+            End Using
         End Sub
 
 #End Region
