@@ -26,6 +26,9 @@ Public Module ControlsHelpers
     ''' The result is still typed as Control, so callers cast to T themselves.
     ''' </summary>
     Public Function GetChildren(Of T As Control)(ByVal currentControl As Control) As IEnumerable(Of Control)
+        If currentControl Is Nothing Then
+            Return Nothing
+        End If
         Return GetChildren(currentControl).Where(Function(c) TypeOf c Is T)
     End Function
 
