@@ -125,7 +125,9 @@ Public Class CoreSettings
     Public Function [Get](ByVal settingName As String) As Object
         ' Passes the registered default. The overload below checks it again, so the result is the
         ' same.
-        Return [Get](settingName, _GetDefault(settingName))
+        SyncLock _lock
+            Return [Get](settingName, _GetDefault(settingName))
+        End SyncLock
     End Function
 
     Private Function _GetDefault(ByVal settingName As String) As Object
