@@ -136,7 +136,7 @@ Public Class DataSerializer
         Dim serializer As New XmlSerializer(GetType(T))
         Dim obj As T
         ' FileMode.Open throws if the file does not exist.
-        Using rfs As New FileStream(filePath, FileMode.Open)
+        Using rfs As New FileStream(filePath, FileMode.Open, FileAccess.Read)
             obj = CType(serializer.Deserialize(rfs), T)
         End Using
         Return obj
