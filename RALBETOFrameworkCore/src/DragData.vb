@@ -88,6 +88,7 @@ Public Class DragData
             _Feedback = value
         End Set
     End Property
+    <NonSerialized()>
     Private _Feedback As GiveFeedbackEventArgs
 
     Public Property IsInvalid As Boolean
