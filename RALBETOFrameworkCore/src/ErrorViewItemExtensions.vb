@@ -41,7 +41,7 @@ Public Module ErrorViewItemExtensions
 
         Dim textHash = errorItem.Text.GetHashCode
         Dim nameHash = errorItem.User.Name.GetHashCode
-        Dim timestampHash = errorItem.TimeStamp.GetHashCode
+        Dim timestampHash = errorItem.TimeStamp.ToString.GetHashCode
         Dim cumulativeHash = textHash Xor nameHash Xor timestampHash
 
         Return cumulativeHash.GetHashCode
