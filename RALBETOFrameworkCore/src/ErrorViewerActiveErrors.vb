@@ -190,7 +190,7 @@ Public Class ErrorViewerActiveErrors
                     .WriteTableLineStart()
                     .WriteTableCell(text.Text)
                     .WriteTableCell(text.User.Name)
-                    .WriteTableCell(text.TimeStamp.ToShortDateString)
+                    .WriteTableCell(text.TimeStamp.ToString("g"))
                     .WriteTableLineEnd()
                 Next
             End If
