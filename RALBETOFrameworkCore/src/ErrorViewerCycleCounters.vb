@@ -57,15 +57,31 @@ Public Class ErrorViewerCycleCounters
         _UpdateIndexedCounters(0)
         _ConfigureNavBar()
 
-        AddHandler _alarmManager.PollCompleted,
-            Sub(s As Object, ev As EventArgs)
-                ' The poll may complete on another thread; _UpdateIndexedCounters marshals itself
-                ' onto the UI thread.
-                _UpdateIndexedCounters(MotorNavBar.SelectionIndex)
-            End Sub
+        RemoveHandler _alarmManager.PollCompleted, AddressOf _AlarmManager_PollCompleted
+        AddHandler _alarmManager.PollCompleted, AddressOf _AlarmManager_PollCompleted
         Dim service = Locator.Current.GetService(Of IAppEnv)()
         ' The report folder falls back to the application's reports path.
         Me.SettingsSetDefault("ReportPath", service.ReportsPath)
+    End Sub
+
+    Private Sub _AlarmManager_PollCompleted(s As Object, ev As EventArgs)
+        ' The poll may complete on another thread; _UpdateIndexedCounters marshals itself
+        ' onto the UI thread.
+        _UpdateIndexedCounters(MotorNavBar.SelectionIndex)
+    End Sub
+
+    Private Sub ErrorViewerCycleCounters_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        If _alarmManager IsNot Nothing Then
+            RemoveHandler _alarmManager.PollCompleted, AddressOf _AlarmManager_PollCompleted
+        End If
+    End Sub
+
+    Private Sub _CloseZonesListBox(listBox As ListBox)
+        If listBox Is Nothing OrElse listBox.IsDisposed Then Return
+        Me.Controls.Remove(listBox)
+        Dim listFont = listBox.Font
+        listBox.Dispose()
+        listFont.Dispose()
     End Sub
 
     Public Sub _UpdateIndexedCounters(index As Integer)
@@ -243,10 +259,12 @@ Public Class ErrorViewerCycleCounters
             _zonesListBox.Width = 100
 
             ' Adjust the height to the number of items we're storing.
-            Dim itemSize = Me.CreateGraphics.MeasureString("1234567890", _zonesListBox.Font)
-            ' One text line per item, for example four items at a line height of 35 pixels give a
-            ' height of 140.
-            _zonesListBox.Height = CInt(itemSize.Height * (_zonesListBox.Items.Count()))
+            Using g = Me.CreateGraphics()
+                Dim itemSize = g.MeasureString("1234567890", _zonesListBox.Font)
+                ' One text line per item, for example four items at a line height of 35 pixels give a
+                ' height of 140.
+                _zonesListBox.Height = CInt(itemSize.Height * (_zonesListBox.Items.Count()))
+            End Using
 
             ' add the listBox
             Me.Controls.Add(_zonesListBox)
@@ -268,12 +286,12 @@ Public Class ErrorViewerCycleCounters
                 ' On click get its index
                 MotorNavBar.SelectionIndex = _zonesListBox.SelectedIndex
                 ' and hide it from view
-                Me.Controls.Remove(_zonesListBox)
+                _CloseZonesListBox(_zonesListBox)
             End Sub
 
         AddHandler _zonesListBox.MouseLeave,
             Sub(sender As Object, ev As EventArgs)
-                Me.Controls.Remove(_zonesListBox)
+                _CloseZonesListBox(_zonesListBox)
             End Sub
 
     End Sub
