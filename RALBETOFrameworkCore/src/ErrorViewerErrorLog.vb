@@ -176,7 +176,7 @@ Public Class ErrorViewerErrorLog
                 report.WriteTableLineStart()
                 report.WriteTableCell(alarm.Text)
                 report.WriteTableCell(alarm.User.Name)
-                report.WriteTableCell(alarm.TimeStamp.ToShortDateString)
+                report.WriteTableCell(alarm.TimeStamp.ToString())
                 report.WriteTableLineEnd()
             Next
         End If
