@@ -44,17 +44,11 @@ Public Class ErrorViewerSettings : Implements Splat.IEnableLogger, UI.BaseWorksp
             ' this handler.
             AddHandler KeyPadForm.KeyPadValueChanged, AddressOf _KeyPadValueChanged
 
-            AddHandler Language.LanguageChanged, Sub()
-                                                     _UpdateI18N()
-                                                 End Sub
+            AddHandler Language.LanguageChanged, AddressOf _UpdateI18N
 
             ' Saving or reloading settings refreshes the shown values.
-            AddHandler _settingsSvc.Saved, Sub()
-                                               _UpdateUiValues()
-                                           End Sub
-            AddHandler _settingsSvc.Reloaded, Sub()
-                                                  _UpdateUiValues()
-                                              End Sub
+            AddHandler _settingsSvc.Saved, AddressOf _UpdateUiValues
+            AddHandler _settingsSvc.Reloaded, AddressOf _UpdateUiValues
 
             ' Attach validating events (to enable / disable numeric input fields)
             AddHandler MaximumOfErrorsToDisplay.CheckedChanged, Sub(s As Object, ev As EventArgs)
@@ -135,6 +129,11 @@ Public Class ErrorViewerSettings : Implements Splat.IEnableLogger, UI.BaseWorksp
 
     Public Sub KillMe()
         RemoveHandler KeyPadForm.KeyPadValueChanged, AddressOf _KeyPadValueChanged
+        RemoveHandler Language.LanguageChanged, AddressOf _UpdateI18N
+        If _settingsSvc IsNot Nothing Then
+            RemoveHandler _settingsSvc.Saved, AddressOf _UpdateUiValues
+            RemoveHandler _settingsSvc.Reloaded, AddressOf _UpdateUiValues
+        End If
     End Sub
 
     Private Sub _KeyPadValueChanged(ByRef ucSource As INumericInput)
