@@ -36,9 +36,9 @@ Partial Public Class FileListView
                                             e.NewWidth = Columns(e.ColumnIndex).Width
                                         End Sub
 
-        AddHandler ItemMouseHover, Sub(sender, e)
+        Dim tTip As ToolTip = New ToolTip() With {.ShowAlways = True}
 
-                                       Dim tTip As ToolTip = New ToolTip() With {.ShowAlways = True}
+        AddHandler ItemMouseHover, Sub(sender, e)
 
                                        tTip.SetToolTip(Me, e.Item.Tag?.ToString())
 
@@ -253,12 +253,16 @@ Partial Public Class FileListView
 
         If View = View.Details Then
 
-            e.Graphics.FillRectangle(New SolidBrush(BackColor), e.Bounds)
+            Using backBrush As New SolidBrush(BackColor)
+                e.Graphics.FillRectangle(backBrush, e.Bounds)
+            End Using
 
             Dim textLocation = New PointF(e.Bounds.X, e.Bounds.Y)
             Dim arrowHeightStart As Single = (e.Bounds.Height - My.Resources.UpArrow32.Height) \ 2
 
-            e.Graphics.DrawString(e.Header.Text, _headerFont, New SolidBrush(_ForeColor), textLocation)
+            Using foreBrush As New SolidBrush(_ForeColor)
+                e.Graphics.DrawString(e.Header.Text, _headerFont, foreBrush, textLocation)
+            End Using
 
             Dim stringSize = e.Graphics.MeasureString(e.Header.Text, _headerFont)
 
@@ -286,13 +290,17 @@ Partial Public Class FileListView
             ' Selected rows are drawn inverted, with a fill in the text colour and white text.
             If SelectedIndices.Contains(e.ItemIndex) Then
 
-                e.Graphics.FillRectangle(New SolidBrush(_ForeColor), e.Bounds)
+                Using foreBrush As New SolidBrush(_ForeColor)
+                    e.Graphics.FillRectangle(foreBrush, e.Bounds)
+                End Using
                 e.Graphics.DrawString(truncatedString, Font, Brushes.White, textLocation)
 
             Else
 
-                e.Graphics.FillRectangle(New SolidBrush(BackColor), e.Bounds)
-                e.Graphics.DrawString(truncatedString, Font, New SolidBrush(_ForeColor), textLocation)
+                Using backBrush As New SolidBrush(BackColor), foreBrush As New SolidBrush(_ForeColor)
+                    e.Graphics.FillRectangle(backBrush, e.Bounds)
+                    e.Graphics.DrawString(truncatedString, Font, foreBrush, textLocation)
+                End Using
 
             End If
 
