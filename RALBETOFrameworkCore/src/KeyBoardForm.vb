@@ -83,7 +83,28 @@ Public Class KeyBoardForm
     ''' dialog.
     ''' </summary>
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click, UcKeyBoard1.EnterPressed
-        Me.DialogResult = DialogResult.OK
+        If btnOK.Enabled Then
+            Me.DialogResult = DialogResult.OK
+        End If
+    End Sub
+
+    Private Sub _RemoveLockedParts()
+        For Each OldBox As Control In ValueTextBoxFlowLayoutPanel.Controls.Cast(Of Control).ToList
+            If OldBox IsNot ValueTextBox Then
+                Dim OldFont As Font = OldBox.Font
+                OldBox.Dispose()
+                OldFont.Dispose()
+            End If
+        Next
+    End Sub
+
+    Private Sub _FitValueTextBoxToPanel(sender As Object, e As EventArgs)
+        ' Width follows the panel minus its padding, e.g. 1374 - 3 - 3 = 1368
+        ' pixels.
+        ValueTextBox.Width =
+                ValueTextBoxFlowLayoutPanel.Width -
+                ValueTextBoxFlowLayoutPanel.Padding.Left -
+                ValueTextBoxFlowLayoutPanel.Padding.Right
     End Sub
 
     ''' <summary>
@@ -118,6 +139,8 @@ Public Class KeyBoardForm
             ' Multi-part mode needs disableParts with at least two entries; null or a single entry
             ' gives one plain box.
             If ._IsMultiPart Then
+                RemoveHandler .ValueTextBoxFlowLayoutPanel.SizeChanged, AddressOf ._FitValueTextBoxToPanel
+                ._RemoveLockedParts()
                 ' This also removes the designer ValueTextBox; the loop adds it back for the
                 ' editable part.
                 .ValueTextBoxFlowLayoutPanel.Controls.Clear()
@@ -145,18 +168,15 @@ Public Class KeyBoardForm
                     .ValueTextBoxFlowLayoutPanel.Controls.Add(TBC)
                 End While
             Else
+                ._RemoveLockedParts()
+                If Not .ValueTextBoxFlowLayoutPanel.Controls.Contains(.ValueTextBox) Then
+                    .ValueTextBoxFlowLayoutPanel.Controls.Add(.ValueTextBox)
+                End If
                 ' MaxLength is applied only in single-part mode.
                 Value = initialValue
                 .ValueTextBox.MaxLength = maxLength
-                AddHandler .ValueTextBoxFlowLayoutPanel.SizeChanged, _
-                    Sub(sender, e)
-                        ' Width follows the panel minus its padding, e.g. 1374 - 3 - 3 = 1368
-                        ' pixels.
-                        _KeyboardInstance.ValueTextBox.Width =
-                                _KeyboardInstance.ValueTextBoxFlowLayoutPanel.Width -
-                                _KeyboardInstance.ValueTextBoxFlowLayoutPanel.Padding.Left -
-                                _KeyboardInstance.ValueTextBoxFlowLayoutPanel.Padding.Right
-                    End Sub
+                RemoveHandler .ValueTextBoxFlowLayoutPanel.SizeChanged, AddressOf ._FitValueTextBoxToPanel
+                AddHandler .ValueTextBoxFlowLayoutPanel.SizeChanged, AddressOf ._FitValueTextBoxToPanel
             End If
 
             Dim PositionProvider As New FormPositionProvider(_KeyboardInstance, Form.ActiveForm, parent)
@@ -205,18 +225,19 @@ Public Class KeyBoardForm
             .TabIndex = 0,
             .Text = content
         }
-        Dim gr As Graphics = ValueTextBox.CreateGraphics
-        ' Locked parts are sized to their text with no 100-pixel floor.
-        ValueTextBox.Width = gr.MeasureString(ValueTextBox.Text, ValueTextBox.Font).Width
+        Using gr As Graphics = ValueTextBox.CreateGraphics
+            ' Locked parts are sized to their text with no 100-pixel floor.
+            ValueTextBox.Width = gr.MeasureString(ValueTextBox.Text, ValueTextBox.Font).Width
+        End Using
         Return ValueTextBox
     End Function
 
     Public Shared Property Prompt As String
         Get
-            Return _keyBoardForm.PromptLabel.Text
+            Return _KeyboardInstance.PromptLabel.Text
         End Get
         Set(value As String)
-            _keyBoardForm.PromptLabel.Text = value
+            _KeyboardInstance.PromptLabel.Text = value
         End Set
     End Property
 
