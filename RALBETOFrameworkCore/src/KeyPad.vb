@@ -321,9 +321,7 @@ Public Class KeyPad
     Private Sub KeyPadForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If DesignMode Then Return
 
-        AddHandler Language.LanguageChanged, Sub()
-                                                 _I18NUpdate()
-                                             End Sub
+        AddHandler Language.LanguageChanged, AddressOf Language_LanguageChanged
 
         _I18NUpdate()
 
@@ -397,6 +395,14 @@ Public Class KeyPad
 
         End If
 
+    End Sub
+
+    Private Sub Language_LanguageChanged()
+        _I18NUpdate()
+    End Sub
+
+    Private Sub KeyPad_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        RemoveHandler Language.LanguageChanged, AddressOf Language_LanguageChanged
     End Sub
 
     Private Sub _I18NUpdate()
