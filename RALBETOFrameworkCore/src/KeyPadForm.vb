@@ -30,6 +30,7 @@ Public Partial Class KeyPadForm
 
 
     Private Shared _numericInput As INumericInput = Nothing
+    Private _keyPadCancelAttached As Boolean = False
     Private Shared _theKeyPadForm As KeyPadForm = Nothing
     Private Shared ReadOnly _zeroPoint As Point = New Point(0, 0)
 
@@ -181,11 +182,14 @@ Public Partial Class KeyPadForm
 
         UcKeyPad1.btnDot.Enabled = (_numericInput.DecimalPlaces > 0)
 
-        AddHandler UcKeyPad1.KeyPadCancel, Sub()
-                                               _numericInput.IsSelected = False
-                                               Me.DialogResult = DialogResult.Cancel
-                                               Me.Close()
-                                           End Sub
+        If Not _keyPadCancelAttached Then
+            AddHandler UcKeyPad1.KeyPadCancel, Sub()
+                                                   _numericInput.IsSelected = False
+                                                   Me.DialogResult = DialogResult.Cancel
+                                                   Me.Close()
+                                               End Sub
+            _keyPadCancelAttached = True
+        End If
         ' Clearing the context here keeps a previous simulation's completion handler from
         ' running when a normal session closes.
         _simulationContext = simContext
@@ -214,7 +218,13 @@ Public Partial Class KeyPadForm
 
         ' Parsing to Single and back normalizes the text, for example "007.50" becomes "7.5".
         ' The current culture's format is used in both directions.
-        _numericInput.Text = Single.Parse(UcKeyPad1.txtDisplay.Text).ToString()
+        ' Password entries are committed exactly as typed.
+        Select Case _numericInput.Units
+            Case CoreEnum.StdUnitsEnum.MasterPassword, CoreEnum.StdUnitsEnum.ProductionPassword, CoreEnum.StdUnitsEnum.SetupPassword, CoreEnum.StdUnitsEnum.Password
+                _numericInput.Text = UcKeyPad1.txtDisplay.Text
+            Case Else
+                _numericInput.Text = Single.Parse(UcKeyPad1.txtDisplay.Text).ToString()
+        End Select
         _numericInput.IsSelected = False
 
 
