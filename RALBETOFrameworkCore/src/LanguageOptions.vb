@@ -57,7 +57,7 @@ Public Class LanguageOptions
 
             'Each grouping of 3 languages is a row. Here we determine the number
             'of rows, then add new rows to the table as needed.
-            Dim rows As Integer = (langs.Count - 1) / 3
+            Dim rows As Integer = (langs.Count - 1) \ 3 + 1
 
             ' The designer already supplies one row style, so only rows after the first get a new
             ' AutoSize style here.
