@@ -19,9 +19,10 @@ Public Class ListViewItemDateComparer
         Dim y_TextStr As String = CType(y, ListViewItem).SubItems(col).Text()
         Dim x_Text As DateTime = _GetParsedDate(x_TextStr)
         Dim y_Text As DateTime = _GetParsedDate(y_TextStr)
-        ' An unparseable cell compares equal to every row. A cell holding DateTime.MaxValue itself
-        ' is treated the same way.
-        If x_Text = DateTime.MaxValue OrElse y_Text = DateTime.MaxValue Then Return 0
+        ' Two unparseable cells compare equal, and an unparseable cell counts as the latest date,
+        ' so it sorts after every valid date in ascending order. A cell holding DateTime.MaxValue
+        ' itself is treated the same way.
+        If x_Text = DateTime.MaxValue AndAlso y_Text = DateTime.MaxValue Then Return 0
         If x_Text = y_Text Then returnVal = 0
         If x_Text > y_Text Then returnVal = 1
         If x_Text < y_Text Then returnVal = -1
