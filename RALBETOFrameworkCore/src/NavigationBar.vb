@@ -187,12 +187,18 @@ Public Class NavigationBar
                 New PointF(inset, Me.Height - inset)
             }
 
+            Dim oldImages() As Image = {Me._imgNextDisabled, Me._imgNextEnabled, Me._imgPrevDisabled, Me._imgPrevEnabled}
             Me._imgNextDisabled = CreateButtonImage(Me.btNextZone.BackColor, penDisabled, inset, linesNext)
             Me._imgNextEnabled = CreateButtonImage(Me.btNextZone.BackColor, penNormal, inset, linesNext)
             Me._imgPrevDisabled = CreateButtonImage(Me.btPreviousZone.BackColor, penDisabled, inset, linesPrevious)
             Me._imgPrevEnabled = CreateButtonImage(Me.btPreviousZone.BackColor, penNormal, inset, linesPrevious)
+            penNormal.Dispose()
+            penDisabled.Dispose()
             UpdateButtonImage(Me.btNextZone)
             UpdateButtonImage(Me.btPreviousZone)
+            For Each oldImage As Image In oldImages
+                If oldImage IsNot Nothing Then oldImage.Dispose()
+            Next
 
         End If
 
