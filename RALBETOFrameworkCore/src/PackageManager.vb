@@ -168,7 +168,7 @@ Public Class PackageManager
         ' Sub folders
         Dim directoriesArray = Directory.GetDirectories(sourceDirectory)
         For Each subDirectory In directoriesArray
-            Dim dir = subDirectory
+            Dim dir = subDirectory.Reformat()
             AddFilesToPackage(package, dir, excludeDirectories)
         Next
     End Sub
