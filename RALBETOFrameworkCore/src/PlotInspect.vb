@@ -191,6 +191,7 @@ Public Class PlotInspect
     End Sub
 
     Private Sub CloseButton_Click(sender As Object, e As EventArgs) Handles CloseButton.Click
+        RemoveHandler UI.BaseWorkspaceForm.NavigationClicked, AddressOf _NavigationClicked
         _ClosePopup()
     End Sub
 End Class
