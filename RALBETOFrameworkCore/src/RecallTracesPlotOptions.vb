@@ -19,9 +19,19 @@ Public Class RecallTracesPlotOptions
 	End Sub
 
 	Public Sub KillMe()
-		' Only the keypad handler is removed here; the lambda handlers added in Load stay
-		' attached.
+		' The keypad, language and settings handlers added in Load are removed here.
 		RemoveHandler KeyPadForm.KeyPadValueChanged, AddressOf _KeyPadValueChanged
+		RemoveHandler Language.LanguageChanged, AddressOf _LanguageChanged
+		If _settingsSvc IsNot Nothing Then RemoveHandler _settingsSvc.Saved, AddressOf _SettingsSaved
+	End Sub
+
+	Private Sub _LanguageChanged()
+		_UpdateI18N()
+	End Sub
+
+	Private Sub _SettingsSaved()
+		_UpdateOptions()
+		_UpdateUiValues()
 	End Sub
 
 	Private Sub RecallTracesPlotOptions_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -35,12 +45,9 @@ Public Class RecallTracesPlotOptions
 		AddHandler KeyPadForm.KeyPadValueChanged, AddressOf _KeyPadValueChanged
 
 		' Subscribe to language changes and update our I18N object.
-		AddHandler Language.LanguageChanged, Sub() _UpdateI18N()
+		AddHandler Language.LanguageChanged, AddressOf _LanguageChanged
 		' Options is only refreshed here and in Load, so it does not hold unsaved edits.
-		AddHandler _settingsSvc.Saved, Sub()
-										   _UpdateOptions()
-										   _UpdateUiValues()
-									   End Sub
+		AddHandler _settingsSvc.Saved, AddressOf _SettingsSaved
 		' This runs alongside _CheckBoxClickHandler, which stores the AutoScale value; this
 		' handler only enables or disables the manual scale inputs.
 		AddHandler AutoScale.Click, Sub(s, ev) _EnableScaled(Not AutoScale.Checked)
