@@ -65,7 +65,7 @@ Public Class RecipeManagementFileList
         End Get
         Set(value As Boolean)
             _ignoreContentsChanged = value
-            If value = True Then
+            If value = False AndAlso Me.Enabled AndAlso Me.FileSystem IsNot Nothing Then
                 Me._RefreshFileList()
             End If
         End Set
@@ -238,9 +238,8 @@ Public Class RecipeManagementFileList
                 If removeCharacters = 0 Then removeCharacters = 1
                 crumbText = crumbText.Substring(removeCharacters)
                 Dim testText As String = "..." & crumbText
-                ' The width is measured without the "..." prefix, but the prefixed text is what
-                ' gets returned.
-                textSize = TextRenderer.MeasureText(crumbText, Me.BreadCrumbs.Font)
+                ' The width is measured with the "..." prefix, the same text that gets returned.
+                textSize = TextRenderer.MeasureText(testText, Me.BreadCrumbs.Font)
                 pixels = textSize.Width
                 If pixels <= maxPixels Then
                     'There's less pixels in the ellipses version
@@ -272,7 +271,7 @@ Public Class RecipeManagementFileList
     ''' </summary>
     Private Sub FileTable_TableDragVaild(sender As Object, e As DragEventArgs) Handles FileTable.TableDragValid,
         tlpNavigation.DragEnter, btnBack.DragEnter, btnNewDirectory.DragEnter, BreadCrumbs.DragEnter,
-        tlpNavigation.DragEnter, btnBack.DragOver, btnNewDirectory.DragOver, BreadCrumbs.DragOver
+        tlpNavigation.DragOver, btnBack.DragOver, btnNewDirectory.DragOver, BreadCrumbs.DragOver
         RaiseEvent TableDragValid(Me, e)
     End Sub
 
