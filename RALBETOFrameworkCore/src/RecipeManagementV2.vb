@@ -455,7 +455,7 @@ Partial Public Class RecipeManagementV2
             For Each recipeFileSystem In FileSystems
                 ' Every active file system renames its copy of the active recipe. Entries that are
                 ' not active are left alone.
-                If recipeFileSystem.IsActiveSystem = False Then Continue For
+                If recipeFileSystem Is Nothing OrElse recipeFileSystem.IsActiveSystem = False Then Continue For
                 ' After this loop, RenameActiveRecipe updates the application's name. The label is
                 ' then re-read from GetActiveRecipeName, not from newName.
                 recipeFileSystem.RenameActiveRecipe(newName)
@@ -929,6 +929,8 @@ Partial Public Class RecipeManagementV2
         'Check for same file system
         If fsDragData.FileList Is fileList Then
 
+            If fsDragData.Item Is Nothing Then Return
+
             'Check for a directory
             If fsDragData.Item.IsDirectory = True Then
 
@@ -940,7 +942,7 @@ Partial Public Class RecipeManagementV2
                 _CopyRecipe(fsDragData.FileSystem, _CopyName(fsDragData.Item.Name), Function() fsDragData.FileSystem.GetDocument(fsDragData.Item.Name))
             End If
 
-            ' A drop on the same list always duplicates under a suffixed name. It is never a move.
+            ' A drop of an item on the same list always duplicates under a suffixed name. It is never a move.
             Return
         End If
 
@@ -1219,7 +1221,7 @@ Partial Public Class RecipeManagementV2
 
                 'No longer default
                 nonDefault = False
-            Else
+            ElseIf recipeFileSystem IsNot Nothing Then
 
                 'Check for default
                 Dim showButtonClone As Control
@@ -1396,7 +1398,7 @@ Partial Public Class RecipeManagementV2
         For Each fs In FileSystems
             ' The one being deactivated is expected to report IsAvailable = False, so it is passed
             ' over here.
-            If fs.IsAvailable = False Then Continue For
+            If fs Is Nothing OrElse fs.IsAvailable = False Then Continue For
 
             'Select the file system
             LeftSideFileList.FileSystem = fs
@@ -1423,7 +1425,7 @@ Partial Public Class RecipeManagementV2
         For Each fs In FileSystems
 
             'Check for available file system that is not already the left side file system
-            If fs.IsAvailable = True AndAlso LeftSideFileList.FileSystem IsNot fs Then
+            If fs IsNot Nothing AndAlso fs.IsAvailable = True AndAlso LeftSideFileList.FileSystem IsNot fs Then
 
                 'Found another file system
                 RightSideFileList.FileSystem = fs
@@ -1542,7 +1544,7 @@ Partial Public Class RecipeManagementV2
         For Each fs In FileSystems
 
             'Check if the file system supports instructions
-            If fs.NeedsMountInstructions = True AndAlso
+            If fs IsNot Nothing AndAlso fs.NeedsMountInstructions = True AndAlso
                 fs.IsAvailable = False Then
 
                 'Show the mount instructions
