@@ -303,7 +303,7 @@ Public Class RecipesManagement
                                                   End If
 
                                                   If _usbDetect.CheckUsb() Then
-                                                      If data.SelectedIndex = -1 Then
+                                                      If data.SelectedIndex = -1 AndAlso data.Source = RecipesManagementSource.RecipesOnDisk Then
                                                           ' A header drag from the tablet copies the whole
                                                           ' tablet recipe folder into the current USB folder.
                                                           _recipeSvc.CopyDirectory(_recipeSvc.RecipePath, _BreadcrumbPath)
@@ -672,7 +672,7 @@ Public Class RecipesManagement
 
     Protected ReadOnly Property ActiveRecipeName As String
         Get
-            Return Me.ActiveRecipeLabel.Text
+            Return Me.ActiveRecipe.Text
         End Get
     End Property
 
@@ -802,7 +802,7 @@ Public Class RecipesManagement
                 ' If the chosen copy name is also taken, the user is asked again. The nested call
                 ' can replace destinationRecipeName through ByRef.
                 If _CheckMediaFileExists(destinationRecipeName, destinationRecipesPath) Then
-                    _PromptMediaToMedia(sourceRecipeName,
+                    Return _PromptMediaToMedia(sourceRecipeName,
                                      sourceRecipesPath,
                                      destinationRecipeName,
                                      destinationRecipesPath)
@@ -1223,10 +1223,11 @@ Public Class RecipesManagement
             Else
                 Dim result = String.Empty
                 For i = _BreadcrumbPath.Length - 1 To 0 Step -1
-                    result = $"...{_BreadcrumbPath.Substring(i)}"
-                    If TextRenderer.MeasureText(result, InsertUsbInstructions.Font).Width > InsertUsbInstructions.Width - margin Then
+                    Dim candidate = $"...{_BreadcrumbPath.Substring(i)}"
+                    If TextRenderer.MeasureText(candidate, InsertUsbInstructions.Font).Width > InsertUsbInstructions.Width - margin Then
                         Exit For
                     End If
+                    result = candidate
                 Next
 
                 text = result
