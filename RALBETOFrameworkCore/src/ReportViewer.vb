@@ -102,6 +102,9 @@ Public Class ReportViewer
                     Directory.CreateDirectory(_appEnv.ReportsPath)
                 End If
                 'Create a web browser to change the html to a images to be render on the screen
+                If _webBrowser IsNot Nothing Then
+                    _webBrowser.Dispose()
+                End If
                 _webBrowser = New WebBrowser With {
                     .Margin = Padding.Empty,
                     .Padding = Padding.Empty,
@@ -128,7 +131,11 @@ Public Class ReportViewer
                                                               ' browser.
                                                               Dim bmp = New Bitmap(size.Width, size.Height)
                                                               _webBrowser.DrawToBitmap(bmp, New Rectangle(0, 0, size.Width, size.Height))
+                                                              Dim oldImage = ReportPictureBox.Image
                                                               ReportPictureBox.Image = bmp
+                                                              If oldImage IsNot Nothing Then
+                                                                  oldImage.Dispose()
+                                                              End If
                                                               ' _verticalScroller is only created in OnLoad, so
                                                               ' LoadReport expects the control to be loaded first.
                                                               _verticalScroller.ScrollToTop()
