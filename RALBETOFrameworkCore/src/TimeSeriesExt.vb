@@ -97,7 +97,7 @@ Public Module TimeSeriesExt
 	Public Function Interpolate(time_series As ITimeSeries, time_value As Double) As InterpolationResult
 		' Times outside StartTime to EndTime return a result flagged as out of range, with value
 		' 0.
-		If (time_value < time_series.StartTime() Or time_value > time_series.EndTime()) Then Return New InterpolationResult(0, True)
+		If (time_series.Values.Count = 0 Or time_value < time_series.StartTime() Or time_value > time_series.EndTime()) Then Return New InterpolationResult(0, True)
 
 		'Actually need float over int so that we can have ranges from 
 		'	Say that a series has sample rate such that there is a value every .75 microseconds
@@ -106,7 +106,7 @@ Public Module TimeSeriesExt
 		Dim floating_index As Double = (time_value - time_series.StartOffset) / time_series.SampleRate
 		' Between the last sample and EndTime, the ceiling would pass the last index, so it is
 		' clamped. The value then holds flat at the last sample.
-		Dim lower_index As Double = Math.Max(Math.Floor(floating_index), 0)
+		Dim lower_index As Double = Math.Min(Math.Max(Math.Floor(floating_index), 0), time_series.Values.Count - 1)
 		Dim upper_index As Double = Math.Min(Math.Ceiling(floating_index), time_series.Values.Count - 1)
 
 		Dim lower As Double = time_series.Values(lower_index)
@@ -302,11 +302,11 @@ Public Module TimeSeriesExt
 		'do assymetric RMS
 		Return Math.Sqrt(ts_list.Average(Function(v) As Double
 											 ' Each difference is divided by the tolerance on its
-											 ' own side. A difference of -2 with low_tol 4 gives
-											 ' 0.5. A zero tolerance gives Infinity, or NaN for a
+											 ' own side and squared. A difference of -2 with low_tol 4
+											 ' gives 0.25. A zero tolerance gives Infinity, or NaN for a
 											 ' zero difference, rather than an exception.
-											 If (v < 0) Then Return (-v / low_tol)
-											 Return (v / high_tol)
+											 If (v < 0) Then Return (-v / low_tol) * (-v / low_tol)
+											 Return (v / high_tol) * (v / high_tol)
 										 End Function))
 	End Function
 
