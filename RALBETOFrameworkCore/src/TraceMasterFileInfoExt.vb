@@ -18,7 +18,8 @@ Public Module TraceMasterFileInfoExt
 
     <Runtime.CompilerServices.Extension()>
     Public Function FullTraceMasterFilePathForVariableNamePart(settingsSvc As ISettingsSvc, traceMasterFileInfo As TraceMasterFileInfo, variableNamePart As String) As String
-        Return TraceMasterFullNameFromVariablePart(settingsSvc, traceMasterFileInfo, variableNamePart)
+        Return IO.Path.Combine(traceMasterFileInfo.TraceMasterFolderRootPath, TraceMasterFileInfo.TraceMasterFolderName,
+                               TraceMasterFullNameFromVariablePart(settingsSvc, traceMasterFileInfo, variableNamePart))
     End Function
 
     <Runtime.CompilerServices.Extension()>
@@ -32,10 +33,10 @@ Public Module TraceMasterFileInfoExt
     End Function
 
     Public Function TraceMasterFullNameFromVariablePart(settingsSvc As ISettingsSvc, traceMasterFileInfo As TraceMasterFileInfo, variableNamePart As String) As String
-        ' Unlike FileName, this inserts its own dot before the extension. It also takes the prefix
+        ' Like FileName, this relies on the extension carrying its own leading dot. It takes the prefix
         ' from the settings time stamp rather than from TraceMasterFileNamePrefix.
         Return String.Format("{0}", TraceMasterNameFixedPrefix(settingsSvc)) &
                 String.Format(".{0}.{1}", variableNamePart, TraceMasterNameFixedSuffix()) &
-                String.Format(".{0}", traceMasterFileInfo.TraceMasterFileExtension)
+                String.Format("{0}", traceMasterFileInfo.TraceMasterFileExtension)
     End Function
 End Module
