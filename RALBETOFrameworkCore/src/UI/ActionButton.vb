@@ -102,10 +102,11 @@ Public Class ActionButton
         'Disabled paint.
         Using disabledForeBrush As New System.Drawing.SolidBrush(UiStyles.DisabledForeColor)
             pevent.Graphics.Clear(UiStyles.PaleBackgroundColor)
-            Dim sf As New System.Drawing.StringFormat
-            sf.Alignment = Drawing.StringAlignment.Center
-            sf.LineAlignment = Drawing.StringAlignment.Center
-            pevent.Graphics.DrawString(Me.Text, Me.Font, disabledForeBrush, rect, sf)
+            Using sf As New System.Drawing.StringFormat
+                sf.Alignment = Drawing.StringAlignment.Center
+                sf.LineAlignment = Drawing.StringAlignment.Center
+                pevent.Graphics.DrawString(Me.Text, Me.Font, disabledForeBrush, rect, sf)
+            End Using
             ControlPaint.DrawBorder(pevent.Graphics, rect, UiStyles.DisabledForeColor, ButtonBorderStyle.Solid)
         End Using
     End Sub
