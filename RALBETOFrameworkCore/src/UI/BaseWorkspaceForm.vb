@@ -130,9 +130,10 @@ Public Class BaseWorkspaceForm
 	''' <remarks></remarks>
 	Private Sub KillUserControls()
 		'Kill all userControls
+		Dim notCached As New List(Of Control)
 		For Each control As Control In MainPanel.Controls
 			' Cached screens are only hidden and stay in _cachedForms for reuse. Other
-			' UserControls get KillMe. Clear removes them from the panel without disposing them.
+			' UserControls get KillMe, and non-cached controls are disposed after Clear removes them.
 			If IsCachedForm(control) Then
 				DirectCast(control, ICachedForm).Hide()
 				control.Visible = False
@@ -141,9 +142,13 @@ Public Class BaseWorkspaceForm
 				If TypeOf control Is UserControl Then
 					KillUserControl(control)
 				End If
+				notCached.Add(control)
 			End If
 		Next
 		MainPanel.Controls.Clear()
+		For Each killed As Control In notCached
+			killed.Dispose()
+		Next
 	End Sub
 
 
@@ -234,6 +239,19 @@ Public Class BaseWorkspaceForm
 
 		'This find whether we are loding the Parent tab -> add menus -> select 1st menu
 		If majorTabIndex <> -1 Then
+			Dim majorTab As UserFunction.Tab = _menu.Tabs(majorTabIndex)
+			' Choosing a parent tab loads its first IsDefault child, or child 0 when none is
+			' marked.
+			If minorTabIndex = -1 AndAlso majorTab.Children.Count > 0 Then
+				minorTabIndex = 0
+				For i As Integer = 0 To majorTab.Children.Count - 1
+					If majorTab.Children(i).IsDefault Then
+						minorTabIndex = i
+						Exit For
+					End If
+				Next
+				ucName = majorTab.Children(minorTabIndex).UIElement
+			End If
 			' The submenu is rebuilt and LastTab updated only when the major tab changes.
 			' Otherwise only the submenu selection moves.
 			If _lastMajorTabIndex <> majorTabIndex Then
@@ -242,24 +260,11 @@ Public Class BaseWorkspaceForm
 				' order, as AddTabButton builds them.
 				DirectCast(flpMenuBar.Controls(majorTabIndex), TabButton).IsSelected = True
 				flpSubmenu.Controls.Clear()
-				Dim majorTab As UserFunction.Tab = _menu.Tabs(majorTabIndex)
 				For Each child As UserFunction.Tab In majorTab.Children
 					AddMenuButton(child)
 				Next
 				flpSubmenu.Visible = flpSubmenu.Controls.Count > 0
 
-				' Choosing a parent tab loads its first IsDefault child, or child 0 when none is
-				' marked.
-				If minorTabIndex = -1 AndAlso majorTab.Children.Count > 0 Then
-					minorTabIndex = 0
-					For i As Integer = 0 To majorTab.Children.Count - 1
-						If majorTab.Children(i).IsDefault Then
-							minorTabIndex = i
-							Exit For
-						End If
-					Next
-					ucName = majorTab.Children(minorTabIndex).UIElement
-				End If
 				'setting LastTab to the Tab to load
 				LastTab = ucName
 			End If
