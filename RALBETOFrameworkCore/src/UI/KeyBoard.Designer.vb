@@ -688,7 +688,7 @@ Partial Class KeyBoard
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 4.166667!))
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 4.166667!))
         Me.TableLayoutPanel1.Controls.Add(Me.btBlank, 0, 1)
-        Me.TableLayoutPanel1.Controls.Add(Me.btChars, 19, 3)
+        Me.TableLayoutPanel1.Controls.Add(Me.btChars, 21, 3)
         Me.TableLayoutPanel1.Controls.Add(Me.btQ, 0, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.btRShift, 22, 2)
         Me.TableLayoutPanel1.Controls.Add(Me.btDash, 20, 2)
