@@ -36,6 +36,7 @@ Public Class KeyBoard
             Return btPeriod.Enabled
         End Get
         Set(value As Boolean)
+            _periodEnabled = value
             btPeriod.Enabled = value
         End Set
     End Property
@@ -261,6 +262,10 @@ Public Class KeyBoard
         Dim sel = _textBox.SelectionStart
         Dim selCount = _textBox.SelectionLength
         Dim txt = _textBox.Text
+        If selCount = 0 AndAlso sel = 0 Then
+            UpdateUI()
+            Return
+        End If
         If selCount = 0 Then
             ' Example: "abc" with the caret at 2 gives "ac" with the caret at 1.
             _textBox.Text = txt.Substring(0, sel - 1) + txt.Substring(sel)
