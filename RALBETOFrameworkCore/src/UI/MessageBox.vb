@@ -140,19 +140,39 @@ Public Class MessageBox
         ' StartPosition is Manual, so placement relative to the active form and parent depends on
         ' FormPositionProvider.
         Dim fpp = New FormPositionProvider(c, ActiveForm, parent)
-        Return c.ShowDialog(parent)
+        Try
+            Return c.ShowDialog(parent)
+        Finally
+            ' The fonts are disposed only after the form and the controls that use them.
+            Dim msgFont = c.lblMsg.Font
+            c.Dispose()
+            c._buttonFont.Dispose()
+            If emphasize Then msgFont.Dispose()
+        End Try
     End Function
 
     Public Shared Function Show(msg As String, buttons As System.Windows.Forms.MessageBoxButtons, parent As Control, emphasize As Boolean, form As Form) As DialogResult
         Dim c = New MessageBox(msg, buttons, emphasize)
         Dim fpp = New FormPositionProvider(c, form, parent)
-        Return c.ShowDialog(parent)
+        Try
+            Return c.ShowDialog(parent)
+        Finally
+            Dim msgFont = c.lblMsg.Font
+            c.Dispose()
+            c._buttonFont.Dispose()
+            If emphasize Then msgFont.Dispose()
+        End Try
     End Function
 
     Public Shared Function Show(msg As String, buttons As IEnumerable(Of Button))
         Dim c = New MessageBox(msg, buttons)
         Dim fpp = New FormPositionProvider(c, ActiveForm, Nothing)
-        Return c.ShowDialog
+        Try
+            Return c.ShowDialog
+        Finally
+            c.Dispose()
+            c._buttonFont.Dispose()
+        End Try
     End Function
 
     ''' <summary>
