@@ -234,8 +234,11 @@ Public Class MoldMap
             Return _imageFile
         End Get
         Set(value As String)
+            Dim previousFile As String = _imageFile
             _imageFile = value
-            LoadFileImage(_imageFile)
+            If Not LoadFileImage(_imageFile) AndAlso System.IO.File.Exists(value) Then
+                _imageFile = previousFile
+            End If
         End Set
     End Property
     '**************************************************************
@@ -526,6 +529,10 @@ Public Class MoldMap
             Return
         End If
 
+        If _source Is Nothing Then
+            Exit Sub
+        End If
+
         _pictureViewer.Image = _source.GetImage()
         If Nozzles.Count > 0 Then
             ReloadChildren()
@@ -594,6 +601,12 @@ Public Class MoldMap
                 ModifyDragHandlers(n, True)
             End If
             RemoveAnnotationHandlers(n.Annotation)
+            If Array.IndexOf(newNozzles, n) < 0 Then
+                If n.Annotation IsNot Nothing Then
+                    n.Annotation.Dispose()
+                End If
+                n.Dispose()
+            End If
         Next
         _nozzles.Clear()
         _nozzles.AddRange(newNozzles)
@@ -973,6 +986,14 @@ Public Class MoldMap
         Else
             MyBase.OnKeyUp(e)
         End If
+    End Sub
+
+    Protected Overrides Sub OnLostFocus(e As EventArgs)
+        If _dkgTimer IsNot Nothing Then
+            _dkgTimer.Stop()
+        End If
+        _dkgKeyDown = Keys.None
+        MyBase.OnLostFocus(e)
     End Sub
 
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
