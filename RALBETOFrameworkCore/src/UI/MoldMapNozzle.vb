@@ -127,6 +127,7 @@ Public Class MoldMapNozzle
             If _displayID <> value Then
                 _displayID = value
                 _nozzleText = _displayID.ToString
+                If IsHandleCreated Then Invalidate()
             End If
         End Set
     End Property
@@ -227,6 +228,7 @@ Public Class MoldMapNozzle
         ' Scaling by the ratio of half-diagonals makes the text's diagonal about three quarters of
         ' the frame's.
         Dim resizeFactor = (Math.Sqrt(diagFrame) / Math.Sqrt(diagText)) * 0.75
+        ft.Dispose()
         ft = New Font(FontNozzleName, MoldMapNozzle.FontSize * resizeFactor, FontStyle.Bold, GraphicsUnit.Pixel, CByte(0))
 
         Return ft
@@ -240,7 +242,9 @@ Public Class MoldMapNozzle
             ' inside the client area.
             rect.Inflate(-_halfBorderWidth, -_halfBorderWidth)
 
-            g.DrawEllipse(New Pen(borderColor.Value, _fullBorderWidth), rect)
+            Using borderPen As New Pen(borderColor.Value, _fullBorderWidth)
+                g.DrawEllipse(borderPen, rect)
+            End Using
         End If
     End Sub
 
