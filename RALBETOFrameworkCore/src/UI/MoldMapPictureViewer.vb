@@ -29,7 +29,7 @@ Namespace UI
                     ' Order matters. The fit scales come first, then the zoom and centre reset,
                     ' which reads the image size, then the mapping, which uses both.
                     SetImageParameters()
-                    ResetGestureParameters()
+                    If _sourceImage IsNot Nothing Then ResetGestureParameters()
                     UpdateMappingParameters()
                 End If
             End Set
@@ -155,8 +155,9 @@ Namespace UI
         Protected Overridable Sub Dispose(ByVal disposing As Boolean)
             If Not Me.disposed Then
                 ' Assigning Nothing to a WithEvents field unhooks its Handles methods, so gestures
-                ' stop reaching this viewer.
+                ' and map events stop reaching this viewer.
                 Me.GestureSupport = Nothing
+                Me._moldMap = Nothing
                 disposed = True
             End If
         End Sub
@@ -283,7 +284,7 @@ Namespace UI
         End Sub
         '確認Folder裡面的Image跟我現在視窗大小的比例
         Private Sub SetImageParameters()
-            If _sourceImage IsNot Nothing Then
+            If _sourceImage IsNot Nothing AndAlso _moldMap.Width > 0 AndAlso _moldMap.Height > 0 Then
                 ' The smaller ratio keeps the whole area visible. A panel of 800x600 and an image
                 ' of 1600x900 give min(0.5, 0.667) = 0.5.
                 ViewportScale = Math.Min(_moldMap.Width / MoldMap.StdSize.Width, _moldMap.Height / MoldMap.StdSize.Height)
@@ -310,7 +311,7 @@ Namespace UI
         End Sub
 
         Private Sub UpdateMappingParameters()
-            If _sourceImage IsNot Nothing Then
+            If _sourceImage IsNot Nothing AndAlso _moldMap.Width > 0 AndAlso _moldMap.Height > 0 Then
                 ' Destination goes first because it may clamp _imageCenter ByRef. The source and
                 ' nozzle rectangles must use the clamped centre.
                 ComputeDestinationRectangleDimension(CSng(_sourceImage.Width), _moldMap.Width, _imageCenter.X, _destRect.X, _destRect.Width)
@@ -336,7 +337,10 @@ Namespace UI
                 g.DrawImage(_sourceImage, _destRect, _srcRect, Drawing.GraphicsUnit.Pixel)
                 g.Dispose()
 
+                Dim previousBitmap As Drawing.Bitmap = _renderedBitmap
                 _moldMap.Image = bitmap
+                _renderedBitmap = bitmap
+                If previousBitmap IsNot Nothing Then previousBitmap.Dispose()
 
                 ' Nozzles move after the image is replaced, and ChildrenMoved fires only once all
                 ' of them are placed.
@@ -402,5 +406,6 @@ Namespace UI
         Private _destRect As New Drawing.RectangleF
         Private _srcRect As New Drawing.RectangleF
         Private _nozzleRect As New Drawing.RectangleF
+        Private _renderedBitmap As Drawing.Bitmap = Nothing
     End Class
 End Namespace
