@@ -60,7 +60,7 @@ Public Class OptionButton
         Font = New Drawing.Font("Source Sans Pro", 14.25!, Drawing.FontStyle.Regular, Drawing.GraphicsUnit.Point, CType(0, Byte))
         ' Needed because OnCheckedChanged sets the image only when Checked changes, and a new
         ' button starts unchecked.
-        Image = My.Resources.OptionNotSelected
+        Image = OptionNotSelected
         ImageAlign = Drawing.ContentAlignment.MiddleLeft
         Size = New Drawing.Size(300, 80)
         TextImageRelation = Windows.Forms.TextImageRelation.ImageBeforeText
@@ -71,7 +71,7 @@ Public Class OptionButton
         MyBase.OnCheckedChanged(e)
         ' Unchecking caused by a sibling in the same container also passes through here, so every
         ' button's image follows its own state.
-        Image = IIf(Checked, My.Resources.BlueOptionSelected, My.Resources.OptionNotSelected)
+        Image = If(Checked, OptionSelected, OptionNotSelected)
     End Sub
 
     Public Shadows Property AutoSizeMode As Windows.Forms.AutoSizeMode
