@@ -175,6 +175,7 @@ Public Class ScrollableTableV2
                 Me._tableRowSelected = newRow
                 newRow.IsSelected = True
             End If
+            RaiseEvent ItemSelectedChanged(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -242,6 +243,7 @@ Public Class ScrollableTableV2
 
         ' The language handler is attached only while the table has a parent and removed when it
         ' is taken out, so a detached table stops receiving updates.
+        RemoveHandler Language.LanguageChanged, AddressOf _UpdateLanguage
         AddHandler Language.LanguageChanged, AddressOf _UpdateLanguage
     End Sub
 
@@ -280,11 +282,19 @@ Public Class ScrollableTableV2
     End Function
 
     Public Sub Clear()
+        Dim oldRows As TableRow() = Me.Rows.OfType(Of TableRow).ToArray()
         Me.Rows.Clear()
         Me._verticalScroller.Reset()
         ' Deselecting after the rows are gone still works, because IsSelected = False never
         ' touches Parent.
         Me.ItemSelected = Nothing
+        For Each oldRow In oldRows
+            Dim rowFont As Font = oldRow.Font
+            oldRow.Dispose()
+            If oldRow.Item IsNot Nothing AndAlso oldRow.Item.Style IsNot Nothing Then
+                rowFont.Dispose()
+            End If
+        Next
     End Sub
 
     Public Sub AddItem(ByVal tableItem As ITableItem)
@@ -352,6 +362,9 @@ Public Class ScrollableTableV2
             Next
         Next
         For Each matchingRow In matchingRows
+            If matchingRow Is Me._tableRowSelected Then
+                Me.ItemSelected = Nothing
+            End If
             Me.Rows.Remove(matchingRow)
         Next
     End Sub
@@ -866,13 +879,25 @@ Public Class ScrollableTableV2
             RaiseEvent HeaderClick(Me, New HeaderClickEventArgs(column, True))
         End Sub
 
+        Private _lastDefinitions As IColumnDefinition()
+        Private _lastSorting As SortOrder() = New SortOrder() {}
+
         Public Overrides Sub ResetColumns(ByVal columnDefinitions As IColumnDefinition(), ByVal margins As Integer())
-            ' Every table resize and column change reaches this, and each call copies Sorting from
-            ' the definitions into the header cells.
+            ' Every table resize and column change reaches this. Sorting is copied from the
+            ' definitions into a header cell only when the definitions are new or that column's
+            ' defined Sorting has changed, so a direction set by a click survives a resize.
             MyBase.ResetColumns(columnDefinitions, margins)
+            Dim sameDefinitions As Boolean = columnDefinitions Is Me._lastDefinitions
+            Dim appliedSorting(Me.Controls.Count - 1) As SortOrder
             For columnIndex As Integer = 0 To Me.Controls.Count - 1
-                DirectCast(Me.Controls(columnIndex), HeaderCell).Sorting = columnDefinitions(columnIndex).Sorting
+                Dim definedSorting As SortOrder = columnDefinitions(columnIndex).Sorting
+                If Not sameDefinitions OrElse columnIndex >= Me._lastSorting.Length OrElse Me._lastSorting(columnIndex) <> definedSorting Then
+                    DirectCast(Me.Controls(columnIndex), HeaderCell).Sorting = definedSorting
+                End If
+                appliedSorting(columnIndex) = definedSorting
             Next
+            Me._lastDefinitions = columnDefinitions
+            Me._lastSorting = appliedSorting
         End Sub
 
         Public Sub ToggleSorting(ByVal column As Integer)
@@ -900,6 +925,7 @@ Public Class ScrollableTableV2
         Public Item As ITableItem
 
         Private _unselectedBackColor As Color
+        Private _unselectedCellBackColors As Color() = New Color() {}
         Public Property IsSelected As Boolean
             Get
                 Return Me._isSelected
@@ -919,11 +945,19 @@ Public Class ScrollableTableV2
                     ' The current colour is saved on selection so it can be restored on
                     ' deselection.
                     Me._unselectedBackColor = Me.BackColor
+                    ReDim Me._unselectedCellBackColors(Me.Controls.Count - 1)
+                    For cellIdx As Integer = 0 To Me.Controls.Count - 1
+                        Me._unselectedCellBackColors(cellIdx) = Me.Controls(cellIdx).BackColor
+                    Next
                 End If
                 Me.BackColor = If(value, UiStyles.ButtonSelectedColor, Me._unselectedBackColor)
-                Dim controlBackColor As Color = If(value, UiStyles.ButtonSelectedColor, Color.White)
-                For Each cell As Control In Me.Controls
-                    cell.BackColor = controlBackColor
+                For cellIdx As Integer = 0 To Me.Controls.Count - 1
+                    Dim cell As Control = Me.Controls(cellIdx)
+                    If value Then
+                        cell.BackColor = UiStyles.ButtonSelectedColor
+                    ElseIf cellIdx < Me._unselectedCellBackColors.Length Then
+                        cell.BackColor = Me._unselectedCellBackColors(cellIdx)
+                    End If
                 Next
                 If value Then
                     RaiseEvent Selected(Me, EventArgs.Empty)
@@ -1054,6 +1088,13 @@ Public Class ScrollableTableV2
             Me._graphics = Me.CreateGraphics
         End Sub
 
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso Me._graphics IsNot Nothing Then
+                Me._graphics.Dispose()
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             If Me.Sorting = SortOrder.None Then
                 MyBase.OnPaint(e)
@@ -1061,15 +1102,17 @@ Public Class ScrollableTableV2
             End If
             Dim stringSize As SizeF = e.Graphics.MeasureString(Me.Text, Me.Font)
 
-            ' Text is centred vertically within the clip rectangle, and the arrow is drawn right
-            ' after the text. Example: clip height 200 and text height 20 give an offset of 90.
-            Dim textYOffset As Single = (e.ClipRectangle.Height - stringSize.Height) / 2
-            Dim imageYOffset As Single = (e.ClipRectangle.Height - My.Resources.UpArrow32.Height) / 2
+            ' Text is centred vertically within the client area, and the arrow is drawn right
+            ' after the text. Example: client height 200 and text height 20 give an offset of 90.
+            Dim textYOffset As Single = (Me.ClientRectangle.Height - stringSize.Height) / 2
+            Dim imageYOffset As Single = (Me.ClientRectangle.Height - My.Resources.UpArrow32.Height) / 2
 
-            Dim stringTopLeft As New PointF(e.ClipRectangle.X, e.ClipRectangle.Y + textYOffset)
-            e.Graphics.DrawString(Me.Text, Me.Font, New SolidBrush(Me.ForeColor), stringTopLeft)
+            Dim stringTopLeft As New PointF(Me.ClientRectangle.X, Me.ClientRectangle.Y + textYOffset)
+            Using textBrush As New SolidBrush(Me.ForeColor)
+                e.Graphics.DrawString(Me.Text, Me.Font, textBrush, stringTopLeft)
+            End Using
 
-            Dim imageTopLeft As New PointF(stringTopLeft.X + stringSize.Width, e.ClipRectangle.Y + imageYOffset)
+            Dim imageTopLeft As New PointF(stringTopLeft.X + stringSize.Width, Me.ClientRectangle.Y + imageYOffset)
             Dim imageToDraw As Bitmap = If(Me.Sorting = SortOrder.Ascending, My.Resources.UpArrow32, My.Resources.DownArrow32)
             e.Graphics.DrawImage(imageToDraw, imageTopLeft)
         End Sub
