@@ -5,7 +5,7 @@ Namespace UI
     Public Class TableContent
         Inherits Label
 
-        Private _graphics As Graphics = Me.CreateGraphics
+        Private _graphics As Graphics
         Private _sorting As SortOrder
 
         Protected Overrides Sub OnPaint(e As System.Windows.Forms.PaintEventArgs)
@@ -14,22 +14,29 @@ Namespace UI
             Else
                 Dim headerString As SizeF = e.Graphics.MeasureString(Text, Font)
                 ' Centres the text vertically, e.g. height 30 and text height 14 give 8.
-                Dim headerStringY As Single = (e.ClipRectangle.Height - headerString.Height) / 2
+                Dim headerStringY As Single = (ClientRectangle.Height - headerString.Height) / 2
                 ' Both arrows are centred by UpArrow32's height, so DownArrow32 only lines up if
                 ' it has the same height.
-                Dim upArrowY As Double = (e.ClipRectangle.Height - My.Resources.UpArrow32.Height) / 2
+                Dim upArrowHeight As Integer
+                Using upArrow As Bitmap = My.Resources.UpArrow32
+                    upArrowHeight = upArrow.Height
+                End Using
+                Dim upArrowY As Double = (ClientRectangle.Height - upArrowHeight) / 2
 
-                Dim headerStringPos As New PointF(e.ClipRectangle.X, e.ClipRectangle.Y + headerStringY)
+                Dim headerStringPos As New PointF(ClientRectangle.X, ClientRectangle.Y + headerStringY)
 
-                e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), headerStringPos)
+                Using textBrush As New SolidBrush(ForeColor)
+                    e.Graphics.DrawString(Text, Font, textBrush, headerStringPos)
+                End Using
 
                 ' The arrow starts where the measured text ends.
-                Dim arrowPos = New PointF(headerStringPos.X + headerString.Width, CSng(e.ClipRectangle.Y + upArrowY))
+                Dim arrowPos = New PointF(headerStringPos.X + headerString.Width, CSng(ClientRectangle.Y + upArrowY))
 
-                Dim bitmap As Bitmap = If(Sorting = SortOrder.Ascending,
+                Using bitmap As Bitmap = If(Sorting = SortOrder.Ascending,
                     My.Resources.UpArrow32, My.Resources.DownArrow32)
 
-                e.Graphics.DrawImage(bitmap, arrowPos)
+                    e.Graphics.DrawImage(bitmap, arrowPos)
+                End Using
             End If
         End Sub
 
