@@ -214,6 +214,7 @@ Namespace UI
 
         Private Sub ResetUsers()
             _users.Clear()
+            If _xmlDocument.DocumentElement Is Nothing Then Return
             For Each child As XmlNode In _xmlDocument.DocumentElement.ChildNodes
                 If TypeOf child Is XmlElement Then
                     Dim element As XmlElement = DirectCast(child, XmlElement)
@@ -251,6 +252,7 @@ Namespace UI
                         Next
                     Next
                 End If
+                ResetUsers()
                 Return result
             Else
                 Return Nothing
