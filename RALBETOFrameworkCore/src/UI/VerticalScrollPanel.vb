@@ -14,7 +14,7 @@ Public Class VerticalScrollPanel
 	''' </summary>
 	Protected Overrides Sub OnHandleCreated(e As EventArgs)
 		MyBase.OnHandleCreated(e)
-		If Not Helper.DesignMode Then
+		If Not Helper.DesignMode AndAlso _verticalScroller Is Nothing Then
 			_verticalScroller = New VerticalScroller(Me)
 			' Applies a Scrollable value that was set before the handle existed.
 			_verticalScroller.Enabled = _scrollable
