@@ -165,21 +165,20 @@ Public Class UsbDetect
         ' "E:\" becomes "E:" to match the Win32_LogicalDisk.DeviceID format.
         driveLetter = driveLetter.TrimEnd(Path.DirectorySeparatorChar)
 
-        For Each disk As ManagementObject In New ManagementObjectSearcher(
-            "select DeviceID, MediaType,InterfaceType from Win32_DiskDrive").Get()
+        Using diskSearcher As New ManagementObjectSearcher(
+            "select DeviceID, MediaType,InterfaceType from Win32_DiskDrive"), disks As ManagementObjectCollection = diskSearcher.Get()
+        For Each disk As ManagementObject In disks
             ' Walks disk to partitions to logical disks, issuing one WMI query per level.
-            Dim partitions As ManagementObjectCollection = New ManagementObjectSearcher(
-                String.Format("associators of {{Win32_DiskDrive.DeviceID='{0}'}} where " & "AssocClass = Win32_DiskDriveToDiskPartition", disk("DeviceID"))).Get()
+            Using partitionSearcher As New ManagementObjectSearcher(
+                String.Format("associators of {{Win32_DiskDrive.DeviceID='{0}'}} where " & "AssocClass = Win32_DiskDriveToDiskPartition", disk("DeviceID"))), partitions As ManagementObjectCollection = partitionSearcher.Get()
             For Each partition As ManagementObject In partitions
                 If partition IsNot Nothing Then
-                    Dim logicalDisks As ManagementObjectCollection =
-                        New ManagementObjectSearcher(String.Format("associators of {{Win32_DiskPartition.DeviceID='{0}'}} " & "where AssocClass= Win32_LogicalDiskToPartition",
-                                                                   partition("DeviceID"))).Get
+                    Using logicalSearcher As New ManagementObjectSearcher(String.Format("associators of {{Win32_DiskPartition.DeviceID='{0}'}} " & "where AssocClass= Win32_LogicalDiskToPartition",
+                                                                   partition("DeviceID"))), logicalDisks As ManagementObjectCollection = logicalSearcher.Get
                     For Each logicalDisk As ManagementObject In logicalDisks
                         If logicalDisk IsNot Nothing Then
-                            Dim volumes =
-                                New ManagementObjectSearcher(
-                                    String.Format("select DeviceID from Win32_LogicalDisk " & "where Name='{0}'", logicalDisk("Name"))).Get.GetEnumerator
+                            Using volumeSearcher As New ManagementObjectSearcher(
+                                    String.Format("select DeviceID from Win32_LogicalDisk " & "where Name='{0}'", logicalDisk("Name"))), volumeResults As ManagementObjectCollection = volumeSearcher.Get, volumes As ManagementObjectCollection.ManagementObjectEnumerator = volumeResults.GetEnumerator
                             ' Only the first volume returned for the name is compared.
                             volumes.MoveNext()
                             Dim volume As ManagementObject = volumes.Current
@@ -190,13 +189,17 @@ Public Class UsbDetect
                                     And (disk("MediaType").ToString.ToLowerInvariant.Contains("external") Or disk("InterfaceType").ToString.ToLowerInvariant.Contains("usb")) Then
                                 Return True
                             End If
+                            End Using
 
                         End If
                     Next
+                    End Using
 
                 End If
             Next
+            End Using
         Next
+        End Using
 
         Return False
 
@@ -237,13 +240,13 @@ Public Class UsbDetect
 
                 'NOTE: If the removed device isn't a USB then ignore it
                 If Not deviceObject("InterfaceType").ToString = "USB" Then Exit Sub
+                If Not String.IsNullOrEmpty(DriveLetter) AndAlso Directory.Exists(DriveLetter) Then Exit Sub
 
                 _isDetected = False
-                ' Raised for the removal of any USB disk. The letter and name are cleared only
-                ' when the removed disk's Caption equals DriveName.
+                ' Raised for the removal of a USB disk while the tracked drive is not present.
+                ' The letter and name are then cleared.
                 RaiseEvent Deleted()
 
-                If Not deviceObject("Caption").ToString() = DriveName Then Exit Sub
                 Me.DriveLetter = String.Empty
                 _driveName = String.Empty
 
