@@ -28,12 +28,12 @@ Public Class WaveformGen
 	''' <param name="max">The maximum value (crest) of the triangle waveform.</param>
 	''' <param name="period">The period of the triangle waveform (i.e., how often it repeates in terms of index).</param>
 	Public Shared Function GetTriangle(index As Double, min As Double, max As Double, period As Double) As Double
-		'Slope = rise/run = (max-min)/period.
+		'Slope = rise/run = (max-min)/(period/2).
 		Dim x As Double = (index Mod period)
-		' The value climbs from min at the start of each period and drops back to min at the next
-		' one. Max itself is never reached because x stays below period. With min 0, max 10,
-		' period 4 and index 2, the result is 5.
-		Dim y As Double = ((max - min) / period) * x
+		' The value climbs from min at the start of each period to max at the half period and
+		' falls back to min at the end of it. With min 0, max 10,
+		' period 4 and index 2, the result is 10.
+		Dim y As Double = ((max - min) / (period / 2)) * Math.Min(x, period - x)
 		Return y + min
 	End Function
 
