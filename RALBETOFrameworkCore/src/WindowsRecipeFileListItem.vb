@@ -20,8 +20,8 @@ Public MustInherit Class WindowsRecipeFileListItem
     End Property
 
     Protected Sub New(path As String, lastWritten As DateTime)
-        ' Folder and extension are dropped, e.g. Recipes\Mix.rcp gives Mix.
-        _name = System.IO.Path.GetFileNameWithoutExtension(path)
+        ' Folder and extension are dropped, e.g. Recipes\Mix.rcp gives Mix; a folder keeps its whole name.
+        _name = If(TypeOf Me Is WindowsRecipeFileListDirectory, System.IO.Path.GetFileName(path), System.IO.Path.GetFileNameWithoutExtension(path))
         _lastWritten = lastWritten
     End Sub
 
