@@ -5,9 +5,10 @@ Imports System.Xml
 Public Module XmlExtensions
     <Extension>
     Function GetBytes(ByVal doc As XmlDocument) As Byte()
-        ' This uses the system ANSI code page, not whatever encoding the XML declaration names, so
-        ' characters outside that code page are lost.
-        Return Encoding.Default.GetBytes(doc.OuterXml)
+        ' This uses the encoding the XML declaration names, or UTF-8 when none is declared.
+        Dim decl As XmlDeclaration = TryCast(doc.FirstChild, XmlDeclaration)
+        Dim enc As Encoding = If(decl IsNot Nothing AndAlso Not String.IsNullOrEmpty(decl.Encoding), Encoding.GetEncoding(decl.Encoding), Encoding.UTF8)
+        Return enc.GetBytes(doc.OuterXml)
     End Function
 
 End Module
