@@ -85,7 +85,9 @@ Public Class _UsbDetect2 : Implements IEnableLogger
   ''' </summary>
   Public Function CheckUsb() As Boolean
     If Not _isInitialized Then
-      _InitializeUsb()
+      SyncLock _syncRoot
+        _InitializeUsb()
+      End SyncLock
       _isInitialized = True
     End If
     Return _isDetected
@@ -115,7 +117,6 @@ Public Class _UsbDetect2 : Implements IEnableLogger
     For Each drive As DriveInfo In drives
       If _CheckUsb(drive.Name) Then
         Me.DriveLetter = drive.Name
-        _driveName = drive.VolumeLabel
         _isDetected = True
         Exit Sub
       End If
@@ -128,7 +129,7 @@ Public Class _UsbDetect2 : Implements IEnableLogger
     driveLetter = driveLetter.TrimEnd(New Char() {"\"c})
 
     For Each diskDrive As ManagementObject In New Management.ManagementObjectSearcher(
-          "select DeviceID, MediaType,InterfaceType from Win32_DiskDrive").Get()
+          "select DeviceID, MediaType,InterfaceType,Caption from Win32_DiskDrive").Get()
       Me.Log.Debug($"Checking drive {diskDrive("DeviceId")}")
 
       Dim diskPartitions As ManagementObjectCollection = New Management.ManagementObjectSearcher(
@@ -156,6 +157,8 @@ Public Class _UsbDetect2 : Implements IEnableLogger
                   (diskDrive("MediaType").ToString().ToLowerInvariant().Contains("external") Or
                    diskDrive("InterfaceType").ToString().ToLowerInvariant().Contains("usb"))) Then
                 ' Keyed by the disk DeviceID so that a removal event's Name can find the entry.
+                ' Stores the disk caption, which the removal event compares against.
+                _driveName = CStr(diskDrive("Caption"))
                 _removabelMediaManager.Add(CStr(diskDrive("DeviceId")), New RemovableMedia(CStr(logicalDisk("Caption")), driveLetter))
                 Return True
               End If
@@ -177,8 +180,10 @@ Public Class _UsbDetect2 : Implements IEnableLogger
     Select Case baseObj.ClassPath.ClassName
       Case "__InstanceCreationEvent"
         If instance.Item("InterfaceType").ToString() = "USB" Then
-          _driveName = instance.Item("Caption").ToString()
-          Me.DriveLetter = _GetDriveLetterFromDisk(instance.Item("Name").ToString())
+          SyncLock _syncRoot
+            _driveName = instance.Item("Caption").ToString()
+            Me.DriveLetter = _GetDriveLetterFromDisk(instance.Item("Name").ToString())
+          End SyncLock
           _removabelMediaManager.Add(instance.Item("Name"), New RemovableMedia(instance.Item("Caption"), Me.DriveLetter))
         End If
       Case "__InstanceDeletionEvent"
@@ -186,10 +191,12 @@ Public Class _UsbDetect2 : Implements IEnableLogger
           _removabelMediaManager.Remove(instance.Item("Name"))
           ' The current letter and label are cleared only when the removed drive's caption
           ' matches. Removing another drive leaves them.
-          If instance.Item("Caption").ToString() = Me.DriveName Then
-            Me.DriveLetter = String.Empty
-            _driveName = String.Empty
-          End If
+          SyncLock _syncRoot
+            If instance.Item("Caption").ToString() = Me.DriveName Then
+              Me.DriveLetter = String.Empty
+              _driveName = String.Empty
+            End If
+          End SyncLock
         End If
     End Select
   End Sub
@@ -226,6 +233,7 @@ Public Class _UsbDetect2 : Implements IEnableLogger
 
   Private _isDetected As Boolean
   Private _isInitialized As Boolean
+  Private ReadOnly _syncRoot As New Object
 
 #End Region
 
@@ -254,24 +262,34 @@ End Class
 Public Class RemovableMediaManager
 
   Private _removableMedia As New Dictionary(Of String, RemovableMedia)()
+  Private ReadOnly _sync As New Object
 
   Public Sub Add(deviceId As String, media As RemovableMedia)
-    _removableMedia(deviceId) = media
+    SyncLock _sync
+      _removableMedia(deviceId) = media
+    End SyncLock
     RaiseEvent RemovableMediaChanged(Me, New RemovableMediaEventArgs(media, RemovableMediaEvent.Added))
   End Sub
 
   Public Sub Remove(deviceId As String)
-    If _removableMedia.ContainsKey(deviceId) Then
-      Dim media As RemovableMedia = _removableMedia(deviceId)
-      If _removableMedia.Remove(deviceId) Then
-        RaiseEvent RemovableMediaChanged(Me, New RemovableMediaEventArgs(media, RemovableMediaEvent.Removed))
+    Dim removed As Boolean = False
+    Dim media As RemovableMedia = Nothing
+    SyncLock _sync
+      If _removableMedia.ContainsKey(deviceId) Then
+        media = _removableMedia(deviceId)
+        removed = _removableMedia.Remove(deviceId)
       End If
+    End SyncLock
+    If removed Then
+      RaiseEvent RemovableMediaChanged(Me, New RemovableMediaEventArgs(media, RemovableMediaEvent.Removed))
     End If
   End Sub
 
   Public ReadOnly Property Values() As IEnumerable(Of RemovableMedia)
     Get
-      Return _removableMedia.Values.OfType(Of RemovableMedia)()
+      SyncLock _sync
+        Return _removableMedia.Values.OfType(Of RemovableMedia)().ToList()
+      End SyncLock
     End Get
   End Property
 
