@@ -18,8 +18,9 @@ Public Class CursorMonitor
     End Sub
 
     Public Sub UnSubscribe()
-        ' Handles stay in the list after disposal. Disposing one again has no further effect.
+        ' Handles are removed from the list once disposed.
         Me._cancellers.ForEach(Sub(c) c.Dispose())
+        Me._cancellers.Clear()
         Me._plot?.ClearAnnotation()
     End Sub
 
