@@ -24,6 +24,7 @@ Public Class CursorUpdater
     End Function
 
     Public Sub SetCursorInfo(cursorInfo As CursorInfo)
+        Me._cursorInfo = cursorInfo
         ' The list is enumerated as it stands, so observers must not subscribe or unsubscribe from
         ' inside OnNext.
         For Each observer In Me._cursorSubscribers
