@@ -324,8 +324,12 @@ Partial Public Class Plot
     End Sub
 
     Private Sub _RunAnnotationUpdaterAsync()
+        If _annotationUpdaterCts IsNot Nothing Then
+            _annotationUpdaterCts.Cancel()
+        End If
         _annotationUpdaterCts = New CancellationTokenSource
-        _annotationUpdaterTask = Tasks.Task.Run(AddressOf _AnnotationUpdater, _annotationUpdaterCts.Token)
+        Dim token As CancellationToken = _annotationUpdaterCts.Token
+        _annotationUpdaterTask = Tasks.Task.Run(Sub() _AnnotationUpdater(token), token)
     End Sub
 
     ''' <summary>
@@ -405,13 +409,11 @@ Partial Public Class Plot
     ''' posted delegate rechecks the count, because several posts can be waiting before any of them
     ''' runs. A cancelled token ends the loop quietly.
     ''' </summary>
-    Private Sub _AnnotationUpdater()
+    Private Sub _AnnotationUpdater(token As CancellationToken)
         Try
             While _annotationQueue.Count > 0
 
-                If _annotationUpdaterCts IsNot Nothing Then
-                    _annotationUpdaterCts.Token.ThrowIfCancellationRequested()
-                End If
+                token.ThrowIfCancellationRequested()
 
                 If InvokeRequired Then
                     BeginInvoke(CType(Sub()
@@ -834,6 +836,9 @@ Partial Public Class Plot
         End Get
         Set(value As Range)
             _multiYAxisRange = value
+            If _multiYAxisRange Is Nothing Then
+                Exit Property
+            End If
             ' Setting the range also fixes the default area's X axis. Range trimming reads this
             ' value.
             DefaultArea.AxisX.Minimum = _multiYAxisRange.Minimum
@@ -1415,6 +1420,9 @@ Partial Public Class Plot
         End If
 
         Dim cursorSeries As Series = ChartMain.Series.FirstOrDefault(Function(c) c.Name = String.Format("CursorSeries_{0}", seriesName))
+        If cursorSeries Is Nothing Then
+            Return False
+        End If
 
         timeSeries.Points.SuspendUpdates()
         primarySeries.Points.SuspendUpdates()
@@ -1522,6 +1530,9 @@ Partial Public Class Plot
         If (plotSeries.ChartType = SeriesChartType.Area) OrElse PlotMode = AxisMode.StripChart Then
             _TrimPointsByCount(plotSeries, plotArea, xValue)
             _TrimPointsByCount(cursorSeries, CursorArea, xValue)
+            While timeAxisSeries.Points.Count > 0 AndAlso timeAxisSeries.Points(0).XValue < plotArea.AxisX.Minimum
+                timeAxisSeries.Points.RemoveAt(0)
+            End While
 
         Else
             _TrimPointsByRange(plotSeries, plotArea)
@@ -1882,7 +1893,9 @@ Partial Public Class Plot
 
         Dim area As New Bitmap(Convert.ToInt16(rect.Width), Convert.ToInt16(rect.Height))
 
-        Graphics.FromImage(area).Clear(color)
+        Using areaGraphics As Graphics = Graphics.FromImage(area)
+            areaGraphics.Clear(color)
+        End Using
 
         ' The graphics state is saved before the transforms and restored after the text, so the
         ' rest of the chart paints unrotated.
@@ -1897,8 +1910,11 @@ Partial Public Class Plot
 
         Dim yfix = rect.Y
 
-        chartGraphics.DrawString(caption, MultiYAxisFont, New SolidBrush(Color.Black), -size.Width / 2 + yfix, -rect.X - size.Height / 2)
+        Using textBrush As New SolidBrush(Color.Black)
+            chartGraphics.DrawString(caption, MultiYAxisFont, textBrush, -size.Width / 2 + yfix, -rect.X - size.Height / 2)
+        End Using
         chartGraphics.Restore(gs)
+        area.Dispose()
     End Sub
 
 
@@ -2029,7 +2045,9 @@ Partial Public Class Plot
     End Function
 
     Private Function _MeasureString(caption As String, font As Font) As SizeF
-        Return ChartMain.CreateGraphics().MeasureString(caption, font)
+        Using g As Graphics = ChartMain.CreateGraphics()
+            Return g.MeasureString(caption, font)
+        End Using
     End Function
 
 #End Region
