@@ -93,7 +93,19 @@ Public Class XAxis
     End Property
 
     Public Overridable Function Clone() As Object
-        Return Me
+        Dim copy As New XAxis()
+        copy._range = _range
+        copy._caption = _caption
+        copy._captionVisible = _captionVisible
+        copy._visible = _visible
+        copy._AutoSpacing = _AutoSpacing
+        copy._stripChartCount = _stripChartCount
+        copy._mode = _mode
+        copy._minorDivisions = _minorDivisions
+        copy._majorDivisions.GridVisible = _majorDivisions.GridVisible
+        copy._majorDivisions.Interval = _majorDivisions.Interval
+        copy.CaptionFont = CaptionFont
+        Return copy
     End Function
 
     <Browsable(True)>
