@@ -77,9 +77,9 @@ Public MustInherit Class XYPlot
 
                     Graph.Plot(Name) = Me.AnnotationEnabled
 
-                    ' Substring match on the axis name, so every area carrying it, whatever its
+                    ' Suffix match on "_" plus the axis name, so every area carrying it, whatever its
                     ' prefix, gets the range and label format.
-                    Dim yPlotAreas = Graph.Plot.ChartMain.ChartAreas.Where(Function(a) a.Name.Contains(_yAxis.Name)).ToList()
+                    Dim yPlotAreas = Graph.Plot.ChartMain.ChartAreas.Where(Function(a) a.Name.EndsWith("_" & _yAxis.Name, StringComparison.Ordinal)).ToList()
 
                     For Each area In yPlotAreas
                         area.AxisY.Minimum = _yAxis.Range.Minimum
