@@ -484,7 +484,7 @@ Public MustInherit Class WindowsRecipeFileSystem
       oldPath = _ToRecipeFileName(oldPath)
       newPath = _ToRecipeFileName(newPath)
 
-      If IO.File.Exists(newPath) Then
+      If IO.File.Exists(newPath) AndAlso Not String.Equals(oldPath, newPath, StringComparison.OrdinalIgnoreCase) Then
         IO.File.Delete(newPath)
       End If
 
