@@ -214,6 +214,27 @@ Public Class RecipeTests
         Assert.Contains(mold.GetItems(), Function(i) i.Name = "A22")
     End Sub
 
+    ' A recipe on the tablet renamed to its own name (the keyboard confirmed unchanged) stays.
+    <Fact>
+    Public Sub RecipeRenamedToItsOwnNameStays()
+        Dim file = Path.Combine(Globals.sSoftwareSetupPath, "A24.xml")
+        IO.File.WriteAllText(file, RecipeXml(RecipeStart.Recipe))
+        Try
+            Locator.Current.GetService(Of IRecipeSvc2)().UpdateRecipeNameOnDisk("A24", "A24")
+            Assert.Contains("<Setup ", RecipeXml("A24"))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    ' A mold manager tag holding "#" is written so that it reads back whole.
+    <Fact>
+    Public Sub MoldManagerTagWithAHashReadsBackWhole()
+        Dim ini As New IniFile()
+        ini.SetValue("Logix5000", "Tag", "Mold#2")
+        Assert.Equal("Mold#2", New IniFile(ini.ToByteArray()).GetValue("Logix5000", "Tag"))
+    End Sub
+
     ' The report screen's second report (the mold report, after the process report it opens
     ' with) names the recipe's nozzles, and the viewer writes it as HTML.
     <Fact>
