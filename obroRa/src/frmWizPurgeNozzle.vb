@@ -4,7 +4,7 @@ Public Class frmWizPurgeNozzle
     Inherits WizardForm
 
     Public Sub New()
-
+        InitializeComponent()
     End Sub
 
     Protected Overrides Function GetWizardSteps() As WizardStep
