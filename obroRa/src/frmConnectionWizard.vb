@@ -33,6 +33,7 @@ Partial Public Class frmConnectionWizard
 #Region "Constructors"
 
     Public Sub New()
+        InitializeComponent()
         ' Panels reach this form through the shared Current, so it is set on construction. Current
         ' always refers to the last form built, and panels read Nothing until one exists.
         Current = Me
