@@ -420,6 +420,7 @@ Public Class ucCloseAndStrokePosition
                         _SelectedNumSource.sValue = _originalValue
                         CommittableVarBase.ResetPendingUserValues()
                     End If
+                    diag.Dispose()
                     _UpdateAllCloseAndStrokeValues()
 
                     ClearAllSelection()
@@ -519,6 +520,7 @@ Public Class ucCloseAndStrokePosition
                         _SelectedNumSource.sValue = _originalValue
                         CommittableVarBase.ResetPendingUserValues()
                     End If
+                    diag.Dispose()
                     _UpdateAllCloseAndStrokeValues()
                     ClearAllSelection()
 
