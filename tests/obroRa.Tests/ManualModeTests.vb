@@ -207,6 +207,21 @@ Public Class ManualModeTests
             CommittableVarBase.Commit()
         End Try
     End Sub
+
+    ' The minus key on the pin settings keypad, pressed after the display was cleared, leaves it empty.
+    <Fact>
+    Public Sub TheMinusKeyOnAnEmptyDisplayLeavesItEmpty()
+        Dim panel = SimulatedProgram.Show(New ucCloseAndStrokePosition)
+        Try
+            Dim display = SimulatedProgram.Part(Of TextBox)(panel, "txtDisplay")
+            display.Text = String.Empty
+            Dim click = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            click.Invoke(SimulatedProgram.Part(Of Button)(panel, "btnMinus"), {EventArgs.Empty})
+            Assert.Equal(String.Empty, display.Text)
+        Finally
+            SimulatedProgram.Close(panel)
+        End Try
+    End Sub
 End Class
 
 ''' <summary>Preload on a motor-driven controller: the simulator is started again on a SeGate setup (README).</summary>
