@@ -405,6 +405,21 @@ Public Class SettingsTests
         panel.FindForm.Close()
     End Sub
 
+    ' A screw position sampling run again, as when its calibration step is shown a second time,
+    ' averages the new readings only.
+    <Fact>
+    Public Sub ASecondSamplingRunAveragesItsOwnReadings()
+        Dim sampler As New clsWaitTimer With {.SamplesToTake = 2, .SampleInterval = 100}
+        Dim done = 0
+        AddHandler sampler.SamplingDone, Sub() done += 1
+        sampler.StartSampling(Function() 100)
+        Assert.True(SimulatedProgram.Until(Function() done = 1))
+        sampler.StartSampling(Function() 300)
+        Assert.True(SimulatedProgram.Until(Function() done = 2))
+        Assert.Equal(300, sampler.Average)
+        sampler.Dispose()
+    End Sub
+
     <Fact>
     Public Sub AppliedAnalogInputsGoOnToTheCalibrationWizard()
         Dim panel = SimulatedProgram.Show(New ucAISetup)
