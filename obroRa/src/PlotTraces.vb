@@ -291,7 +291,7 @@ Public Module PmTimeSeriesFileExt
     <System.Runtime.CompilerServices.Extension>
     Public Function ExtractCycleData(pmTimeSeriesFile As PmRmsFile) As List(Of PmCycleData)
         Dim cycleDataList As New List(Of PmCycleData)
-        Using sr As New IO.StreamReader(IO.File.Open(pmTimeSeriesFile.FilePath, IO.FileMode.Open))
+        Using sr As New IO.StreamReader(IO.File.Open(pmTimeSeriesFile.FilePath, IO.FileMode.Open, IO.FileAccess.Read))
             ' Discards the header line.
             Dim line = sr.ReadLine
             Do While sr.Peek <> -1
