@@ -295,8 +295,10 @@ Public Class MainForm
             _zonesListBox.Font = New Font("Microsoft Sans Serif", 27.75F, FontStyle.Regular, GraphicsUnit.Pixel, CType(0, Byte))
             _zonesListBox.ForeColor = Color.FromArgb(53, 141, 202)
             _zonesListBox.Width = 100
-            Dim textSize As SizeF = CreateGraphics().MeasureString("1234567890", _zonesListBox.Font)
-            _zonesListBox.Height = CInt(textSize.Height * _zonesListBox.Items.Count)
+            Using g = CreateGraphics()
+                Dim textSize As SizeF = g.MeasureString("1234567890", _zonesListBox.Font)
+                _zonesListBox.Height = CInt(textSize.Height * _zonesListBox.Items.Count)
+            End Using
             Me.Controls.Add(_zonesListBox)
             _zonesListBox.BringToFront()
         Finally
