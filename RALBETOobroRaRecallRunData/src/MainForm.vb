@@ -311,12 +311,20 @@ Public Class MainForm
         AddHandler _zonesListBox.Click,
                        Sub(sender As Object, ev As EventArgs)
                            PinNavBar.SelectionIndex = _zonesListBox.SelectedIndex
-                           Controls.Remove(_zonesListBox)
+                           _CloseZonesListBox(_zonesListBox)
                        End Sub
         AddHandler _zonesListBox.MouseLeave,
                        Sub(sender As Object, ev As EventArgs)
-                           Controls.Remove(_zonesListBox)
+                           _CloseZonesListBox(_zonesListBox)
                        End Sub
+    End Sub
+
+    Private Sub _CloseZonesListBox(listBox As ListBox)
+        If listBox.IsDisposed Then Return
+        Controls.Remove(listBox)
+        Dim listFont = listBox.Font
+        listBox.Dispose()
+        listFont.Dispose()
     End Sub
 
     ''' <summary>
