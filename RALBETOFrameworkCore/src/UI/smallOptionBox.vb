@@ -42,7 +42,7 @@ Namespace UI
 
         Protected Overrides Sub OnPaint(pevent As PaintEventArgs)
             pevent.Graphics.Clear(If(Parent Is Nothing, BackColor, Parent.BackColor))
-            Dim image = If(_isSelected, My.Resources.BlueOptionSelected, My.Resources.OptionNotSelected)
+            Dim image = If(_isSelected, OptionButton.OptionSelected, OptionButton.OptionNotSelected)
             pevent.Graphics.DrawImage(image, ClientRectangle)
             If _hasOutline Then
                 pevent.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
