@@ -85,4 +85,12 @@ Public Class RunDataTests
                      TraceMasterProfileBuilderExt.CanBeMergedWith(_Capture("a", "BAR", 1), _Capture("c", "PSI", 1)))
         Assert.Throws(Of Exception)(Sub() TraceMasterProfileBuilderExt.MakeTraceMaster(New List(Of PlottingCapture) From {_Capture("a", "BAR", 1)}, "stamp"))
     End Sub
+
+    <Fact>
+    Public Sub TheRmsAgainstAMasterThatEndsAtASampleOrHasNoSamplesIsComputed()
+        Dim capture As New TimeSeries(0, 1, {1.0, 2.0, 3.0, 4.0})
+
+        Assert.Equal(0.5, capture.RMS(New TimeSeries(0, 1, {1.0, 2.0, 3.0}), 0, 10), 6)
+        Assert.Equal(0.0, capture.RMS(New TimeSeries(0, 1, New Double() {}), 0, 10))
+    End Sub
 End Class
