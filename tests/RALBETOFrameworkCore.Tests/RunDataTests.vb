@@ -93,4 +93,17 @@ Public Class RunDataTests
         Assert.Equal(0.5, capture.RMS(New TimeSeries(0, 1, {1.0, 2.0, 3.0}), 0, 10), 6)
         Assert.Equal(0.0, capture.RMS(New TimeSeries(0, 1, New Double() {}), 0, 10))
     End Sub
+
+    <Fact>
+    Public Sub ATypedTraceMasterNameIsCheckedWhereTheMasterIsSaved()
+        Dim settingsSvc As ISettingsSvc = New SettingsSvc(True, New TraceSettings(), Nothing)
+        Dim info = TraceMasterFileInfo.Initialize()
+        info.TraceMasterFolderRootPath = _folder
+        info.TraceMasterFileNameVariablePart = "Mold A"
+
+        Dim checkedPath = settingsSvc.FullTraceMasterFilePathForVariableNamePart(info, "Mold A")
+
+        Assert.Equal(Path.GetDirectoryName(info.FullFilePath()), Path.GetDirectoryName(checkedPath))
+        Assert.EndsWith(".Mold A.0000000.json", checkedPath)
+    End Sub
 End Class
