@@ -258,7 +258,10 @@ Partial Public Class FileListView
             End Using
 
             Dim textLocation = New PointF(e.Bounds.X, e.Bounds.Y)
-            Dim arrowHeightStart As Single = (e.Bounds.Height - My.Resources.UpArrow32.Height) \ 2
+            Dim arrowHeightStart As Single
+            Using upArrow As Bitmap = My.Resources.UpArrow32
+                arrowHeightStart = (e.Bounds.Height - upArrow.Height) \ 2
+            End Using
 
             Using foreBrush As New SolidBrush(_ForeColor)
                 e.Graphics.DrawString(e.Header.Text, _headerFont, foreBrush, textLocation)
@@ -270,8 +273,9 @@ Partial Public Class FileListView
             ' Sorting is not None.
             If HeaderClicked = e.Header.Index AndAlso Not Sorting = SortOrder.None Then
 
-                Dim bm = If(Sorting = SortOrder.Ascending, My.Resources.UpArrow32, My.Resources.DownArrow32)
-                e.Graphics.DrawImage(bm, textLocation.X + stringSize.Width, textLocation.Y + arrowHeightStart)
+                Using bm = If(Sorting = SortOrder.Ascending, My.Resources.UpArrow32, My.Resources.DownArrow32)
+                    e.Graphics.DrawImage(bm, textLocation.X + stringSize.Width, textLocation.Y + arrowHeightStart)
+                End Using
 
             End If
 
