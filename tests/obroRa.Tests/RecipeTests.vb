@@ -108,6 +108,23 @@ Public Class RecipeTests
         Assert.True(tops.Count > 1 AndAlso tops.Distinct().Count() = tops.Count)
     End Sub
 
+    ' A folder on the stick whose name holds a dot is listed, and opened, under its whole name.
+    <Fact>
+    Public Sub StickFolderWithADotIsOpenedByItsWholeName()
+        Dim folder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UsbStick", "Mold.2")
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, "A19.xml"), "<Setup />")
+        Locator.CurrentMutable.RegisterConstant(New UsbDetect())
+        Try
+            Dim usb As New UsbRecipeFileSystem()
+            Dim item = usb.GetItems().Single(Function(i) i.IsDirectory AndAlso i.Name.StartsWith("Mold"))
+            Assert.Equal("Mold.2", item.Name)
+            Assert.Equal({"A19"}, usb.GetItems(item).Select(Function(i) i.Name))
+        Finally
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     ' The older manager's Active box dragged onto the stick's list saves the active recipe there, the
     ' drag made with the pointer of the tests' X display (xdotool), so the label gets its moves during the drag.
     <Fact>
