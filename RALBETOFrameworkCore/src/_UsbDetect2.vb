@@ -128,26 +128,27 @@ Public Class _UsbDetect2 : Implements IEnableLogger
     ' before comparing.
     driveLetter = driveLetter.TrimEnd(New Char() {"\"c})
 
-    For Each diskDrive As ManagementObject In New Management.ManagementObjectSearcher(
-          "select DeviceID, MediaType,InterfaceType,Caption from Win32_DiskDrive").Get()
+    Using diskSearcher As New Management.ManagementObjectSearcher(
+          "select DeviceID, MediaType,InterfaceType,Caption from Win32_DiskDrive"), diskDrives As ManagementObjectCollection = diskSearcher.Get()
+    For Each diskDrive As ManagementObject In diskDrives
       Me.Log.Debug($"Checking drive {diskDrive("DeviceId")}")
 
-      Dim diskPartitions As ManagementObjectCollection = New Management.ManagementObjectSearcher(
-          $"associators of {{Win32_DiskDrive.DeviceID='{diskDrive("DeviceID")}'}} where AssocClass = Win32_DiskDriveToDiskPartition").Get()
+      Using partitionSearcher As New Management.ManagementObjectSearcher(
+          $"associators of {{Win32_DiskDrive.DeviceID='{diskDrive("DeviceID")}'}} where AssocClass = Win32_DiskDriveToDiskPartition"), diskPartitions As ManagementObjectCollection = partitionSearcher.Get()
 
       For Each partition As ManagementObject In diskPartitions
         If partition IsNot Nothing Then
           Me.Log.Debug($"Checking partition {partition("DeviceId")}")
 
-          Dim logicalDisks As ManagementObjectCollection = New ManagementObjectSearcher(
-              $"associators of {{Win32_DiskPartition.DeviceID='{partition("DeviceID")}'}} where AssocClass= Win32_LogicalDiskToPartition").Get()
+          Using logicalSearcher As New ManagementObjectSearcher(
+              $"associators of {{Win32_DiskPartition.DeviceID='{partition("DeviceID")}'}} where AssocClass= Win32_LogicalDiskToPartition"), logicalDisks As ManagementObjectCollection = logicalSearcher.Get()
 
           For Each logicalDisk As ManagementObject In logicalDisks
             If logicalDisk IsNot Nothing Then
               Me.Log.Debug($"Checking logical {logicalDisk("Name")}")
 
-              Dim driveLetters As ManagementObjectCollection.ManagementObjectEnumerator = New ManagementObjectSearcher(
-                $"select DeviceID from Win32_LogicalDisk where Name='{logicalDisk("Name")}'").Get().GetEnumerator()
+              Using volumeSearcher As New ManagementObjectSearcher(
+                $"select DeviceID from Win32_LogicalDisk where Name='{logicalDisk("Name")}'"), volumes As ManagementObjectCollection = volumeSearcher.Get(), driveLetters As ManagementObjectCollection.ManagementObjectEnumerator = volumes.GetEnumerator()
               driveLetters.MoveNext()
               Dim driveLetter2 As ManagementObject = CType(driveLetters.Current, ManagementObject)
 
@@ -162,12 +163,16 @@ Public Class _UsbDetect2 : Implements IEnableLogger
                 _removabelMediaManager.Add(CStr(diskDrive("DeviceId")), New RemovableMedia(CStr(logicalDisk("Caption")), driveLetter))
                 Return True
               End If
+              End Using
             End If
           Next
+          End Using
 
         End If
       Next
+      End Using
     Next
+    End Using
     Return False
   End Function
 
