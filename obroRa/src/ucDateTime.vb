@@ -13,7 +13,7 @@ Public Class ucDateTime
     Public Sub New()
         lblTime.AutoSize = True
         lblTime.TextAlign = ContentAlignment.MiddleCenter
-        lblTime.Font = New Font("Source Sans Pro", 16)
+        lblTime.Font = New Font("Source Sans Pro", 14)
         Controls.Add(lblTime)
         _ShowTime()
         _timer.Start()
