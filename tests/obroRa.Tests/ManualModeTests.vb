@@ -174,6 +174,10 @@ Public Class ManualModeTests
         c.HPU_control.PendingIoValue = True
         Dim panel As ucHpuMotorSwitch = Nothing
         Try
+            ' Until the polls carry the HPU no alarm tells a stopped motor, so the motor is seen running
+            ' again after a few polls; a switch shown before would read it stopped and send Off.
+            Assert.True(WaitFor(Function() Globals.HPU.MotorRunning))
+            SimulatedProgram.Until(Function() False, 2)
             Assert.True(WaitFor(Function() Globals.HPU.MotorRunning))
             panel = SimulatedProgram.Show(New ucHpuMotorSwitch)
             Dim switch = SimulatedProgram.Part(Of ucSwitch)(panel, "motorSwitch")
