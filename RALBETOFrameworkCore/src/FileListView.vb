@@ -146,7 +146,7 @@ Partial Public Class FileListView
             Dim targetWidth = Width - _WidthOffset - _RUBBER_BAND_AREA_WIDTH
 
             Dim headerLengths = (From h As ColumnHeader In Columns
-                                 Select _graphics.MeasureString(h.Text, _headerFont).Width + 25 + My.Resources.DownArrow32.Width)
+                                 Select _graphics.MeasureString(h.Text, _headerFont).Width + 25 + UI.TableContent.DownArrow.Width)
 
             Dim columnTextWidths As New List(Of Single)
 
@@ -258,10 +258,7 @@ Partial Public Class FileListView
             End Using
 
             Dim textLocation = New PointF(e.Bounds.X, e.Bounds.Y)
-            Dim arrowHeightStart As Single
-            Using upArrow As Bitmap = My.Resources.UpArrow32
-                arrowHeightStart = (e.Bounds.Height - upArrow.Height) \ 2
-            End Using
+            Dim arrowHeightStart As Single = (e.Bounds.Height - UI.TableContent.UpArrow.Height) \ 2
 
             Using foreBrush As New SolidBrush(_ForeColor)
                 e.Graphics.DrawString(e.Header.Text, _headerFont, foreBrush, textLocation)
@@ -273,9 +270,8 @@ Partial Public Class FileListView
             ' Sorting is not None.
             If HeaderClicked = e.Header.Index AndAlso Not Sorting = SortOrder.None Then
 
-                Using bm = If(Sorting = SortOrder.Ascending, My.Resources.UpArrow32, My.Resources.DownArrow32)
-                    e.Graphics.DrawImage(bm, textLocation.X + stringSize.Width, textLocation.Y + arrowHeightStart)
-                End Using
+                Dim bm = If(Sorting = SortOrder.Ascending, UI.TableContent.UpArrow, UI.TableContent.DownArrow)
+                e.Graphics.DrawImage(bm, textLocation.X + stringSize.Width, textLocation.Y + arrowHeightStart)
 
             End If
 

@@ -1105,10 +1105,7 @@ Public Class ScrollableTableV2
             ' Text is centred vertically within the client area, and the arrow is drawn right
             ' after the text. Example: client height 200 and text height 20 give an offset of 90.
             Dim textYOffset As Single = (Me.ClientRectangle.Height - stringSize.Height) / 2
-            Dim imageYOffset As Single
-            Using upArrow As Bitmap = My.Resources.UpArrow32
-                imageYOffset = (Me.ClientRectangle.Height - upArrow.Height) / 2
-            End Using
+            Dim imageYOffset As Single = (Me.ClientRectangle.Height - TableContent.UpArrow.Height) / 2
 
             Dim stringTopLeft As New PointF(Me.ClientRectangle.X, Me.ClientRectangle.Y + textYOffset)
             Using textBrush As New SolidBrush(Me.ForeColor)
@@ -1116,9 +1113,8 @@ Public Class ScrollableTableV2
             End Using
 
             Dim imageTopLeft As New PointF(stringTopLeft.X + stringSize.Width, Me.ClientRectangle.Y + imageYOffset)
-            Using imageToDraw As Bitmap = If(Me.Sorting = SortOrder.Ascending, My.Resources.UpArrow32, My.Resources.DownArrow32)
-                e.Graphics.DrawImage(imageToDraw, imageTopLeft)
-            End Using
+            Dim imageToDraw As Bitmap = If(Me.Sorting = SortOrder.Ascending, TableContent.UpArrow, TableContent.DownArrow)
+            e.Graphics.DrawImage(imageToDraw, imageTopLeft)
         End Sub
 
         Private _sorting As SortOrder

@@ -8,6 +8,13 @@ Namespace UI
         Private _graphics As Graphics
         Private _sorting As SortOrder
 
+        ''' <summary>
+        ''' The sort arrows, read from the resources once and shared by every sorted header, as
+        ''' OptionButton shares its images.
+        ''' </summary>
+        Friend Shared ReadOnly UpArrow As Bitmap = My.Resources.UpArrow32
+        Friend Shared ReadOnly DownArrow As Bitmap = My.Resources.DownArrow32
+
         Protected Overrides Sub OnPaint(e As System.Windows.Forms.PaintEventArgs)
             If Sorting = SortOrder.None Then
                 MyBase.OnPaint(e)
@@ -17,11 +24,7 @@ Namespace UI
                 Dim headerStringY As Single = (ClientRectangle.Height - headerString.Height) / 2
                 ' Both arrows are centred by UpArrow32's height, so DownArrow32 only lines up if
                 ' it has the same height.
-                Dim upArrowHeight As Integer
-                Using upArrow As Bitmap = My.Resources.UpArrow32
-                    upArrowHeight = upArrow.Height
-                End Using
-                Dim upArrowY As Double = (ClientRectangle.Height - upArrowHeight) / 2
+                Dim upArrowY As Double = (ClientRectangle.Height - UpArrow.Height) / 2
 
                 Dim headerStringPos As New PointF(ClientRectangle.X, ClientRectangle.Y + headerStringY)
 
@@ -32,11 +35,9 @@ Namespace UI
                 ' The arrow starts where the measured text ends.
                 Dim arrowPos = New PointF(headerStringPos.X + headerString.Width, CSng(ClientRectangle.Y + upArrowY))
 
-                Using bitmap As Bitmap = If(Sorting = SortOrder.Ascending,
-                    My.Resources.UpArrow32, My.Resources.DownArrow32)
+                Dim bitmap As Bitmap = If(Sorting = SortOrder.Ascending, UpArrow, DownArrow)
 
-                    e.Graphics.DrawImage(bitmap, arrowPos)
-                End Using
+                e.Graphics.DrawImage(bitmap, arrowPos)
             End If
         End Sub
 
