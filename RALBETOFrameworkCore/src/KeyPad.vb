@@ -308,7 +308,7 @@ Public Class KeyPad
 
     End Sub
 
-    Private Function IsPasswordUnits(units As CoreEnum.StdUnitsEnum) As Boolean
+    Friend Shared Function IsPasswordUnits(units As CoreEnum.StdUnitsEnum) As Boolean
         Select Case units
             Case CoreEnum.StdUnitsEnum.MasterPassword, CoreEnum.StdUnitsEnum.ProductionPassword,
             CoreEnum.StdUnitsEnum.SetupPassword, CoreEnum.StdUnitsEnum.Password

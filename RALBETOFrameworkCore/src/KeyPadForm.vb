@@ -219,12 +219,11 @@ Public Partial Class KeyPadForm
         ' Parsing to Single and back normalizes the text, for example "007.50" becomes "7.5".
         ' The current culture's format is used in both directions.
         ' Password entries are committed exactly as typed.
-        Select Case _numericInput.Units
-            Case CoreEnum.StdUnitsEnum.MasterPassword, CoreEnum.StdUnitsEnum.ProductionPassword, CoreEnum.StdUnitsEnum.SetupPassword, CoreEnum.StdUnitsEnum.Password
-                _numericInput.Text = UcKeyPad1.txtDisplay.Text
-            Case Else
-                _numericInput.Text = Single.Parse(UcKeyPad1.txtDisplay.Text).ToString()
-        End Select
+        If KeyPad.IsPasswordUnits(_numericInput.Units) Then
+            _numericInput.Text = UcKeyPad1.txtDisplay.Text
+        Else
+            _numericInput.Text = Single.Parse(UcKeyPad1.txtDisplay.Text).ToString()
+        End If
         _numericInput.IsSelected = False
 
 
