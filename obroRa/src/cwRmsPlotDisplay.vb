@@ -95,7 +95,7 @@ Public Class cwRmsPlotDisplay
         End If
         Dim threeSigmaMax As Double = MaxAxisValue(MotorIndex, _monitorTypes)
         If yRmsAxis.Range.Minimum <> 1 Or yRmsAxis.Range.Maximum <> threeSigmaMax Then
-            yRmsAxis.Range = New Range(0, MaxAxisValue(MotorIndex, _monitorTypes))
+            yRmsAxis.Range = New Range(0, threeSigmaMax)
         End If
     End Sub
 
