@@ -206,5 +206,39 @@ namespace obroRa.Networking.Tests
             Assert.Equal("P581=1\r\nP582=1\r\nP583=1\r\nP584=1", _sim.Ask("p581..584"));  // calibrated
             Assert.Equal("P24=15", _sim.Ask("p24"));
         }
+
+        private void Home()
+        {
+            _sim.Ask("p24=15");
+            _sim.Ask("p609=11");
+            _sim.AskUntil("p503", r => r == "P503=2");
+            for (var i = 0; i < 60 && _sim.Ask("p503") == "P503=2"; i++) Thread.Sleep(1000);
+        }
+
+        private double PinPosition(int motor)
+        {
+            var m = _sim.Server.Controller.Motor[motor];
+            return (m.ActPos - m.HomePos) / 1000;   // the default recipe's 1000 counts per mm
+        }
+
+        [Fact]
+        public void FollowingErrorClosesThePinWhenOnlyClosingIsSet()
+        {
+            _sim.Server.Imm.InjectionInhibit = true;                        // no cycle moves the pin
+            Home();
+            var bits = (long)double.Parse(_sim.Ask("p15").Substring(4), CultureInfo.InvariantCulture);
+            // Close pins on a following error (bit 19), neither not-ready (17) nor error (18), at once.
+            _sim.Ask(string.Format("p15={0} p953=1", (bits & ~(3L << 17)) | (1L << 19)));
+            _sim.Ask("Motor[1].FeWarn=1");
+            _sim.Ask("p24=1");
+            _sim.Ask("p609=7");                                             // open pin 1
+            for (var i = 0; i < 100 && PinPosition(1) > 9; i++) Thread.Sleep(50);
+            for (var i = 0; i < 100 && PinPosition(1) < 9.5; i++) Thread.Sleep(50);
+            var position = PinPosition(1);
+            _sim.Ask("Motor[1].FeWarn=0");
+            _sim.Ask(string.Format("p15={0} p953=0", bits));
+            _sim.Server.Imm.InjectionInhibit = false;
+            Assert.InRange(position, 9.5, 10.5);                            // closed at 10 mm
+        }
     }
 }

@@ -178,9 +178,9 @@ namespace obroRa.Networking.Firmware
 
                 case TickStep.FEActive:
                     controller.plc_2_status = 4;
-                    // With both FE signals off and close-on-FE on, the signal path is skipped;
-                    // pins are not closed in this case.
-                    if (!controller.p_SetNotReadyOnFE && !controller.p_SetErrorOnFE && controller.p_close_pins_on_FE)
+                    // With both FE signals off and close-on-FE off there is nothing to do, so the
+                    // signal path is skipped.
+                    if (!controller.p_SetNotReadyOnFE && !controller.p_SetErrorOnFE && !controller.p_close_pins_on_FE)
                     {
                         return (int)TickStep.Finish;
                     }
