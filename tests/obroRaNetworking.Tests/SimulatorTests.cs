@@ -240,5 +240,21 @@ namespace obroRa.Networking.Tests
             _sim.Server.Imm.InjectionInhibit = false;
             Assert.InRange(position, 9.5, 10.5);                            // closed at 10 mm
         }
+
+        [Fact]
+        public void PinOnTheSecondInjectionOpensAtItsScrewPosition()
+        {
+            var controller = _sim.Server.Controller;
+            var bits = (long)double.Parse(_sim.Ask("p15").Substring(4), CultureInfo.InvariantCulture);
+            // Screw 2 in use, its stroke of 60 from 0 read as counts 0 to 10000; pin 1 on injection 2
+            // opens when that screw reaches 30, count 5000.
+            _sim.Ask(string.Format("p15={0} p414=10000 p415=0 p416=60 p417=0", bits | (1L << 7)));
+            _sim.Ask("p6768=2 p1530=5 p1531=30");
+            Home();
+            for (var i = 0; i < 4000 && PinPosition(1) > 9; i++) Thread.Sleep(5);
+            var screwCounts = controller.ECAT[0].IO[controller.p_a_screw_position + 1].Data;
+            _sim.Ask(string.Format("p15={0} p6768=1 p1530=1 p1531=0", bits));
+            Assert.InRange(screwCounts, 2500, 5000);
+        }
     }
 }

@@ -433,7 +433,7 @@ namespace obroRa.Networking.Firmware
                     {
                         if (!controller.p_soi_2_PT && p_ss_start_event == StartTrigger.k_ss_SP1 && p_injection_number == Controller.InjectionAssignment.k_Inj2)
                             return step;
-                        start_sp = p_ss_start_sp * controller.p_analog_input_2_F2Min / controller.p_analog_input_2_SP2Stroke + controller.p_analog_input_2_SP2FwdCnts;
+                        start_sp = (p_ss_start_sp - controller.p_analog_input_2_F2Min) * controller.p_SP2_range_cnts / controller.p_analog_input_2_SP2Stroke + controller.p_analog_input_2_SP2FwdCnts;
                         p_cycle_status = 10.0;
                         return (int)TickSteps.WaitForScrewPosition2B;
                     }
