@@ -504,8 +504,8 @@ namespace obroRa.Networking.Models {
         private int _nextScrewToMove;
 
         /// <summary>
-        /// MoldClosing and Cooling queue a new timer every tick they are seen, so their handlers
-        /// switch the state right away, and the queued action moves on once its delay has passed.
+        /// MoldClosing and Cooling queue their timer only on a tick with none pending, so each
+        /// queues one, and the queued action moves on once its delay has passed.
         /// </summary>
         private void _ProcessInjectionCycle() {
             switch(Cycle) {
