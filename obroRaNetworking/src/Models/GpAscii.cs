@@ -580,7 +580,7 @@ namespace obroRa.Networking.Models
       if ( isArray != type.IsArray ) { return ProcessCommandResult.Error; }  // scalar when we expect array or vice versa
       if ( isArray )
       {
-        if ( arrayIndex >= ( ( object[] )target ).Length ) { return ProcessCommandResult.Error; }
+        if ( arrayIndex >= ( ( Array )target ).Length ) { return ProcessCommandResult.Error; }
         type = type.GetElementType();
       }
 
@@ -601,7 +601,7 @@ namespace obroRa.Networking.Models
         commandLineRemainder = string.Empty;  // eat the rest of the line since we cannot parse them as multiple commands.
         if ( valid == false ) { return ProcessCommandResult.Error; }
 
-        if ( isArray ) { ( ( object[] )target )[arrayIndex] = value; } else { target = value; }
+        if ( isArray ) { ( ( Array )target ).SetValue( value, arrayIndex ); } else { target = value; }
 
         if ( fieldInfo != null ) { fieldInfo.SetValue( _controller, target ); } else { propInfo.SetValue( _controller, target ); }
         return ProcessCommandResult.EchoCommand;
