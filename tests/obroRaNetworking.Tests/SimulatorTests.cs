@@ -94,12 +94,15 @@ namespace obroRa.Networking.Tests
         }
 
         [Fact]
-        public void IndexedNamedVariablesOfEachTypeAreWritten()
+        public void IndexedNamedVariablesOfEachTypeAreWrittenAndRead()
         {
             // Elements of motors the recipe does not have, so no PLC changes them.
             Assert.Equal("P_SYNCLOSEPINS_STATUS_ARR[31]=7.5", _sim.Ask("p_synclosepins_status_arr[31]=7.5"));
             Assert.Equal("P_FE_ITH_RECOVERY[20]=2", _sim.Ask("p_fe_ith_recovery[20]=2"));
             Assert.Equal("P_CLOSE_PIN_LATCH[20]=1", _sim.Ask("p_close_pin_latch[20]=1"));
+            Assert.Equal("P_SYNCLOSEPINS_STATUS_ARR[31]=7.5", _sim.Ask("p_synclosepins_status_arr[31]"));
+            Assert.Equal("P_FE_ITH_RECOVERY[20]=2", _sim.Ask("p_fe_ith_recovery[20]"));
+            Assert.Equal("P_CLOSE_PIN_LATCH[20]=1", _sim.Ask("p_close_pin_latch[20]"));
         }
 
         [Fact]

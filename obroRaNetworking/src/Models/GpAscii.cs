@@ -610,7 +610,7 @@ namespace obroRa.Networking.Models
       {
         response = member.Name.ToUpper();           // first build something like Motor --or-- Motor[5]
         if ( isArray ) { response += $"[{arrayIndex}]"; }
-        response += $"={EncodeValue( type, target )}";  // then build something like Motor=true  -- or -- Motor[5]=2.0
+        response += $"={EncodeValue( type, isArray ? ( ( Array )target ).GetValue( arrayIndex ) : target )}";  // then build something like Motor=true  -- or -- Motor[5]=2.0
         return ProcessCommandResult.EchoResponse;
       }
     }
