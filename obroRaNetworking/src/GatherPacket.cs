@@ -22,7 +22,7 @@ namespace obroRa.Networking
             get
             {
                 // Throws if Data is empty; every constructor here writes at least the command
-                // byte.
+                // byte, and a rebuilt packet carries the one its sender wrote.
                 return (Command)Data[0];
             }
         }
@@ -49,6 +49,13 @@ namespace obroRa.Networking
         }
 
         public GatherPacket(int id, string line) : base(id, (PacketType)PacketTypeValues.Gather, BuildLinePayload(line))
+        {
+        }
+
+        /// <summary>
+        /// Used when rebuilding a received packet from raw bytes.
+        /// </summary>
+        internal GatherPacket(int id, byte[] data) : base(id, (PacketType)PacketTypeValues.Gather, data)
         {
         }
 

@@ -4,7 +4,7 @@ using RALBETO.Framework.Networking;
 namespace obroRa.Networking
 {
     /// <summary>
-    /// Only GpAscii packets can be rebuilt; any other type is logged and throws.
+    /// Only GpAscii and Gather packets can be rebuilt; any other type is logged and throws.
     /// </summary>
     public static class PacketReconstructor
     {
@@ -14,6 +14,8 @@ namespace obroRa.Networking
             {
                 case PacketTypeValues.GpAscii:
                     return new GpAsciiPacket(id, data);
+                case PacketTypeValues.Gather:
+                    return new GatherPacket(id, data);
                 default:
                     Logger.WriteLine(string.Format("Unknown packet type {0}", type));
                     throw new NotImplementedException();

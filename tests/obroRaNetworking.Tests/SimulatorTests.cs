@@ -153,6 +153,11 @@ namespace obroRa.Networking.Tests
             // A P-variable is sampled as it is when gathered, not as it was when its address was set.
             var sample = (GatherPacket)_sim.Server.ProcessClientPacket(new Client(_sim.Server), new GatherPacket(0, GatherPacket.Command.Generate));
             Assert.EndsWith(" 7", sample.Line);
+            GatherPacket request;                                           // the same asked over the link
+            Assert.True(_sim.Client.Send<GatherPacket>(out request, new byte[] { (byte)GatherPacket.Command.Generate }));
+            Packet reply = null;
+            while (_sim.Client.WaitHandle.WaitOne(20000) && _sim.Client.Read(out reply) && reply.ID != request.ID) { }
+            Assert.EndsWith(" 7", Assert.IsType<GatherPacket>(reply).Line);
             var servoCount = Value(_sim.Ask("Sys.ServoCount"));
             Assert.True(Value(_sim.AskUntil("Sys.ServoCount", r => Value(r) > servoCount)) > servoCount);
             _sim.Ask("Gather.Enable=0");
