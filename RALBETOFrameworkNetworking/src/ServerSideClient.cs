@@ -23,8 +23,8 @@ namespace RALBETO.Framework.Networking
 
         public void Start()
         {
-            PostReceive(ReadBufferSize);
             _heartbeat = new Timer(HeartbeatExpired, this, _heartbeatWait, 0);
+            PostReceive(ReadBufferSize);
         }
 
         protected internal override void OnDisconnected(EventArgs e)

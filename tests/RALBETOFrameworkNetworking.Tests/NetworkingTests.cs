@@ -58,6 +58,25 @@ namespace RALBETO.Framework.Networking.Tests
         }
 
         [Fact]
+        public void AHeartbeatSentRightOnConnectIsAnswered()
+        {
+            // It can arrive while the server still sets the connection up, so many peers try.
+            var server = new Server(this);
+            Assert.True(server.Start(0));
+            for (var i = 0; i < 1000; i++)
+            {
+                using (var peer = new TcpClient())
+                {
+                    peer.Connect(IPAddress.Loopback, server.Port);
+                    peer.Client.Send(new byte[12]);                         // ID 0, Heartbeat, no data
+                    peer.Client.ReceiveTimeout = 5000;
+                    Assert.Equal(12, peer.Client.Receive(new byte[12]));    // sent back
+                }
+            }
+            server.Close();
+        }
+
+        [Fact]
         public void HeartbeatsKeepTheLinkAndASilentPeerIsDropped()
         {
             var server = new Server(this);
