@@ -34,11 +34,11 @@ Public Class ucSetupRecipesManagement2
         If Directory.GetFiles(sSoftwareSetupPath).Select(Function(f) Path.GetFileNameWithoutExtension(f)).Any(Function(f) f = gSelectedRecipe) Then
             Dim answer = UI.MessageBox.Show(String.Format(I18N_QDoYouWantToOverwrite, gSelectedRecipe), MessageBoxButtons.YesNo)
             If answer = DialogResult.No Then Return
-            ' When confirmed, the existing file is copied to a .temp.xml sibling, which is copied
-            ' back and then deleted below.
+            ' When confirmed, the existing file is copied to a .temp.xml sibling, kept while the
+            ' active recipe is saved over the file and then deleted below.
             File.Copy(Path.Combine(sSoftwareSetupPath, $"{gSelectedRecipe}.xml"), Path.Combine(sSoftwareSetupPath, $"{gSelectedRecipe}.temp.xml"))
         End If
-        File.Copy(Path.Combine(sSoftwareSetupPath, $"{gSelectedRecipe}.temp.xml"), Path.Combine(sSoftwareSetupPath, $"{gSelectedRecipe}.xml"), True)
+        gActiveSetup.Save()
         File.Delete(Path.Combine(sSoftwareSetupPath, $"{gSelectedRecipe}.temp.xml"))
     End Sub
 

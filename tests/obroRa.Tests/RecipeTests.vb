@@ -145,6 +145,23 @@ Public Class RecipeTests
         SimulatedProgram.Close(manager)
     End Sub
 
+    ' The Active box saved to the tablet writes the active recipe: under its name when no file there has
+    ' it yet, and over another file of that name once the overwrite is confirmed.
+    <Fact>
+    Public Sub ActiveRecipeSavedToTheTabletWritesTheActiveRecipe()
+        Dim manager = SimulatedProgram.Show(New ucSetupRecipesManagement2())
+        Dim name = Globals.gActiveSetup.Name
+        Dim save = Sub() GetType(ucSetupRecipesManagement2).GetMethod("SaveActiveRecipeToDisk", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+                             .Invoke(manager, {name, Globals.sSoftwareSetupPath, False})
+        File.Delete(Path.Combine(Globals.sSoftwareSetupPath, name & ".xml"))
+        RecipeStart.AnswerMessages(save)
+        Assert.Contains("<Setup ", RecipeXml(name))
+        File.WriteAllText(Path.Combine(Globals.sSoftwareSetupPath, name & ".xml"), "<Setup />")
+        RecipeStart.AnswerMessages(save)
+        Assert.Contains("ControllerType=", RecipeXml(name))
+        SimulatedProgram.Close(manager)
+    End Sub
+
     ' A PID gain changed on a step of the sequence reaches the controller and the recipe.
     <Fact>
     Public Sub StepPidChangeReachesControllerAndRecipe()
