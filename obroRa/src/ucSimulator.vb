@@ -642,7 +642,7 @@ Public Class ucSimulator
             End Get
         End Property
 
-        Private _columnDefinitions As RALBETO.Framework.Core.UI.ScrollableTableV2.IColumnDefinition()
+        Private _columnDefinitions As RALBETO.Framework.Core.UI.ScrollableTableV2.IColumnDefinition() = {New RecipeFileListColumnDefinition(500, "DefaultRecipe", ContentAlignment.MiddleLeft)}
         Public ReadOnly Property ColumnDefinitions As RALBETO.Framework.Core.UI.ScrollableTableV2.IColumnDefinition() Implements IRecipeFileSystem.ColumnDefinitions
             Get
                 Return _columnDefinitions
