@@ -706,7 +706,8 @@ Public Class ucSimulator
         Public Event AvailabilityChanged As EventHandler Implements IRecipeFileSystem.AvailabilityChanged
         Public Event ContentsChanged As EventHandler Implements IRecipeFileSystem.ContentsChanged
 
-        Private _items As IEnumerable(Of _DefaultRecipeItem)
+        ' The program ships no recipe files for this list, so it is empty.
+        Private _items As IEnumerable(Of _DefaultRecipeItem) = New _DefaultRecipeItem() {}
         ''' <summary>
         ''' Looks up by exact, case-sensitive name. An unknown name throws ArgumentException instead
         ''' of returning Nothing.

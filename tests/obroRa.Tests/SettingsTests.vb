@@ -405,6 +405,15 @@ Public Class SettingsTests
         panel.FindForm.Close()
     End Sub
 
+    ' The simulator panel's Show Default Recipes lists the recipes built into the program: none.
+    <Fact>
+    Public Sub TheSimulatorPanelShowsItsDefaultRecipes()
+        Dim panel = SimulatedProgram.Show(New ucSimulator)
+        SimulatedProgram.Part(Of RadioButton)(panel, "obRecipeDefaults").Checked = True
+        Assert.Empty(SimulatedProgram.Part(Of RecipeManagementFileList)(panel, "RecipeList").FileSystem.GetItems())
+        panel.FindForm.Close()
+    End Sub
+
     ' A screw position sampling run again, as when its calibration step is shown a second time,
     ' averages the new readings only.
     <Fact>
