@@ -36,18 +36,18 @@ Public Class ucWizCheckHPUon
                 Me.Controls.Add(HPUonOff)
                 Me.Controls.Add(lblInstructions)
                 Updatelanguage()
+                Helper.CenterInParent(HPUonOff)
                 With lblInstructions
                     .AutoSize = True
                     .BackColor = UiStyles.PaleBackgroundColor
                     .Font = New Font("Source Sans Pro", 25)
                     .ForeColor = Color.Black
                     .TextAlign = ContentAlignment.MiddleCenter
-                    ' Uses HPUonOff's location before it is centered below; the label moves again
-                    ' only when its own size changes.
+                    ' Uses HPUonOff's location, centered above; the label moves again only when
+                    ' its own size changes.
                     Dim pos As Size = GetInstructionsSize()
                     .Location = New Point(pos.Width, pos.Height)
                 End With
-                Helper.CenterInParent(HPUonOff)
             End If
         End If
     End Sub

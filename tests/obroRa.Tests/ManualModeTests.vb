@@ -212,6 +212,32 @@ Public Class ManualModeTests
         End Try
     End Sub
 
+    ''' <summary>A wizard of the HPU step alone.</summary>
+    Private Class HpuOnWizard
+        Inherits WizardForm
+
+        Protected Overrides Function GetWizardSteps() As WizardStep
+            Return New WizardStep(Of ucWizCheckHPUon)
+        End Function
+    End Class
+
+    ' The HPU step, shown for the first time, has its instructions above its on/off switch.
+    <Fact>
+    Public Sub HpuStepShowsItsInstructionsAboveTheSwitch()
+        Using wizard As New HpuOnWizard With {.StartPosition = FormStartPosition.Manual} ' placed so, it moves no later test's window along
+            wizard.Show()
+            Application.DoEvents()
+            Dim stepControl = wizard.Controls.Find("ucWizCheckHPUon", True).Single()
+            Dim label = SimulatedProgram.Part(Of Label)(stepControl, "lblInstructions"), switch = SimulatedProgram.Part(Of ucHPUOnOff)(stepControl, "HPUonOff")
+            ' The step's motor switch, reading no HPU alarm, switched the HPU on: taken off its parent (which
+            ' detaches its alarm handler) and the HPU off again, it leaves the later tests the HPU as they expect.
+            Dim motor = SimulatedProgram.Part(Of ucHpuMotorSwitch)(switch, "HPUSwitch")
+            motor.Parent.Controls.Remove(motor)
+            Globals.Controller.HPU_control.PendingIoValue = False
+            Assert.InRange(label.Top, 0, switch.Top - label.Height)
+        End Using
+    End Sub
+
     ' The minus key on the pin settings keypad, pressed after the display was cleared, leaves it empty.
     <Fact>
     Public Sub TheMinusKeyOnAnEmptyDisplayLeavesItEmpty()
