@@ -138,8 +138,9 @@ Public Class ucPinSelector
         ' The button text holds the toggle state, so it must match I18N_SelectAll or
         ' I18N_UnselectAll exactly.
         Dim select_state As Boolean = Me.btnSelectAll.Text = I18N_SelectAll
+        ' A disabled nozzle cannot be clicked, so select-all leaves it out too.
         For Each n As SelectorNozzle In ucMoldMap.Nozzles
-            n.Selected = select_state
+            n.Selected = select_state AndAlso n.Enabled
         Next
         If select_state Then Me.btnSelectAll.Text = I18N_UnselectAll Else Me.btnSelectAll.Text = I18N_SelectAll
         UpdateUI()

@@ -206,6 +206,25 @@ Public Class RecipeTests
         Assert.Contains(steps, SavedRecipeXml(steps))
     End Sub
 
+    ' Select all on the step editor's copy picker picks the zones a click can pick: not a zone that is off.
+    <Fact>
+    Public Sub SelectAllLeavesOutAZoneThatIsOff()
+        Dim enabled = Globals.Controller._enabled(2)
+        enabled.PendingUserValue = False
+        CommittableVarBase.Commit()
+        Try
+            ' Loaded without a window of its own, which would move the later tests' windows along.
+            Dim picker As New ucPinSelector With {.AllowMultipleSelection = True, .SourcePin = 0}
+            picker.CreateControl()
+            SimulatedProgram.Part(Of Button)(picker, "btnSelectAll").PerformClick()
+            Assert.Equal({1, 3}, picker.SelectedPins)
+            picker.Dispose()
+        Finally
+            enabled.PendingUserValue = True
+            CommittableVarBase.Commit()
+        End Try
+    End Sub
+
     ' A nozzle placed on the mold map is saved with the recipe.
     <Fact>
     Public Sub NozzlePlacedOnTheMapIsSaved()
