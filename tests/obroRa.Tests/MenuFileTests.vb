@@ -92,6 +92,17 @@ Public Class MenuTabTests
         End Try
     End Sub
 
+    ' A workspace that was closed is no longer held and called by the language's Shared event.
+    <Fact>
+    Public Sub AClosedWorkspaceLeavesTheLanguageEvent()
+        Dim workspace As New EveryTabWorkspace With {.User = "Setup User", .StartPosition = FormStartPosition.Manual}
+        workspace.SetFormType("systemSettings")
+        workspace.Show()
+        workspace.Close()
+        Dim changed = CType(GetType(RALBETO.Framework.Core.Language).GetField("LanguageChangedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), [Delegate])
+        Assert.DoesNotContain(If(changed?.GetInvocationList(), {}), Function(d) d.Target Is workspace)
+    End Sub
+
     ' On the dynamic-feed controller (its type's name is the workspace's first restriction)
     ' the automatic-mode menu holds the interface-signal monitors beside the IMM signals, and each
     ' shows the controller's values of its signals.

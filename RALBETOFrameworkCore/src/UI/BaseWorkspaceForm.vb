@@ -614,6 +614,8 @@ Public Class BaseWorkspaceForm
 		End Try
 	End Sub
 
+	Private _languageChanged As Language.LanguageChangedEventHandler
+
 	Protected Overrides Sub OnLoad(ByVal e As EventArgs)
 		MyBase.OnLoad(e)
 
@@ -628,10 +630,10 @@ Public Class BaseWorkspaceForm
 
 		SetUiStyle()
 
-		' The event is Shared, so the handler is removed again in OnClosing.
+		' The events are Shared, so the handlers are removed again in OnClosing.
 		AddHandler ucSTDNumericInput.STDNumericFieldClicked, AddressOf GetSTDNumericValue
 
-		AddHandler Language.LanguageChanged, Sub()
+		_languageChanged = Sub()
 												 For Each tab As Control In flpMenuBar.Controls
 													 ' Tag keeps the untranslated name, so relabelling
 													 ' always starts from the key and not from the
@@ -639,6 +641,7 @@ Public Class BaseWorkspaceForm
 													 tab.Text = GetLanguageString(CStr(tab.Tag))
 												 Next
 											 End Sub
+		AddHandler Language.LanguageChanged, _languageChanged
 	End Sub
 
 	Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
@@ -646,6 +649,7 @@ Public Class BaseWorkspaceForm
 		_workspace = Nothing
 
 		RemoveHandler ucSTDNumericInput.STDNumericFieldClicked, AddressOf GetSTDNumericValue
+		RemoveHandler Language.LanguageChanged, _languageChanged
 	End Sub
 
 	Private Sub AddTabButton(ByVal tab As UserFunction.Tab)
