@@ -6,6 +6,10 @@ Partial Class ucHpuMotorSwitch
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
+            ' A switch disposed along with its form sees no parent change, so the handler is removed here too.
+            If disposing AndAlso Not _myDesignMode Then
+                RemoveHandler HardwareAlarmManager.Current.AlarmsChanged, AddressOf OnAlarmsChanged
+            End If
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If

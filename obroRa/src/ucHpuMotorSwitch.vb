@@ -24,7 +24,7 @@ Public Class ucHpuMotorSwitch
         MyBase.OnLoad(e)
         If Not _myDesignMode Then
             ' The alarm manager outlives this control; the handler is removed when the control
-            ' leaves its parent.
+            ' leaves its parent or is disposed.
             AddHandler HardwareAlarmManager.Current.AlarmsChanged, AddressOf OnAlarmsChanged
             _disabledTimer = New Timer
             ' 20000 ms gives a pending command 20 seconds before the switch falls back to the

@@ -238,6 +238,24 @@ Public Class ManualModeTests
         End Using
     End Sub
 
+    ' A switch closed with its screen (disposed with its form, not taken off it) leaves the alarm manager, which outlives it.
+    <Fact>
+    Public Sub AClosedHpuSwitchLeavesTheAlarmManager()
+        Dim control = Globals.Controller.HPU_control.PendingIoValue
+        Dim panel As New ucHpuMotorSwitch
+        Dim host As New Form With {.StartPosition = FormStartPosition.Manual} ' placed: later tests' forms keep their default places
+        host.Controls.Add(panel)
+        host.Show()
+        Try
+            host.Close()
+            Dim changed = CType(GetType(HardwareAlarmManager).GetField("AlarmsChangedEvent", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(HardwareAlarmManager.Current), [Delegate])
+            Assert.DoesNotContain(If(changed?.GetInvocationList(), {}), Function(d) d.Target Is panel)
+        Finally
+            Globals.Controller.HPU_control.PendingIoValue = control ' as it was before the switch sent its state
+            CommittableVarBase.Commit()
+        End Try
+    End Sub
+
     ' The minus key on the pin settings keypad, pressed after the display was cleared, leaves it empty.
     <Fact>
     Public Sub TheMinusKeyOnAnEmptyDisplayLeavesItEmpty()
