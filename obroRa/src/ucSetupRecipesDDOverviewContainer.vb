@@ -114,6 +114,8 @@ Partial Public Class ucSetupRecipesDDOverviewContainer
             RemoveHandler PMAC.StartOfInjectionOccurred, AddressOf _StartOfInjectionOccuredHandler
             RemoveHandler PMAC.PollCompleted, AddressOf _PollCompletedHandler
             RemoveHandler PlotInspectHelpers.DisplayPlotCommonCursorChanged, AddressOf _SubscribePlots
+            RemoveHandler PlotInspectHelpers.PlotsResetInteraction, AddressOf _PlotsResetInteraction
+            RemoveHandler PlotInspectHelpers.PlotsInteractionChanged, AddressOf _PlotsInteractionHandler
         End If
     End Sub
 
@@ -246,6 +248,10 @@ Partial Public Class ucSetupRecipesDDOverviewContainer
             End If
         Next
         _SubscribePlots()
+        ' This runs at each scroll and resize, so each handler is removed first to be attached once.
+        RemoveHandler PlotInspectHelpers.DisplayPlotCommonCursorChanged, AddressOf _SubscribePlots
+        RemoveHandler PlotInspectHelpers.PlotsResetInteraction, AddressOf _PlotsResetInteraction
+        RemoveHandler PlotInspectHelpers.PlotsInteractionChanged, AddressOf _PlotsInteractionHandler
         AddHandler PlotInspectHelpers.DisplayPlotCommonCursorChanged, AddressOf _SubscribePlots
         AddHandler PlotInspectHelpers.PlotsResetInteraction, AddressOf _PlotsResetInteraction
         AddHandler PlotInspectHelpers.PlotsInteractionChanged, AddressOf _PlotsInteractionHandler

@@ -225,6 +225,24 @@ Public Class RecipeTests
         End Try
     End Sub
 
+    ' The step sequencer's zone list, scrolled back and forth, listens once to the plots' Shared
+    ' events, and no more once its tab is closed.
+    <Fact>
+    Public Sub StepSequencerListensOnceToThePlotEventsUntilClosed()
+        Dim panel = SimulatedProgram.Show(New ucSetupRecipesSeqOverview)
+        Dim overview = SimulatedProgram.Part(Of ucSetupRecipesDDOverviewContainer)(panel, "ucOverview")
+        Dim events = {"DisplayPlotCommonCursorChanged", "PlotsResetInteraction", "PlotsInteractionChanged"}
+        Dim listening = Function(name As String) If(CType(GetType(PlotInspectHelpers).GetField(name & "Event", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing), [Delegate])?.GetInvocationList(), {}).Count(Function(d) d.Target Is overview)
+        Assert.True(SimulatedProgram.Until(Function() listening("PlotsResetInteraction") > 0))
+        For Each zone In {Globals.giNumMotorsMinusOne, 0, Globals.giNumMotorsMinusOne, 0}
+            overview.SelectedZone = CInt(zone)
+            Application.DoEvents()
+        Next
+        Assert.All(events, Sub(name) Assert.Equal(1, listening(name)))
+        SimulatedProgram.Close(panel)
+        Assert.All(events, Sub(name) Assert.Equal(0, listening(name)))
+    End Sub
+
     ' A nozzle placed on the mold map is saved with the recipe.
     <Fact>
     Public Sub NozzlePlacedOnTheMapIsSaved()
