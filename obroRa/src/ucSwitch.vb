@@ -83,9 +83,9 @@ Public Class ucSwitch
 
 
         ' In the designer no language handler is attached and the labels keep their designer
-        ' captions.
+        ' captions. The handler is removed in Dispose.
         If LicenseManager.CurrentContext.UsageMode = LicenseUsageMode.Runtime Then
-            AddHandler Language.LanguageChanged, Sub() _I18NUpdate()
+            AddHandler Language.LanguageChanged, AddressOf _I18NUpdate
             ' The default YesNo never passes through the Type setter, so the captions are set here
             ' once.
             _I18NUpdate()

@@ -364,6 +364,22 @@ Public Class SettingsTests
         Assert.Equal(CInt(LangIndex.English), obroRa.My.MySettings.Default.Language)
     End Sub
 
+    ' A switch whose screen was closed is no longer relabelled at a change of language.
+    <Fact>
+    Public Sub AClosedSwitchIsNotRelabelled()
+        Dim switch = SimulatedProgram.Show(New ucSwitch With {.Type = ucSwitch.SwitchType.OnOff})
+        Dim onLabel = SimulatedProgram.Part(Of Label)(switch, "onLabel")
+        Dim english = onLabel.Text
+        switch.FindForm.Close()
+        Try
+            Language.ActiveLanguage = LangIndex.German
+            Assert.NotEqual(english, LanguageI18N.I18N_On)
+            Assert.Equal(english, onLabel.Text)
+        Finally
+            Language.ActiveLanguage = LangIndex.English
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TheServiceOptionsStayClosedBehindAWrongCode()
         Globals.JaldenexLogin = False
