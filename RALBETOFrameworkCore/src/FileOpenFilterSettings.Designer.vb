@@ -6,6 +6,9 @@ Partial Class FileOpenFilterSettings
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
+            If disposing Then
+                RemoveHandler Language.LanguageChanged, AddressOf _I18NUpdate
+            End If
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If

@@ -26,7 +26,7 @@ Public Class FileOpenFilterSettings
             Exit Sub
         End If
 
-        AddHandler Language.LanguageChanged, Sub() _I18NUpdate()
+        AddHandler Language.LanguageChanged, AddressOf _I18NUpdate
 
         AddHandler ApplyFilterButton.Click, Sub(s As Object, ev As EventArgs)
                                                 ' Validation rewrites the settings into order before

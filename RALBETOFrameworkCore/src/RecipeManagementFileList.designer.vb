@@ -6,6 +6,9 @@ Partial Class RecipeManagementFileList
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
+            If disposing Then
+                RemoveHandler Language.LanguageChanged, _languageChanged
+            End If
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If

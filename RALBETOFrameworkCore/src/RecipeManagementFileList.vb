@@ -108,6 +108,8 @@ Public Class RecipeManagementFileList
 
     Public Event TableStartDrag As System.EventHandler
 
+    Private _languageChanged As Language.LanguageChangedEventHandler
+
     Protected Overrides Sub OnLoad(e As EventArgs)
         MyBase.OnLoad(e)
 
@@ -116,10 +118,11 @@ Public Class RecipeManagementFileList
             Me.BreadCrumbs.Text = String.Empty
             ' On a language change the columns are rebuilt from the file system and the list
             ' reloads.
-            AddHandler Language.LanguageChanged, Sub()
-                                                     _ChangeFileSystem()
-                                                     _I18NUpdate()
-                                                 End Sub
+            _languageChanged = Sub()
+                                   _ChangeFileSystem()
+                                   _I18NUpdate()
+                               End Sub
+            AddHandler Language.LanguageChanged, _languageChanged
             _I18NUpdate()
 
             ' Lets a drag start from the navigation row, which is reported as TableStartDrag, the

@@ -36,9 +36,7 @@ Public Class ReportViewer
         If (DesignMode = False) Then
             _verticalScroller = New VerticalScroller(BrowserViewportPanel)
 
-            AddHandler Language.LanguageChanged, Sub()
-                                                     _I18NUpdate()
-                                                 End Sub
+            AddHandler Language.LanguageChanged, AddressOf _I18NUpdate
             _I18NUpdate()
 
             'Initialize the default report path setting

@@ -6,6 +6,9 @@ Partial Class WizardForm
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
+            If disposing Then
+                RemoveHandler RALBETO.Framework.Core.Language.LanguageChanged, AddressOf _LanguageChanged
+            End If
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If

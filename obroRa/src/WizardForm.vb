@@ -252,10 +252,7 @@ Partial Public MustInherit Class WizardForm
         MyBase.OnLoad(e)
 
         If Not Me.DesignMode Then
-            AddHandler Language.LanguageChanged,
-                Sub()
-                    _LanguageChanged()
-                End Sub
+            AddHandler Language.LanguageChanged, AddressOf _LanguageChanged
             ' Must run before UpdateUI, which reads CurrentStep from the stack.
             LoadNetwork()
 

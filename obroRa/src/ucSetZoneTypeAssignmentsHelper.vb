@@ -94,7 +94,7 @@ Public Class ucSetZoneTypeAssignmentsHelper
 
         Try
             If Not _LanguageHooked Then
-                AddHandler Language.LanguageChanged, Sub() UpdateLanguage()
+                AddHandler Language.LanguageChanged, AddressOf UpdateLanguage
                 _LanguageHooked = True
             End If
             UpdateLanguage()

@@ -380,6 +380,31 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    ' Screens with texts of their own leave the language event once closed (a table lets go at the next
+    ' change): the pin types, the report popup and its viewer, the recipe management, the simulator
+    ' panel's recipe list, the file filter, a wizard.
+    <Fact>
+    Public Sub ClosedScreensLeaveTheLanguageEvent()
+        Dim screens As Func(Of Control)() = {Function() New ucSetPinType(), Function() New ucSetupRecipesReports(), Function() New ucSetupRecipesManagement2(),
+                                             Function() New ucSimulator(), Function() New FileOpenFilterSettings(), Function() New frmWizRequestRemoteSupport()}
+        Dim parts As New List(Of Control)
+        For Each make In screens
+            Dim screen = make()
+            If TypeOf screen Is Form Then CType(screen, Form).Show() Else SimulatedProgram.Show(screen)
+            Application.DoEvents()
+            parts.AddRange(ControlsHelpers.GetChildren(screen).Append(screen))
+            If TypeOf screen Is Form Then CType(screen, Form).Close() Else SimulatedProgram.Close(screen)
+        Next
+        Try
+            Language.ActiveLanguage = LangIndex.German
+        Finally
+            Language.ActiveLanguage = LangIndex.English
+        End Try
+        Dim changed = CType(GetType(Language).GetField("LanguageChangedEvent", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), [Delegate])
+        Dim held = If(changed?.GetInvocationList(), {}).Select(Function(d) TryCast(d.Target, Control)).Where(Function(c) parts.Contains(c)).Select(Function(c) c.GetType.Name)
+        Assert.True(Not held.Any, String.Join(", ", held))
+    End Sub
+
     <Fact>
     Public Sub TheServiceOptionsStayClosedBehindAWrongCode()
         Globals.JaldenexLogin = False
