@@ -23,10 +23,11 @@ Public Class PlotHelpers
     Public Shared Function GetTimeScale(captures As IEnumerable(Of PlottingCapture)) As Double
 
         Dim Traces = captures.SelectMany(Function(c) c.Zones.SelectMany(Function(z) z.Plots)).Where(Function(t) t.Values.Count > 0)
-        Dim latestStartOffset = (From t In Traces Select t.StartOffset).Max
+        Dim latestStartOffset = (From t In Traces Select t.StartOffset).DefaultIfEmpty().Max
         ' SampleRate × NumberOfSamples plus the latest start offset, with 10% headroom. Rate 0.001
-        ' × 5000 samples plus offset 0.5 gives 6.05.
-        Return captures.Select(Function(c) c.SampleRate * c.NumberOfSamples + latestStartOffset).Max * 1.1
+        ' × 5000 samples plus offset 0.5 gives 6.05. Without traces holding values the offset is 0,
+        ' and without captures the scale is 0.
+        Return captures.Select(Function(c) c.SampleRate * c.NumberOfSamples + latestStartOffset).DefaultIfEmpty().Max * 1.1
     End Function
 
     ''' <summary>

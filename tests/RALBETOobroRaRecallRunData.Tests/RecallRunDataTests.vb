@@ -177,6 +177,30 @@ Public Class RecallRunDataTests
         Assert.Equal(2, _Graph.Plots.Count)
     End Sub
 
+    ' With automatic scales the time axis needs no values: a capture whose traces hold none spans
+    ' its samples' time, and removing the last cycle leaves an empty plot.
+    <Fact>
+    Public Sub TheTimeScaleNeedsNoValues()
+        Dim empty As New PlottingCapture With {.SampleRate = 0.001, .NumberOfSamples = 3}
+        empty.Zones.Add(New PlottingZone(1, 1, ""))
+        empty.Zone(1).Plots.Add(New PlottingTrace("Position", 0.001, 1, 1, ""))
+        Assert.Equal(0.0033, PlotHelpers.GetTimeScale({empty}), 6)
+
+        Dim settings = Locator.Current.GetService(Of ISettingsSvc)()
+        settings("AutoScale") = True
+        Try
+            _Pick("SelectFilesButton", _files)
+            For Each item In _ListItems
+                _Find(Of ListBox)("FilesList").SelectedIndex = 0
+                _Find(Of Button)("ClearButton").PerformClick()
+            Next
+            Assert.Empty(_ListItems)
+            Assert.Empty(_Graph.Plots)
+        Finally
+            settings("AutoScale") = False
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ZoomCarriesOverToAnotherZoneUntilReset()
         _Pick("SelectFilesButton", _files)
