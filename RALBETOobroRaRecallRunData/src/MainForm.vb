@@ -1260,7 +1260,7 @@ Public Class MainForm
             Dim selectorItem As String = $"{FilesList.SelectedItem}"
             If Not String.IsNullOrEmpty(selectorItem) AndAlso Not selectorItem.Contains("*") Then _
                 traceReport.AddStatistic(
-                    $"{LanguageI18N.I18N_SelectedTraceFile}: {_plottingCaptures.FirstOrDefault(Function(p) selectorItem.StartsWith(p.Cycle.ToString())).FileName}")
+                    $"{LanguageI18N.I18N_SelectedTraceFile}: {_plottingCaptures.FirstOrDefault(Function(p) CInt(p.Cycle) = GetTheCycleFromTheSelectedFile()).FileName}")
 
             traceReport.AddImages(images)
 

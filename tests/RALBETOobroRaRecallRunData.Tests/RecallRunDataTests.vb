@@ -262,6 +262,20 @@ Public Class RecallRunDataTests
         Assert.Equal(2, viewer.ReportContent.Split({"<img"}, StringSplitOptions.None).Length - 1)
     End Sub
 
+    ' The report names the selected cycle's file: cycle 12's, though cycle 1 was loaded before it.
+    <Fact>
+    Public Sub TheReportNamesTheSelectedCyclesFile()
+        Dim twelve = _WriteCapture(12, 2.0)
+        _Pick("SelectFilesButton", _files(0))
+        _Pick("AppendFilesButton", twelve)
+        _Find(Of ListBox)("FilesList").SelectedIndex = 1
+
+        _Find(Of Button)("ReportButton").PerformClick()
+
+        Dim viewer = Application.OpenForms.OfType(Of Form)().SelectMany(Function(f) _All(Of ReportViewer)(f)).Single()
+        Assert.Contains(Path.GetFileName(twelve), viewer.ReportContent)
+    End Sub
+
     <Fact>
     Public Sub TheTraceMasterMergesTheCapturesAndIsLoaded()
         _Pick("SelectFilesButton", _files)
