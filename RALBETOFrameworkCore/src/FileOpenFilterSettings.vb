@@ -240,7 +240,7 @@ Public Class FileOpenFilterSettings
         _SetState("FilterByDate", ByDateOptionButton.Checked)
         _SetState("FilterByFileName", ByFileNameOptionButton.Checked)
         _SetState("FilterByCycleNumber", ByCycleNumberOptionButton.Checked)
-        _SetState("FilterByDate", FilesCreatedTodayOnlyOptionButton.Checked)
+        _SetState("FilterByDate", ByDateOptionButton.Checked Or FilesCreatedTodayOnlyOptionButton.Checked)
     End Sub
 
     Private Sub _SetState(controlPrefix As String, state As Boolean)

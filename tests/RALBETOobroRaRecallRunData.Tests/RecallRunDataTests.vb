@@ -276,6 +276,25 @@ Public Class RecallRunDataTests
         Assert.Contains(Path.GetFileName(twelve), viewer.ReportContent)
     End Sub
 
+    ' The filter panel opened with the by-date filter stored lets its dates be entered.
+    <Fact>
+    Public Sub TheDateFilterOpensWithItsDatesToEnter()
+        Dim settings = Locator.Current.GetService(Of ISettingsSvc)()
+        Dim stored = settings("FilterBySelection")
+        settings("FilterBySelection") = CInt(FileOpenFilter.ByDate)
+        Dim panel As New FileOpenFilterSettings With {.DisplayCycleFilter = True}
+        Dim host As New Form
+        host.Controls.Add(panel)
+        Try
+            host.Show()
+            Assert.True(_Find(Of Control)("FilterByDateFrom", panel).Enabled)
+            Assert.True(_Find(Of Control)("FilterByDateTo", panel).Enabled)
+        Finally
+            panel.KillMe()
+            settings("FilterBySelection") = stored
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TheTraceMasterMergesTheCapturesAndIsLoaded()
         _Pick("SelectFilesButton", _files)
