@@ -255,10 +255,14 @@ Public Class MainForm
                                ' has no upper bound and repeats until a ping succeeds.
                                If Await _PingControllerAsync() And repeatCount > 5 Then
                                    _UpdateVersionsLabel("")
-                                   _WriteOutput(LanguageI18N.I18N_RestartingNewVersion)
-                                   _WriteOutput(LanguageI18N.I18N_UpdateCompleted)
-                                   _WriteOutput("")
-                                   _WriteOutput(LanguageI18N.I18N_HappyMolding)
+                                   ' A failed update has brought no new version: it is not
+                                   ' reported as running or completed.
+                                   If _updater.Status = FirmwareUpdateStatus.Pass Then
+                                       _WriteOutput(LanguageI18N.I18N_RestartingNewVersion)
+                                       _WriteOutput(LanguageI18N.I18N_UpdateCompleted)
+                                       _WriteOutput("")
+                                       _WriteOutput(LanguageI18N.I18N_HappyMolding)
+                                   End If
                                    DotAppender.StopWaitDisplay()
                                    _EnableOkButton(True)
                                    Exit Do

@@ -104,6 +104,49 @@ Public Class ControllerStandInTests
         Directory.Delete(storage, True)
     End Sub
 
+    ' The updater's window shows a damaged package's update as failed: once the controller answers
+    ' again, OK is offered without a word of a new version running or a completed update.
+    <Fact>
+    Public Sub UpdaterWindowReportsAFailedUpdateAsFailed()
+        Dim storage = _Storage()
+        Dim source = Path.Combine(storage, "source")
+        PackageManager.ExtractPackage(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ralbeto.package.tar"), source)
+        File.AppendAllText(Path.Combine(source, UpdaterGlobal.PLC5Path.Replace("\"c, Path.DirectorySeparatorChar)), "p455=1")
+        Dim updater As New RALBETO.Updater.UpdateManager(PackageManager.CreatePackage(source, storage, UpdaterGlobal.PackageName), _logger, storage)
+        updater.SuppressControllerMessages = True
+        updater.Connect("127.0.0.1", 22, ControllerStandInFixture.User, ControllerStandInFixture.Password)
+        ' The window as its start leaves it, connected to the controller.
+        Dim window As New RALBETO.obroRa.Updater.MainForm()
+        Dim fields = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(RALBETO.obroRa.Updater.MainForm).GetProperty("_updater", fields).SetValue(window, updater)
+        GetType(RALBETO.obroRa.Updater.MainForm).GetField("_loggingSvc", fields).SetValue(window, _logger)
+        GetType(RALBETO.obroRa.Updater.MainForm).GetField("_controllerIPAddress", fields).SetValue(window, "127.0.0.1")
+        Dim handle = window.Handle
+        Dim yes As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler yes.Tick, Sub()
+                                 Dim box = Windows.Forms.Application.OpenForms.OfType(Of UI.MessageBox)().FirstOrDefault()
+                                 If box Is Nothing Then Return
+                                 yes.Dispose()
+                                 box.DialogResult = Windows.Forms.DialogResult.Yes
+                             End Sub
+        yes.Start()
+
+        GetType(RALBETO.obroRa.Updater.MainForm).GetMethod("ProceedToUpdateButton_Click", fields).Invoke(window, {Nothing, EventArgs.Empty})
+        Dim ok = window.Controls.Find("OkButton", True).Single(), waited = Stopwatch.StartNew()
+        Do Until ok.Enabled OrElse waited.Elapsed.TotalSeconds > 60
+            Windows.Forms.Application.DoEvents()
+            Thread.Sleep(50)
+        Loop
+
+        Dim output = CType(window.Controls.Find("OutputTextBox", True).Single(), Windows.Forms.ListBox).Items.Cast(Of String)().ToList()
+        Assert.True(ok.Enabled)
+        Assert.Contains(String.Format(LanguageI18N.I18N_FirmwareUpdatePassFail, LanguageI18N.I18N_Failed), output)
+        Assert.DoesNotContain(LanguageI18N.I18N_UpdateCompleted, output)
+        Assert.DoesNotContain(LanguageI18N.I18N_RestartingNewVersion, output)
+        window.Dispose()
+        Directory.Delete(storage, True)
+    End Sub
+
     Private Function _Storage() As String
         Return Path.Combine(Path.GetDirectoryName(_fixture.Files.Root), Path.GetFileName(_fixture.Files.Root) & "-updater-" & Guid.NewGuid().ToString("N"))
     End Function
