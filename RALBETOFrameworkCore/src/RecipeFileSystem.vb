@@ -123,9 +123,8 @@ Public MustInherit Class RecipeFileSystem
   End Sub
 
   ''' <summary>
-  ''' Consumes one pending lock, then raises only when none remain. Example: Delete locks (1), a
-  ''' nested file Delete locks (2) and releases (1) without raising, and the outer release reaches
-  ''' 0 and raises once.
+  ''' Consumes one pending lock, then raises only when none remain. Example: with two locks (2),
+  ''' the first release (1) does not raise, and the second reaches 0 and raises once.
   ''' </summary>
   Protected Sub OnContentChanged()
     If _contentChangedLock > 0 Then
@@ -253,8 +252,7 @@ Public MustInherit Class WindowsRecipeFileSystem
   End Sub
 
   Public Overrides Sub Delete(item As IRecipeFileListItem)
-    ' Nested Delete calls made while clearing a directory also lock and release, so the whole
-    ' deletion raises ContentsChanged once.
+    ' Released once the whole deletion is done, so it raises ContentsChanged once.
     LockContentChanged()
 
     Dim itemPath As String = GetFullPath(item)
@@ -280,14 +278,14 @@ Public MustInherit Class WindowsRecipeFileSystem
   End Sub
 
   ''' <summary>
-  ''' Listed non-directory entries go through Delete one at a time. A single entry refused by
-  ''' CanDelete clears allContent, so leftover files, subdirectories and the folder are kept.
+  ''' Listed non-directory entries are deleted one at a time from dirPath. A single entry refused
+  ''' by CanDelete clears allContent, so leftover files, subdirectories and the folder are kept.
   ''' </summary>
   Private Sub _DeleteDirectoryContent(dirPath As String, allContent As Boolean)
     For Each item As IRecipeFileListItem In _GetItems(dirPath)
       If Not item.IsDirectory Then
         If CanDelete(item) Then
-          Delete(item)
+          IO.File.Delete(_ToRecipeFileName(IO.Path.Combine(dirPath, item.Name)))
         Else
           allContent = False
         End If

@@ -125,6 +125,24 @@ Public Class RecipeTests
         End Try
     End Sub
 
+    ' A folder deleted on the stick goes with its recipes; the same-named recipe beside it stays.
+    <Fact>
+    Public Sub StickFolderIsDeletedWithItsOwnRecipesOnly()
+        Dim stick = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UsbStick")
+        Directory.CreateDirectory(Path.Combine(stick, "Mold22"))
+        File.WriteAllText(Path.Combine(stick, "A22.xml"), "<Setup />")
+        File.WriteAllText(Path.Combine(stick, "Mold22", "A22.xml"), "<Setup />")
+        Locator.CurrentMutable.RegisterConstant(New UsbDetect())
+        Try
+            Dim usb As New UsbRecipeFileSystem()
+            usb.Delete(usb.GetItems().Single(Function(i) i.Name = "Mold22"))
+            Assert.False(Directory.Exists(Path.Combine(stick, "Mold22")))
+            Assert.True(File.Exists(Path.Combine(stick, "A22.xml")))
+        Finally
+            File.Delete(Path.Combine(stick, "A22.xml"))
+        End Try
+    End Sub
+
     ' The older manager's Active box dragged onto the stick's list saves the active recipe there, the
     ' drag made with the pointer of the tests' X display (xdotool), so the label gets its moves during the drag.
     <Fact>
