@@ -7,7 +7,7 @@ namespace obroRa.Networking
 {
     /// <summary>
     /// Client thread. Packets given to Send are queued and sent on the worker thread. Received
-    /// packets are posted back into the same queue.
+    /// packets are posted to the thread's return queue, where Read takes them.
     /// </summary>
     public class obroRaClient : MessageThread<Packet>, IPacketReconstructor
     {
