@@ -90,10 +90,7 @@ Public Class ControllerStandInTests
     <Fact>
     Public Sub DamagedPackageUpdateFails()
         Dim storage = _Storage()
-        Dim source = Path.Combine(storage, "source")
-        PackageManager.ExtractPackage(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ralbeto.package.tar"), source)
-        File.AppendAllText(Path.Combine(source, UpdaterGlobal.PLC5Path.Replace("\"c, Path.DirectorySeparatorChar)), "p455=1")
-        Dim updater As New RALBETO.Updater.UpdateManager(PackageManager.CreatePackage(source, storage, UpdaterGlobal.PackageName), _logger, storage)
+        Dim updater = _DamagedPackageUpdater(storage)
 
         Dim states = _Run(updater)
 
@@ -109,10 +106,7 @@ Public Class ControllerStandInTests
     <Fact>
     Public Sub UpdaterWindowReportsAFailedUpdateAsFailed()
         Dim storage = _Storage()
-        Dim source = Path.Combine(storage, "source")
-        PackageManager.ExtractPackage(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ralbeto.package.tar"), source)
-        File.AppendAllText(Path.Combine(source, UpdaterGlobal.PLC5Path.Replace("\"c, Path.DirectorySeparatorChar)), "p455=1")
-        Dim updater As New RALBETO.Updater.UpdateManager(PackageManager.CreatePackage(source, storage, UpdaterGlobal.PackageName), _logger, storage)
+        Dim updater = _DamagedPackageUpdater(storage)
         updater.SuppressControllerMessages = True
         updater.Connect("127.0.0.1", 22, ControllerStandInFixture.User, ControllerStandInFixture.Password)
         ' The window as its start leaves it, connected to the controller.
@@ -146,6 +140,14 @@ Public Class ControllerStandInTests
         window.Dispose()
         Directory.Delete(storage, True)
     End Sub
+
+    ''' <summary>An update of a copy of the package whose PLC file no longer matches its checksum.</summary>
+    Private Function _DamagedPackageUpdater(storage As String) As RALBETO.Updater.UpdateManager
+        Dim source = Path.Combine(storage, "source")
+        PackageManager.ExtractPackage(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ralbeto.package.tar"), source)
+        File.AppendAllText(Path.Combine(source, UpdaterGlobal.PLC5Path.Replace("\"c, Path.DirectorySeparatorChar)), "p455=1")
+        Return New RALBETO.Updater.UpdateManager(PackageManager.CreatePackage(source, storage, UpdaterGlobal.PackageName), _logger, storage)
+    End Function
 
     Private Function _Storage() As String
         Return Path.Combine(Path.GetDirectoryName(_fixture.Files.Root), Path.GetFileName(_fixture.Files.Root) & "-updater-" & Guid.NewGuid().ToString("N"))

@@ -248,8 +248,7 @@ Public Class ManualModeTests
         host.Show()
         Try
             host.Close()
-            Dim changed = CType(GetType(HardwareAlarmManager).GetField("AlarmsChangedEvent", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(HardwareAlarmManager.Current), [Delegate])
-            Assert.DoesNotContain(If(changed?.GetInvocationList(), {}), Function(d) d.Target Is panel)
+            Assert.DoesNotContain(SimulatedProgram.Handlers(GetType(HardwareAlarmManager), "AlarmsChanged", HardwareAlarmManager.Current), Function(d) d.Target Is panel)
         Finally
             Globals.Controller.HPU_control.PendingIoValue = control ' as it was before the switch sent its state
             CommittableVarBase.Commit()

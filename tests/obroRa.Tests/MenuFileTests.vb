@@ -99,8 +99,7 @@ Public Class MenuTabTests
         workspace.SetFormType("systemSettings")
         workspace.Show()
         workspace.Close()
-        Dim changed = CType(GetType(RALBETO.Framework.Core.Language).GetField("LanguageChangedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), [Delegate])
-        Assert.DoesNotContain(If(changed?.GetInvocationList(), {}), Function(d) d.Target Is workspace)
+        Assert.DoesNotContain(SimulatedProgram.Handlers(GetType(RALBETO.Framework.Core.Language), "LanguageChanged"), Function(d) d.Target Is workspace)
     End Sub
 
     ' On the dynamic-feed controller (its type's name is the workspace's first restriction)

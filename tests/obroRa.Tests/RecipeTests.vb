@@ -250,7 +250,7 @@ Public Class RecipeTests
         Dim panel = SimulatedProgram.Show(New ucSetupRecipesSeqOverview)
         Dim overview = SimulatedProgram.Part(Of ucSetupRecipesDDOverviewContainer)(panel, "ucOverview")
         Dim events = {"DisplayPlotCommonCursorChanged", "PlotsResetInteraction", "PlotsInteractionChanged"}
-        Dim listening = Function(name As String) If(CType(GetType(PlotInspectHelpers).GetField(name & "Event", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing), [Delegate])?.GetInvocationList(), {}).Count(Function(d) d.Target Is overview)
+        Dim listening = Function(name As String) SimulatedProgram.Handlers(GetType(PlotInspectHelpers), name).Count(Function(d) d.Target Is overview)
         Assert.True(SimulatedProgram.Until(Function() listening("PlotsResetInteraction") > 0))
         For Each zone In {Globals.giNumMotorsMinusOne, 0, Globals.giNumMotorsMinusOne, 0}
             overview.SelectedZone = CInt(zone)

@@ -122,6 +122,12 @@ Public Class SimulatedProgram
         Return CType(panel.GetType.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(panel), T)
     End Function
 
+    ''' <summary>The handlers on an event of the owner's type, read from the event's field (Shared events without an instance).</summary>
+    Public Shared Function Handlers(owner As Type, eventName As String, Optional instance As Object = Nothing) As [Delegate]()
+        Dim field = owner.GetField(eventName & "Event", BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic)
+        Return If(CType(field.GetValue(instance), [Delegate])?.GetInvocationList(), {})
+    End Function
+
     ''' <summary>Types a value on the program's keypad for the input, as a user would.</summary>
     Public Shared Sub Type(input As ucSTDNumericInput, value As String)
         KeyPadForm.Simulate(input, value, 10, 10)
@@ -400,8 +406,7 @@ Public Class SettingsTests
         Finally
             Language.ActiveLanguage = LangIndex.English
         End Try
-        Dim changed = CType(GetType(Language).GetField("LanguageChangedEvent", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), [Delegate])
-        Dim held = If(changed?.GetInvocationList(), {}).Select(Function(d) TryCast(d.Target, Control)).Where(Function(c) parts.Contains(c)).Select(Function(c) c.GetType.Name)
+        Dim held = SimulatedProgram.Handlers(GetType(Language), "LanguageChanged").Select(Function(d) TryCast(d.Target, Control)).Where(Function(c) parts.Contains(c)).Select(Function(c) c.GetType.Name)
         Assert.True(Not held.Any, String.Join(", ", held))
     End Sub
 
