@@ -187,6 +187,9 @@ Public Class RecallRunDataTests
         Assert.Equal(0.0033, PlotHelpers.GetTimeScale({empty}), 6)
 
         Dim settings = Locator.Current.GetService(Of ISettingsSvc)()
+        ' Automatic scales write the scales they compute into the settings, which the later tests read.
+        Dim scales = {"ScaleTimeMaximum"}.Concat(From n In {"PositionCustom", "Velocity", "FollowingError", "ScrewPosition", "Pressure"}, m In {"Minimum", "Maximum"}
+                                                 Select $"Scale{n}{m}").ToDictionary(Function(k) k, Function(k) settings(k))
         settings("AutoScale") = True
         Try
             _Pick("SelectFilesButton", _files)
@@ -198,6 +201,9 @@ Public Class RecallRunDataTests
             Assert.Empty(_Graph.Plots)
         Finally
             settings("AutoScale") = False
+            For Each scale In scales
+                settings(scale.Key) = scale.Value
+            Next
         End Try
     End Sub
 
