@@ -140,6 +140,12 @@ namespace obroRa.Networking.Tests
         }
 
         [Fact]
+        public void ResetIsAccepted()
+        {
+            Assert.Equal("$$$", _sim.Ask("$$$"));
+        }
+
+        [Fact]
         public void FiniteGatherCollectsAndTheSimulationGoesOn()
         {
             Assert.StartsWith("GATHER.ADDR[0]=$", _sim.Ask("Gather.Addr[0]=Sys.ServoCount.a"));

@@ -18,7 +18,7 @@ namespace obroRa.Networking.Models
     private enum ProcessCommandResult { EchoCommand, EchoResponse, EchoNothing, Error }
     private const BindingFlags _bindingFlags = BindingFlags.Instance | BindingFlags.IgnoreCase | BindingFlags.Public | BindingFlags.NonPublic;
     public static readonly CultureInfo English = new CultureInfo( "en-US" );
-    private static Regex _regexVerb = new Regex( @"^\s*([A-Z][A-Z_]*|[&#])(.*)" );
+    private static Regex _regexVerb = new Regex( @"^\s*([A-Z][A-Z_]*|[&#]|\$\$\$)(.*)" );
     private static Regex _regexBracketedIndex = new Regex( @"^\[([0-9]+)\](.*)" );
     private static Regex _regexEllipsedIndices = new Regex( @"^\s*([0-9]+)\.\.([0-9]+)(.*)" );
     private static Regex _regexInteger = new Regex( @"^\s*([0-9]+)(.*)" );
