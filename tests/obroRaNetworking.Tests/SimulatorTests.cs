@@ -89,6 +89,7 @@ namespace obroRa.Networking.Tests
             Assert.Equal("P6816=1\r\nP6817=1", _sim.Ask("p6816..6817"));  // motors enabled
             Assert.Equal("P662=1\r\nP100=0", _sim.Ask("p662=1 P100"));
             Assert.Equal("P662=0", _sim.Ask("p662=0"));
+            Assert.Equal("Q60=1", _sim.Ask("&0 q60=1"));                // after a coordinate system, as the setup name is written
             var reply = _sim.Ask("p0..2999");                               // a reply over 8 KB
             Assert.Equal(3000, reply.Split('\n').Length);
         }
@@ -137,6 +138,9 @@ namespace obroRa.Networking.Tests
             Assert.NotEqual("disabled", _sim.Server.Controller.GetPlcStatus().Single(p => p.Number == 3).State);
             Assert.Equal("DISABLE PLC 3", _sim.Ask("disable plc 3"));
             Assert.Equal("disabled", _sim.Server.Controller.GetPlcStatus().Single(p => p.Number == 3).State);
+            Assert.Equal("ENABLE PLC 3", _sim.Ask("&1 enable plc 3"));   // after a coordinate system
+            Assert.NotEqual("disabled", _sim.Server.Controller.GetPlcStatus().Single(p => p.Number == 3).State);
+            _sim.Ask("disable plc 3");
         }
 
         [Fact]

@@ -223,6 +223,7 @@ namespace obroRa.Networking.Models
       if ( GetIntegerList( ref commandLineRemainder, out List<int> coordinatedSets ) == false ) { return ProcessCommandResult.Error; }
 
       // Get the next verb.
+      var verbAndRest = commandLineRemainder;
       if ( GetVerb( ref commandLineRemainder, out var verb ) == false ) { return ProcessCommandResult.Error; }
 
       if ( verb == "#" )
@@ -290,7 +291,7 @@ namespace obroRa.Networking.Models
 
       if ( verb.Length > 0 )
       {
-        commandLineRemainder = verb + commandLineRemainder;
+        commandLineRemainder = verbAndRest;
         return ProcessCommandResult.EchoNothing;
       }
 
