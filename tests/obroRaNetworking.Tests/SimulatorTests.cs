@@ -174,6 +174,13 @@ namespace obroRa.Networking.Tests
         }
 
         [Fact]
+        public void GatherAddressReachesAnElementOfAnArrayProperty()
+        {
+            // The recipe puts motor 1 in coordinate system 1, whose Motors is a property.
+            Assert.StartsWith("GATHER.ADDR[0]=$", _sim.Ask("Gather.Addr[0]=Sys.Coord[1].Motors[0].a"));
+        }
+
+        [Fact]
         public void AnalogInputsOfTheRecipeReachTheController()
         {
             var path = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "AiRecipe.xml");

@@ -742,6 +742,7 @@ namespace obroRa.Networking.Models
 
           if ( type.IsArray )
           {
+            if ( propInfo != null ) { target = propInfo.GetValue( target ); propInfo = null; }
             if ( gpAscii.GetBracketedIndex( ref address, out var index ) == false ) { return null; }
             if ( address.Length == 0 && propInfo == null ) { return new Variable( target as Array, index ); }
             target = ( target as Array ).GetValue( index );
