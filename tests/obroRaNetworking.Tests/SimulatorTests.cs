@@ -290,5 +290,25 @@ namespace obroRa.Networking.Tests
             _sim.Ask(string.Format("p15={0} p6768=1 p1530=1 p1531=0", bits));
             Assert.InRange(screwCounts, 2500, 5000);
         }
+
+        [Fact]
+        public void MeltCushionTriggerInjectsTheSecondScrewInTheNextCycle()
+        {
+            var imm = _sim.Server.Imm;
+            var bits = (long)double.Parse(_sim.Ask("p15").Substring(4), CultureInfo.InvariantCulture);
+            _sim.Ask(string.Format("p15={0}", bits | (1L << 7)));          // screw 2 in use
+            imm.SecondScrewTrigger = Models.Imm.ScrewTrigger.MC;
+            imm.PackDuration = imm.CoolingDuration = 100;
+            Home();
+            // Screw 1 injects in one cycle, its melt cushion leaves screw 2 to inject in the next.
+            var injected = false;
+            for (var i = 0; i < 600 && !injected; i++, Thread.Sleep(50))
+                injected = imm.Screws[1].MotionState == Models.Screw.MotionStates.Injecting;
+            imm.SecondScrewTrigger = Models.Imm.ScrewTrigger.SOI;
+            imm.PackDuration = 5000;
+            imm.CoolingDuration = 2000;
+            _sim.Ask(string.Format("p15={0}", bits));
+            Assert.True(injected);
+        }
     }
 }

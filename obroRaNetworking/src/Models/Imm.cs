@@ -537,9 +537,10 @@ namespace obroRa.Networking.Models {
         }
 
         private void _StartMoldClosing() {
-            // Calls _StartCycle, which sets Cycle to Preparing when not blocked; the state is then
-            // forced back to MoldClosing so the close timer can be queued.
-            _StartCycle();
+            // Calls _ResumeCycle, which sets Cycle to Preparing and keeps the next screw to move
+            // (set by the melt cushion trigger); the state is then forced back to MoldClosing so the
+            // close timer can be queued.
+            _ResumeCycle();
             Cycle = CycleState.MoldClosing;
             _delayedActions.Add(new _DelayedAction(MoldCloseDuration, _OnMoldClosed));
         }
