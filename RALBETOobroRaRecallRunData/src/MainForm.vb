@@ -1074,7 +1074,7 @@ Public Class MainForm
         FilesList.Items.RemoveAt(selectedItemIndex)
         _RemoveCapture()
         _ConfigureNavBar()
-        _Plot(_currentZoneNumber)
+        _Plot(CType(PinNavBar.Selection, ZoneLabel).ZoneNumber)
     End Sub
 
 #End Region

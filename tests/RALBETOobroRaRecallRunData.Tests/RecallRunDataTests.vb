@@ -177,6 +177,19 @@ Public Class RecallRunDataTests
         Assert.Equal(2, _Graph.Plots.Count)
     End Sub
 
+    ' Removing a cycle while zone 2 is shown plots zone 1, which the rebuilt nav bar shows.
+    <Fact>
+    Public Sub RemovingACyclePlotsTheZoneTheNavBarShows()
+        _Pick("SelectFilesButton", _files)
+        Dim navBar = _Find(Of NavigationBar)("PinNavBar")
+        navBar.SelectionIndex = 1
+
+        _Find(Of ListBox)("FilesList").SelectedIndex = 0
+        _Find(Of Button)("ClearButton").PerformClick()
+        Assert.Equal(0, navBar.SelectionIndex)
+        Assert.Equal({0.0, 3.0, 3.0}, _Series(_Graph.Plots.Last()).Points.Select(Function(p) p.YValues(0)))
+    End Sub
+
     ' With automatic scales the time axis needs no values: a capture whose traces hold none spans
     ' its samples' time, and removing the last cycle leaves an empty plot.
     <Fact>
