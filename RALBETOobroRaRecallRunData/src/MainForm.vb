@@ -516,8 +516,8 @@ Public Class MainForm
                             _plottingCaptures.Add(capture)
                         End If
                     Catch ex As Exception
-                        ' OK skips this file and continues. Cancel stops the load and sets
-                        ' restartPicker, so the picker reopens once it closes.
+                        ' OK skips this file and continues. Cancel skips the rest, lists and plots
+                        ' what is loaded, and sets restartPicker, so the picker reopens once it closes.
                         If MessageBox.Show(
                             $"{LanguageI18N.I18N_ErrorReadingFile} '{filePath}' {vbCrLf}{vbCrLf}{LanguageI18N.I18N_ErrorMessage}{vbCrLf}--------------------{vbCrLf}{ex.Message}{vbCrLf}{vbCrLf}{vbCrLf}--------------------{vbCrLf}{LanguageI18N.I18N_ClickCancelToSkipTheRest}",
                             MessageBoxButtons.OKCancel, Me) = DialogResult.OK Then
@@ -525,7 +525,7 @@ Public Class MainForm
                             Continue For
                         End If
                         restartPicker = True
-                        Return
+                        Exit For
                     End Try
                 Next
 

@@ -161,6 +161,21 @@ Public Class RecallRunDataTests
         Assert.True(File.Exists(_files(0).Replace(".Recipe.", ".Other.")))
     End Sub
 
+    ' Cancel on a file that cannot be read keeps the cycles loaded before it listed; the picker then opens again.
+    <Fact>
+    Public Sub CancelOnAnUnreadableFileKeepsTheLoadedCyclesListed()
+        Dim bad = Path.Combine(_folder, "Mon 14-12-2026 10-09-00.Recipe.9.json")
+        File.WriteAllText(bad, "not json")
+        _Pick("SelectFilesButton", _files(0))
+        _OnDialog(Of UI.MessageBox)(Sub(box)
+                                        _OnDialog(Of FileExplorerForm)(Sub(explorer) explorer.Close())
+                                        box.DialogResult = DialogResult.Cancel
+                                    End Sub)
+        _Pick("AppendFilesButton", bad)
+
+        Assert.Equal({"1"}, _ListItems.Select(Function(i) i.Split(" "c)(0)))
+    End Sub
+
     <Fact>
     Public Sub ACycleIsHiddenAndRemoved()
         _Pick("SelectFilesButton", _files)
