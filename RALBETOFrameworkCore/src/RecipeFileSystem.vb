@@ -159,7 +159,7 @@ Public Class WindowsRecipeContent
   End Function
 
   Private ReadOnly _document As New XmlDocument
-  Private _utcModifyTime As DateTime
+  Private _utcModifyTime As DateTime = DateTime.UtcNow
 
   Public ReadOnly Property Document As XmlDocument Implements IRecipeContent.Document
     Get

@@ -61,6 +61,13 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Public Sub ANewRecipeIsSavedWithTheTimeItWasMade()
+        Dim recipes As New DiskRecipes(_folder)
+        recipes.Save("New", _Recipe("1"))
+        Assert.Equal(Date.UtcNow, File.GetLastWriteTimeUtc(Path.Combine(_folder, "New.xml")), TimeSpan.FromMinutes(1))
+    End Sub
+
+    <Fact>
     Public Sub APackageExtractsToTheSameFilesAndRefusesEntriesOutsideTheTarget()
         Dim source = Path.Combine(_folder, "source")
         Directory.CreateDirectory(Path.Combine(source, "bin"))
