@@ -77,7 +77,7 @@ namespace obroRa.Networking.Tests
 
         public SimulatorTests(SimulatorFixture sim) { _sim = sim; }
 
-        private static double Value(string reply)
+        internal static double Value(string reply)
         {
             return double.Parse(reply.Substring(reply.IndexOf('=') + 1), CultureInfo.InvariantCulture);
         }
@@ -260,7 +260,7 @@ namespace obroRa.Networking.Tests
         {
             _sim.Server.Imm.InjectionInhibit = true;                        // no cycle moves the pin
             Home();
-            var bits = (long)double.Parse(_sim.Ask("p15").Substring(4), CultureInfo.InvariantCulture);
+            var bits = (long)SimulatorTests.Value(_sim.Ask("p15"));
             // Close pins on a following error (bit 19), neither not-ready (17) nor error (18), at once.
             _sim.Ask(string.Format("p15={0} p953=1", (bits & ~(3L << 17)) | (1L << 19)));
             _sim.Ask("Motor[1].FeWarn=1");
@@ -279,7 +279,7 @@ namespace obroRa.Networking.Tests
         public void PinOnTheSecondInjectionOpensAtItsScrewPosition()
         {
             var controller = _sim.Server.Controller;
-            var bits = (long)double.Parse(_sim.Ask("p15").Substring(4), CultureInfo.InvariantCulture);
+            var bits = (long)SimulatorTests.Value(_sim.Ask("p15"));
             // Screw 2 in use, its stroke of 60 from 0 read as counts 0 to 10000; pin 1 on injection 2
             // opens when that screw reaches 30, count 5000.
             _sim.Ask(string.Format("p15={0} p414=10000 p415=0 p416=60 p417=0", bits | (1L << 7)));
@@ -295,7 +295,7 @@ namespace obroRa.Networking.Tests
         public void MeltCushionTriggerInjectsTheSecondScrewInTheNextCycle()
         {
             var imm = _sim.Server.Imm;
-            var bits = (long)double.Parse(_sim.Ask("p15").Substring(4), CultureInfo.InvariantCulture);
+            var bits = (long)SimulatorTests.Value(_sim.Ask("p15"));
             _sim.Ask(string.Format("p15={0}", bits | (1L << 7)));          // screw 2 in use
             imm.SecondScrewTrigger = Models.Imm.ScrewTrigger.MC;
             imm.PackDuration = imm.CoolingDuration = 100;
